@@ -1,0 +1,607 @@
+Imports System.Runtime.InteropServices
+Imports System.Drawing.Drawing2D
+
+Partial Public Class CanvasControl
+    Inherits UserControl
+
+#Region "Variables"
+
+#End Region
+
+#Region "Panning"
+
+
+#End Region
+
+#Region "Columns"
+#End Region
+
+#Region "Mouse Events"
+
+    'Mouse up. Used to handle Mouse release events. 
+    Private Sub MyDocument_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
+
+        'Makes sure that we have the most current mouse positions
+        CurrentMousePoint = New PointF(e.X, e.Y)
+        ' Converts the control position to drawing coordinates by removing the canvas offset and
+        ' dividing by zoom. Example: X 300, CanvasStartX 100 and zoom 2 give 100. Dividing a
+        ' Single by a zero zoom gives infinity or NaN, not an exception.
+        CurrentTransformedMousePoint = New PointF((CurrentMousePoint.X - CanvasStartX) / CurrentZoomValue, (CurrentMousePoint.Y - CanvasStartY) / CurrentZoomValue)
+
+
+        'RightMouse click subroutine. Behavior of right mouse click depends on the current mode
+        If e.Button = Windows.Forms.MouseButtons.Right Then
+            Select Case CurrentMode
+                ' These modes take no action on right release; only the pan flag is cleared below.
+                Case "SpacePointsEquallyVertically", "SpacePointsEquallyHorizontally", "SpacePointsEquallyBoth"
+                Case "Creating"
+                    'Allow right mouse clicking on graphics object undo points
+                    Dim MyContextStrip As ContextMenuStrip = New ContextMenuStrip
+                    Dim EndDrawing As ToolStripItem
+                    Dim ContinueDrawing As ToolStripItem
+                    Dim SwitchToLine As ToolStripItem
+                    Dim SwitchToCurve As ToolStripItem
+                    Dim SwitchToColumnLine As ToolStripItem
+                    Dim SwitchToColumnCurve As ToolStripItem
+                    Dim ToggleSnap As ToolStripItem
+                    Dim DeleteLastPoint As ToolStripItem
+
+                    Dim SnapText As String
+                    If StartUp.MyTopForm.SnapToHoopMenu.Checked = True Then
+                        SnapText = "Turn Snap Off"
+                    Else
+                        SnapText = "Turn Snap On"
+                    End If
+                    ContinueDrawing = MyContextStrip.Items.Add("Continue Drawing")
+                    SwitchToLine = MyContextStrip.Items.Add("Switch To Line                       L")
+                    SwitchToCurve = MyContextStrip.Items.Add("Switch To Curve                    C")
+                    SwitchToColumnLine = MyContextStrip.Items.Add("Switch To Line Column        Shift+L")
+                    SwitchToColumnCurve = MyContextStrip.Items.Add("Switch To Curve Column     Shift+C")
+                    ToggleSnap = MyContextStrip.Items.Add(SnapText)
+                    DeleteLastPoint = MyContextStrip.Items.Add("Delete Last Point")
+                    EndDrawing = MyContextStrip.Items.Add("End Drawing")
+
+                    ContinueDrawing.Image = StartUp.MyTopForm.ContinueIconMenu.Image
+                    SwitchToLine.Image = StartUp.MyTopForm.LineMenu.Image
+                    SwitchToCurve.Image = StartUp.MyTopForm.CurveMenu.Image
+                    SwitchToColumnLine.Image = StartUp.MyTopForm.LineColumnMenu.Image
+                    SwitchToColumnCurve.Image = StartUp.MyTopForm.CurveColumnMenu.Image
+                    If StartUp.MyTopForm.SnapToHoopMenu.Checked = True Then
+                        ToggleSnap.Image = StartUp.MyTopForm.SnapOnIconMenu.Image
+                    Else
+                        ToggleSnap.Image = StartUp.MyTopForm.SnapOffIconMenu.Image
+                    End If
+                    DeleteLastPoint.Image = StartUp.MyTopForm.DeleteButtonMenu.Image
+                    EndDrawing.Image = StartUp.MyTopForm.OKIconMenu.Image
+
+                    ' These tags are the keys the click handler dispatches on; changing one here
+                    ' means changing its Case there.
+                    ContinueDrawing.Tag = 1
+                    SwitchToLine.Tag = 2
+                    SwitchToCurve.Tag = 3
+                    SwitchToColumnLine.Tag = 4
+                    SwitchToColumnCurve.Tag = 5
+                    ToggleSnap.Tag = 6
+                    DeleteLastPoint.Tag = 7
+                    EndDrawing.Tag = 8
+
+                    AddHandler ContinueDrawing.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler SwitchToLine.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler SwitchToCurve.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler SwitchToColumnLine.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler SwitchToColumnCurve.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler ToggleSnap.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler DeleteLastPoint.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+                    AddHandler EndDrawing.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
+
+                    ' The position is the top form's Left and Top plus the mouse position in this
+                    ' control's coordinates.
+                    MyContextStrip.Show(New Point(StartUp.MyTopForm.Left + e.Location.X, StartUp.MyTopForm.Top + e.Location.Y))
+
+            
+                ' Same items and tags as Creating, but clicks go to the column handler, which also
+                ' trims both side paths.
+                Case "CreatingColumn"
+                    Dim MyContextStrip As ContextMenuStrip = New ContextMenuStrip
+                    Dim EndDrawing As ToolStripItem
+                    Dim ContinueDrawing As ToolStripItem
+                    Dim SwitchToLine As ToolStripItem
+                    Dim SwitchToCurve As ToolStripItem
+                    Dim SwitchToColumnLine As ToolStripItem
+                    Dim SwitchToColumnCurve As ToolStripItem
+                    Dim ToggleSnap As ToolStripItem
+                    Dim DeleteLastPoint As ToolStripItem
+
+                    Dim SnapText As String
+                    If StartUp.MyTopForm.SnapToHoopMenu.Checked = True Then
+                        SnapText = "Turn Snap Off"
+                    Else
+                        SnapText = "Turn Snap On"
+                    End If
+                    ContinueDrawing = MyContextStrip.Items.Add("Continue Drawing")
+                    SwitchToLine = MyContextStrip.Items.Add("Switch To Line        L")
+                    SwitchToCurve = MyContextStrip.Items.Add("Switch To Curve       C")
+                    SwitchToColumnLine = MyContextStrip.Items.Add("Switch To Line Column   Shift+L")
+                    SwitchToColumnCurve = MyContextStrip.Items.Add("Switch To Curve Column   Shift+C")
+                    ToggleSnap = MyContextStrip.Items.Add(SnapText)
+                    DeleteLastPoint = MyContextStrip.Items.Add("Delete Last Point")
+                    EndDrawing = MyContextStrip.Items.Add("End Drawing")
+
+                    ContinueDrawing.Image = StartUp.MyTopForm.ContinueIconMenu.Image
+                    SwitchToLine.Image = StartUp.MyTopForm.LineMenu.Image
+                    SwitchToCurve.Image = StartUp.MyTopForm.CurveMenu.Image
+                    SwitchToColumnLine.Image = StartUp.MyTopForm.LineColumnMenu.Image
+                    SwitchToColumnCurve.Image = StartUp.MyTopForm.CurveColumnMenu.Image
+
+                    If StartUp.MyTopForm.SnapToHoopMenu.Checked = True Then
+                        ToggleSnap.Image = StartUp.MyTopForm.SnapOnIconMenu.Image
+                    Else
+                        ToggleSnap.Image = StartUp.MyTopForm.SnapOffIconMenu.Image
+                    End If
+                    DeleteLastPoint.Image = StartUp.MyTopForm.DeleteButtonMenu.Image
+                    EndDrawing.Image = StartUp.MyTopForm.OKIconMenu.Image
+
+                    ContinueDrawing.Tag = 1
+                    SwitchToLine.Tag = 2
+                    SwitchToCurve.Tag = 3
+                    SwitchToColumnLine.Tag = 4
+                    SwitchToColumnCurve.Tag = 5
+                    ToggleSnap.Tag = 6
+                    DeleteLastPoint.Tag = 7
+                    EndDrawing.Tag = 8
+
+                    AddHandler ContinueDrawing.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler SwitchToLine.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler SwitchToCurve.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler SwitchToColumnLine.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler SwitchToColumnCurve.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler ToggleSnap.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler DeleteLastPoint.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+                    AddHandler EndDrawing.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
+
+                    MyContextStrip.Show(New Point(StartUp.MyTopForm.Left + e.Location.X, StartUp.MyTopForm.Top + e.Location.Y))
+
+                ' The mode is reset before the dialog opens, so the next right release is handled
+                ' as Selecting.
+                Case "AddingSectionStartPath"
+                    CurrentMode = "Selecting"
+                    'Adding a graphic to a section
+                    For Each graphic In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                        ' Only the first selected graphic is changed; the Exit For below stops
+                        ' after it.
+                        If graphic.Selected = True Then
+                            For i = 0 To graphic.ChildGraphic.Count - 1
+                                ' Only the first child with the same SectionID is replaced. If
+                                ' none matches, nothing is replaced but the update flags below are
+                                ' still set.
+                                If graphic.ChildGraphic(i).SectionID = MyCurrentGraphObject.SectionID Then
+                                    ' The child slot takes the result of CopyBySerialization,
+                                    ' which is then set up as a single as-drawn start path.
+                                    graphic.ChildGraphic(i) = CopyBySerialization(MyCurrentGraphObject)
+                                    graphic.ChildGraphic(i).InitializeComponents()
+                                    graphic.ChildGraphic(i).TypeOfStichLine = "AsDrawnSingle"
+                                    graphic.ChildGraphic(i).StichLength = 25.0
+                                    graphic.ChildGraphic(i).IsSectionStartPath = True
+                                    Exit For
+                                End If
+                            Next
+                            graphic.PathNeedsUpdate = True
+                            graphic.StichesNeedUpdate = True
+                            Exit For
+                        End If
+                    Next
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
+                    ' Set before the modal section dialog opens.
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EditingSectionOrders = True
+                    SectionSorting.ShowDialog()
+                ' Every path point of the drawn object is appended to the first selected graphic's
+                ' anchors. Existing anchors are kept and repeats are not checked, so doing this
+                ' twice adds the points twice. An empty path adds nothing but still sets the
+                ' update flags.
+                Case "AddingJumpAnchorPoints"
+                    CurrentMode = "Selecting"
+                    For Each graphic In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                        If graphic.Selected = True Then
+                            For i = 0 To MyCurrentGraphObject.PathPoints.Count - 1
+                                ' PointF is a structure, so each anchor holds its own coordinates.
+                                graphic.JumpAnchorPoints.Add(New PointF(MyCurrentGraphObject.PathPoints(i).X, MyCurrentGraphObject.PathPoints(i).Y))
+                            Next
+                            graphic.PathNeedsUpdate = True
+                            graphic.StichesNeedUpdate = True
+                            Exit For
+                        End If
+                    Next
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
+                    EditJumpsForm.ShowDialog()
+                Case Else
+                    Dim MyContextStrip As ContextMenuStrip = New ContextMenuStrip
+                    Dim OptionExists As Boolean = False
+
+                    'Allow right mouse panning for selected object points
+                    If PointSelected = True Then
+                        Dim PathPoint As ToolStripItem
+                        Dim SatinInnerPoint As ToolStripItem
+                        Dim SatinOuterPoint As ToolStripItem
+
+                        PathPoint = MyContextStrip.Items.Add("Path Point")
+                        SatinInnerPoint = MyContextStrip.Items.Add("Inside Satin Point")
+                        SatinOuterPoint = MyContextStrip.Items.Add("Outside Satin Point")
+
+                        ' Tags 1 to 3 here and 4 to 18 below share HandleRightMouseClick, so each
+                        ' number must stay unique across both sets.
+                        PathPoint.Tag = 1
+                        SatinInnerPoint.Tag = 2
+                        SatinOuterPoint.Tag = 3
+
+                        AddHandler PathPoint.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler SatinInnerPoint.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler SatinOuterPoint.Click, AddressOf Me.HandleRightMouseClick
+
+                        OptionExists = True
+
+                    End If
+                    ' Suppression hides only the full list. If a point is selected, its three
+                    ' point-type items still show.
+                    If RightMousePanJustOccured = False Then
+                        'Only show the full right click menu if the menu wasn't
+                        'shown during a pan change led by changing the size of the viewing area. 
+                        Dim SnapText As String
+                        If StartUp.MyTopForm.SnapToHoopMenu.Checked = True Then
+                            SnapText = "Turn Snap Off                           Shift+S"
+                        Else
+                            SnapText = "Turn Snap On                            Shift+S"
+                        End If
+
+                        Dim UnSelectAll As ToolStripItem
+                        Dim SelectAll As ToolStripItem
+                        Dim UnSelectCurve As ToolStripItem
+                        Dim SelectCurve As ToolStripItem
+                        Dim EditPoints As ToolStripItem
+                        Dim MoveGraphic As ToolStripItem
+                        Dim ScaleUsingTwoPoints As ToolStripItem
+                        Dim AlignPointXY As ToolStripItem
+                        Dim AlignCurvesXY As ToolStripItem
+                        Dim AlignCurveToGrid As ToolStripItem
+                        Dim DeleteLineOrCurveBefore As ToolStripItem
+                        Dim AddLineBefore As ToolStripItem
+                        Dim AddCurveBefore As ToolStripItem
+                        Dim FreeRotate As ToolStripItem
+                        Dim ToggleSnap As ToolStripItem
+
+                        UnSelectAll = MyContextStrip.Items.Add("Unselect All                              Ctrl+Shift+A")
+                        SelectAll = MyContextStrip.Items.Add("Select All                                   Ctrl+A")
+                        UnSelectCurve = MyContextStrip.Items.Add("Unselect Curve                         Shift+A")
+                        SelectCurve = MyContextStrip.Items.Add("Select Curve                             A")
+                        EditPoints = MyContextStrip.Items.Add("Edit Points                                E")
+                        MoveGraphic = MyContextStrip.Items.Add("Move                                         M")
+                        ScaleUsingTwoPoints = MyContextStrip.Items.Add("Scale Using Two Points           S")
+                        AlignPointXY = MyContextStrip.Items.Add("Align Point XY")
+                        AlignCurvesXY = MyContextStrip.Items.Add("Align Curves XY")
+                        AlignCurveToGrid = MyContextStrip.Items.Add("Align Curve XY To grid           G")
+                        DeleteLineOrCurveBefore = MyContextStrip.Items.Add("Delete Line Or Curve Before   D")
+                        AddLineBefore = MyContextStrip.Items.Add("Add Line Before                        Insert+L")
+                        AddCurveBefore = MyContextStrip.Items.Add("Add Curve Before                     Insert+C")
+                        FreeRotate = MyContextStrip.Items.Add("Rotate Using Two Points         R")
+                        ToggleSnap = MyContextStrip.Items.Add(SnapText)
+
+
+                        UnSelectAll.Image = StartUp.MyTopForm.UnSelectAllMenuItem.Image
+                        SelectAll.Image = StartUp.MyTopForm.SelectAllMenuItem.Image
+                        UnSelectCurve.Image = StartUp.MyTopForm.UnselectMenu.Image
+                        SelectCurve.Image = StartUp.MyTopForm.SelectMenu.Image
+                        EditPoints.Image = StartUp.MyTopForm.ModifyPointsMenu.Image
+                        MoveGraphic.Image = StartUp.MyTopForm.MoveGraphicMenu.Image
+                        ScaleUsingTwoPoints.Image = StartUp.MyTopForm.ScaleUsingTwoPointsMenu.Image
+                        AlignPointXY.Image = StartUp.MyTopForm.AlignPointXYMenu.Image
+                        AlignCurvesXY.Image = StartUp.MyTopForm.AlignCurvesXYMenu.Image
+                        AlignCurveToGrid.Image = StartUp.MyTopForm.AlignCurveToGridMenu.Image
+                        DeleteLineOrCurveBefore.Image = StartUp.MyTopForm.DeleteLineOrCurveBeforeMenu.Image
+                        AddLineBefore.Image = StartUp.MyTopForm.AddLineBeforeMenu.Image
+                        AddCurveBefore.Image = StartUp.MyTopForm.AddCurveBeforeMenu.Image
+                        FreeRotate.Image = StartUp.MyTopForm.FreeRotateMenu.Image
+
+                        If StartUp.MyTopForm.SnapToHoopMenu.Checked = True Then
+                            ToggleSnap.Image = StartUp.MyTopForm.SnapOnIconMenu.Image
+                        Else
+                            ToggleSnap.Image = StartUp.MyTopForm.SnapOffIconMenu.Image
+                        End If
+
+                        UnSelectAll.Tag = 4
+                        SelectAll.Tag = 5
+                        UnSelectCurve.Tag = 6
+                        SelectCurve.Tag = 7
+                        EditPoints.Tag = 8
+                        MoveGraphic.Tag = 9
+                        ScaleUsingTwoPoints.Tag = 10
+                        AlignPointXY.Tag = 11
+                        AlignCurvesXY.Tag = 12
+                        AlignCurveToGrid.Tag = 13
+                        DeleteLineOrCurveBefore.Tag = 14
+                        AddLineBefore.Tag = 15
+                        AddCurveBefore.Tag = 16
+                        FreeRotate.Tag = 17
+                        ToggleSnap.Tag = 18
+
+                        AddHandler UnSelectAll.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler SelectAll.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler UnSelectCurve.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler SelectCurve.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler EditPoints.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler MoveGraphic.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler ScaleUsingTwoPoints.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler AlignPointXY.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler AlignCurvesXY.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler AlignCurveToGrid.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler DeleteLineOrCurveBefore.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler AddLineBefore.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler AddCurveBefore.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler FreeRotate.Click, AddressOf Me.HandleRightMouseClick
+                        AddHandler ToggleSnap.Click, AddressOf Me.HandleRightMouseClick
+
+                        OptionExists = True
+                    End If
+                    ' With no point selected and a pan just done, no items were added and no menu
+                    ' is shown.
+                    If OptionExists = True Then
+                        MyContextStrip.Show(New Point(StartUp.MyTopForm.Left + e.Location.X, StartUp.MyTopForm.Top + e.Location.Y))
+                    End If
+            End Select
+            ' Cleared after every right release in every mode, so a pan suppresses the full menu
+            ' for one release only. In the section and jump modes this runs only after the modal
+            ' dialog closes.
+            RightMousePanJustOccured = False
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Handles clicks from the Creating context menu by Tag. Every choice, including Continue
+    ''' Drawing, ends with a redraw.
+    ''' </summary>
+    Public Sub CreatingLineOrCurveRightMouseClick(sender As Object, e As System.EventArgs)
+        ' Tag is read late bound and compared with the integers set when the menu was built. The
+        ' numbers 1 to 8 must match the Tag values in the Creating branch of MyDocument_MouseUp.
+        Select Case sender.Tag
+            Case 1
+                'Do nothing
+            Case 2
+                'Go to line mode
+                StartUp.MyTopForm.LineButtonMode()
+            Case 3
+                'Go to curve mode
+                StartUp.MyTopForm.CurveButtonMode()
+            Case 4
+                'Go to column line mode
+                StartUp.MyTopForm.LineColumnButtonMode()
+            Case 5
+                'Go to column curve mode
+                StartUp.MyTopForm.CurveColumnButtonMode()
+            Case 6
+                'Toggle snap variable
+                StartUp.MyTopForm.ToggleSnap()
+            Case 7
+                'Delete last point
+
+                Dim CurrentBiezerPointString As String = ""
+                'Go to correct point in points array
+                For i = MyCurrentGraphObject.PointTypes.Count - 1 To 0 Step -1
+                    ' PointTypes is walked from the end, joining the names newest first and
+                    ' stopping at the first pattern that matches. This gives the place of the
+                    ' point about to be deleted inside its curve segment. A tail of EndPoint,
+                    ' ControlPoint reads "ControlPoint", then "ControlPointEndPoint", and gives 1.
+                    ' A tail of EndPoint, ControlPoint, ControlPoint gives 2. A tail ending in
+                    ' EndPoint gives 0 at the first step. With an empty list or no match,
+                    ' CurrentBiezerPoint0 keeps its earlier value.
+                    CurrentBiezerPointString = CurrentBiezerPointString + MyCurrentGraphObject.PointTypes(i)
+                    If CurrentBiezerPointString = "EndPointControlPointControlPointEndPoint" Then
+                        Me.CurrentBiezerPoint0 = 3
+                        Exit For
+                    ElseIf CurrentBiezerPointString = "ControlPointControlPointEndPoint" Then
+                        Me.CurrentBiezerPoint0 = 2
+                        Exit For
+                    ElseIf CurrentBiezerPointString = "ControlPointEndPoint" Then
+                        Me.CurrentBiezerPoint0 = 1
+                        Exit For
+                    ElseIf CurrentBiezerPointString = "EndPoint" Then
+                        Me.CurrentBiezerPoint0 = 0
+                        Exit For
+                    End If
+                Next
+                Try
+                    ' One Try covers both removals so an empty path is ignored. PointTypes is only
+                    ' trimmed when the PathPoints removal succeeded, and both lists are meant to
+                    ' stay the same length.
+                    MyCurrentGraphObject.PathPoints.RemoveAt(MyCurrentGraphObject.PathPoints.Count - 1)
+                    MyCurrentGraphObject.PointTypes.RemoveAt(MyCurrentGraphObject.PointTypes.Count - 1)
+                Catch ex As Exception
+                    'do nothing
+                End Try
+
+                'Fill to column set 0 after removing last point
+                Try
+                    ' Refills ColumnPoints0 with the points of the unfinished segment left after
+                    ' the delete. Example: deleting an end point (0) after EndPoint, ControlPoint,
+                    ' ControlPoint leaves those three, and all three are taken. Deleting the
+                    ' second control point (2) leaves two. Deleting the first control point (1)
+                    ' leaves only the previous end point. With too few points an index goes
+                    ' negative, and the throw comes after Clear, so ColumnPoints0 can be left
+                    ' empty or partly filled.
+                    Select Case Me.CurrentBiezerPoint0
+                        Case 0
+                            ColumnPoints0.Clear()
+                            ColumnPoints0.Add(MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 3))
+                            ColumnPoints0.Add(MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 2))
+                            ColumnPoints0.Add(MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                        Case 1
+                            ColumnPoints0.Clear()
+                            ColumnPoints0.Add(MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                        Case 2
+                            ColumnPoints0.Clear()
+                            ColumnPoints0.Add(MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 2))
+                            ColumnPoints0.Add(MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                    End Select
+                Catch ex As Exception
+                    'do nothing
+                End Try
+                'Update instruction message bar
+                Select Case Me.CurrentBiezerPoint0
+                    ' The status text follows the position found before the delete: 0 or 3 shows
+                    ' step 1, and 1 or 2 shows step 2.
+                    Case 0, 3
+                        StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.CurveCreateStep1
+                    Case 1, 2
+                        StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.CurveCreateStep2
+                End Select
+            ' Ends the drawing through the top form; the canvas is then redrawn as for every other
+            ' item.
+            Case 8
+                'Stop drawing
+                StartUp.MyTopForm.DoneDrawingAddGraphicToList()
+        End Select
+        'Refresh the Drawing Surface with new graphics
+        RedrawJustObjects()
+    End Sub
+
+    ''' <summary>
+    ''' Column version: each deleted point is removed from both side paths in ChildGraphic(0) and
+    ''' (1) as well as from the parent path.
+    ''' </summary>
+    Public Sub CreatingLineOrCurveColumnRightMouseClick(sender As Object, e As System.EventArgs)
+        ' The numbers 1 to 8 must match the Tag values in the CreatingColumn branch of
+        ' MyDocument_MouseUp.
+        Select Case sender.Tag
+            Case 1
+                'Do nothing
+            Case 2
+                'Go to line mode
+                StartUp.MyTopForm.LineButtonMode()
+            Case 3
+                'Go to curve mode
+                StartUp.MyTopForm.CurveButtonMode()
+            Case 4
+                'Go to column line mode
+                StartUp.MyTopForm.LineColumnButtonMode()
+            Case 5
+                'Go to column curve mode
+                StartUp.MyTopForm.CurveColumnButtonMode()
+            Case 6
+                'Toggle snap variable
+                StartUp.MyTopForm.ToggleSnap()
+            Case 7
+                'Delete last point
+
+                Dim CurrentBiezerPointString As String = ""
+                'Go to correct point in points array
+                For i = MyCurrentGraphObject.PointTypes.Count - 1 To 0 Step -1
+                    CurrentBiezerPointString = CurrentBiezerPointString + MyCurrentGraphObject.PointTypes(i)
+                    If CurrentBiezerPointString = "EndPointControlPointControlPointEndPoint" Then
+                        Me.CurrentBiezerPoint0 = 3
+                        Me.CurrentBiezerPoint1 = 3
+                        Exit For
+                    ElseIf CurrentBiezerPointString = "ControlPointControlPointEndPoint" Then
+                        Me.CurrentBiezerPoint0 = 2
+                        Me.CurrentBiezerPoint1 = 2
+                        Exit For
+                    ElseIf CurrentBiezerPointString = "ControlPointEndPoint" Then
+                        Me.CurrentBiezerPoint0 = 1
+                        Me.CurrentBiezerPoint1 = 1
+                        Exit For
+                    ElseIf CurrentBiezerPointString = "EndPoint" Then
+                        Me.CurrentBiezerPoint0 = 0
+                        Me.CurrentBiezerPoint1 = 0
+                        Exit For
+                    End If
+                Next
+                Try
+                    ' The children are trimmed at the parent's last index, so these four removals
+                    ' must run before the parent's own two below. If the parent removal ran first,
+                    ' each child index would move down by one. This relies on both children having
+                    ' as many points and types as the parent. Any throw ends the Try, so a failed
+                    ' child removal leaves the parent untouched.
+                    MyCurrentGraphObject.ChildGraphic(0).PathPoints.RemoveAt(MyCurrentGraphObject.PathPoints.Count - 1)
+                    MyCurrentGraphObject.ChildGraphic(0).PointTypes.RemoveAt(MyCurrentGraphObject.PointTypes.Count - 1)
+                    MyCurrentGraphObject.ChildGraphic(1).PathPoints.RemoveAt(MyCurrentGraphObject.PathPoints.Count - 1)
+                    MyCurrentGraphObject.ChildGraphic(1).PointTypes.RemoveAt(MyCurrentGraphObject.PointTypes.Count - 1)
+
+                    MyCurrentGraphObject.PathPoints.RemoveAt(MyCurrentGraphObject.PathPoints.Count - 1)
+                    MyCurrentGraphObject.PointTypes.RemoveAt(MyCurrentGraphObject.PointTypes.Count - 1)
+                Catch ex As Exception
+                    'Just do notihng if deleting when no line exists
+                End Try
+
+                'Fill to column set 0 after removing last point
+                Try
+                    ' Child points are indexed by the parent's count after the parent lost its
+                    ' point, which is the count the children should now have.
+                    Select Case Me.CurrentBiezerPoint0
+                        Case 0
+                            ColumnPoints0.Clear()
+                            ColumnPoints0.Add(MyCurrentGraphObject.ChildGraphic(0).PathPoints(MyCurrentGraphObject.PathPoints.Count - 3))
+                            ColumnPoints0.Add(MyCurrentGraphObject.ChildGraphic(0).PathPoints(MyCurrentGraphObject.PathPoints.Count - 2))
+                            ColumnPoints0.Add(MyCurrentGraphObject.ChildGraphic(0).PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                        Case 1
+                            ColumnPoints0.Clear()
+                            ColumnPoints0.Add(MyCurrentGraphObject.ChildGraphic(0).PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                        Case 2
+                            ColumnPoints0.Clear()
+                            ColumnPoints0.Add(MyCurrentGraphObject.ChildGraphic(0).PathPoints(MyCurrentGraphObject.PathPoints.Count - 2))
+                            ColumnPoints0.Add(MyCurrentGraphObject.ChildGraphic(0).PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                    End Select
+                Catch ex As Exception
+                    'Just do notihng if deleting when no line exists
+                End Try
+                'Fill to column set 1 after removing last point
+                Try
+                    ' CurrentBiezerPoint1 was set equal to CurrentBiezerPoint0 above, so both
+                    ' sides take the same slice.
+                    Select Case Me.CurrentBiezerPoint1
+                        Case 0
+                            ColumnPoints1.Clear()
+                            ColumnPoints1.Add(MyCurrentGraphObject.ChildGraphic(1).PathPoints(MyCurrentGraphObject.PathPoints.Count - 3))
+                            ColumnPoints1.Add(MyCurrentGraphObject.ChildGraphic(1).PathPoints(MyCurrentGraphObject.PathPoints.Count - 2))
+                            ColumnPoints1.Add(MyCurrentGraphObject.ChildGraphic(1).PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                        Case 1
+                            ColumnPoints1.Clear()
+                            ColumnPoints1.Add(MyCurrentGraphObject.ChildGraphic(1).PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                        Case 2
+                            ColumnPoints1.Clear()
+                            ColumnPoints1.Add(MyCurrentGraphObject.ChildGraphic(1).PathPoints(MyCurrentGraphObject.PathPoints.Count - 2))
+                            ColumnPoints1.Add(MyCurrentGraphObject.ChildGraphic(1).PathPoints(MyCurrentGraphObject.PathPoints.Count - 1))
+                    End Select
+                Catch ex As Exception
+                    'Just do notihng if deleting when no line exists
+                End Try
+                'Update instruction message bar
+
+                If IsOdd(CurrentColumnPoint) = True Then
+                    'Point is on outside
+                    Select Case Me.CurrentBiezerPoint0
+                        ' An odd CurrentColumnPoint selects the outside messages. This handler
+                        ' does not change CurrentColumnPoint, so the side is the one it held
+                        ' before the delete.
+                        Case 0, 3
+                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.OutsideCurveColumnEndPoint
+                        Case 1, 2
+                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.OutsideCurveColumnControlPoint
+                    End Select
+                Else
+                    Select Case Me.CurrentBiezerPoint0
+                        Case 0, 3
+                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.InsideCurveColumnEndPoint
+                        Case 1, 2
+                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.InsideCurveColumnControlPoint
+                    End Select
+                End If
+            Case 8
+                'Stop drawing
+                StartUp.MyTopForm.DoneDrawingAddGraphicToList()
+        End Select
+        'Refresh the Drawing Surface with new graphics
+        RedrawJustObjects()
+    End Sub
+
+
+#End Region
+
+
+End Class

@@ -1,0 +1,595 @@
+Imports System.IO
+Imports System.Security.Cryptography
+Imports PesfileModule
+Imports Brushes = System.Drawing.Brushes
+Imports Point = System.Drawing.Point
+Imports System.Xml.Serialization
+Imports System.Drawing.Drawing2D
+Imports System.Math
+Imports Microsoft.VisualBasic.ApplicationServices
+Imports System.Runtime.InteropServices
+
+
+Partial Public Class TopForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Every command entry point follows the same pattern. It resets the multi-step state, sets the
+    ''' mode string the canvas acts on, shows step 1 in the status bar and repaints. Any exception
+    ''' is discarded, so a failure part way leaves the earlier steps in effect.
+    ''' </summary>
+    Public Sub AddCurveBefore()
+        Try
+            DeselectToolBoxes()
+            AddCurveBeforeMenu.Checked = True
+            IsOverHighlightedActive = True
+            ' Zeroing the step index and clearing the group GUID makes the canvas start this
+            ' command at its first step. No step or group from the previous command carries over.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            ' The canvas matches on this exact string, so the spelling must stay in step with the
+            ' canvas code.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "InsertCurveBefore"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.InsertCurveBeforeStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub DeleteLineBefore_Click(ByVal sender As System.Object, _
+                                       ByVal e As System.EventArgs) Handles DeleteLineOrCurveBeforeMenu.Click
+        DeleteLine()
+    End Sub
+
+    Public Sub DeleteLine()
+        Try
+            DeselectToolBoxes()
+            DeleteLineOrCurveBeforeMenu.Checked = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "RemoveLine"
+            IsOverHighlightedActive = True         ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.RemoveLineStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub MoveGraphicButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveGraphicMenu.Click
+        MoveGraphic()
+    End Sub
+
+    Public Sub MoveGraphic()
+        Try
+            DeselectToolBoxes()
+            MoveGraphicMenu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Moving"
+            ' Cleared so the move does not begin until the canvas sets it again under this
+            ' command.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MoveActivated = False
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.MoveStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub PesOpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportPESfileMenuItem.Click
+        Dim ofd As New OpenFileDialog
+        ofd.Filter = "pes files (*.pes)|*.pes"
+        If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Dim loadedPesFile As New PesFile(ofd.FileName)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' LicenseMode values 5, 0, 2, 3 and 6 each block the export with their own message. Every
+    ''' other value falls through to the save dialog.
+    ''' </summary>
+    Private Sub ExportDSTFileMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportDSTFileMenuItem.Click
+        Try
+            Select Case LicenseMode
+                Case 5
+                    MsgBox("Your email address or key is not entered correctly. Restart QuadaFen and enter the correct information to enable DST output.")
+                Case 0
+                    MsgBox("Your trial Of EmbroiderWare is not licensed yet.  Enter the license key to enable DST output.")
+                Case 2
+                    MsgBox("Your trial of QuadaFen is expired.  You must install the purchased version of QuadaFen to enable DST output.")
+                Case 3
+                    MsgBox("Your copy of QuadaFen is not licensed yet.  Enter the license key to enable DST output.")
+                Case 6
+                    ' LicensedDate appears twice: once as the cut-off that was passed and once as
+                    ' the limit the replacement upgrade must come before.
+                    MsgBox("Your QuadaFen has been upgraded using an upgrade that is past your eligible free upgrade date " & LicensedDate & ".  Uninstall this upgrade and install an upgrade with a date that is earlier than " & LicensedDate & " to enable DST output.")
+                Case Else
+                    Dim svfd As New SaveFileDialog
+                    svfd.Filter = "Tajamia files (*.dst)|*.dst"
+                    svfd.InitialDirectory = StartUp.AppSettings.Defaults.CurrentDirectory
+                    If svfd.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ' GetDirectoryInfo is given the chosen file path, so its Parent is the
+                        ' folder holding the file. For example, D:\Designs\rose.dst gives
+                        ' D:\Designs.
+                        Dim di As IO.DirectoryInfo = My.Computer.FileSystem.GetDirectoryInfo(svfd.FileName)
+                        ' The folder is stored before the export runs, so the next dialog opens
+                        ' there even if the export fails.
+                        StartUp.AppSettings.Defaults.CurrentDirectory = di.Parent.FullName
+                        ExportDSTFile(StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects, svfd.FileName)
+                    End If
+            End Select
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#Region "Points Menu"
+
+    ''' <summary>
+    ''' These display toggles only flip the menu check and repaint. The canvas reads the check state
+    ''' when it draws.
+    ''' </summary>
+    Private Sub StichPointsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StichLinesMenu.Click
+        Try
+            If StichLinesMenu.Checked Then
+                StichLinesMenu.Checked = False
+            Else
+                StichLinesMenu.Checked = True
+            End If
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub PathPointsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PathPointsMenu.Click
+        Try
+            If PathPointsMenu.Checked Then
+                PathPointsMenu.Checked = False
+            Else
+                PathPointsMenu.Checked = True
+            End If
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ShowAllHandlesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowAllHandlesMenu.Click
+        Try
+            If ShowAllHandlesMenu.Checked Then
+                ShowAllHandlesMenu.Checked = False
+            Else
+                ShowAllHandlesMenu.Checked = True
+            End If
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#End Region
+#Region "Move menu"
+
+    Private Sub MirrorCurveInXButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MirrorCurveInXMenu.Click
+        Try
+            DeselectToolBoxes()
+            MirrorCurveInXMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "MirrorCurveInX"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.MirrorCurveInXStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub MirrorCurveInYButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MirrorCurveInYMenu.Click
+        Try
+            DeselectToolBoxes()
+            MirrorCurveInYMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "MirrorCurveInY"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.MirrorCurveInYStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#End Region
+#Region "Modify Menu"
+
+    Private Sub ModifyPointsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModifyPointsMenu.Click
+        ModifyPoints()
+    End Sub
+
+    Public Sub ModifyPoints()
+        Try
+            DeselectToolBoxes()
+            ModifyPointsMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "ModifyPoints"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.ModifyStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub AlignPointXButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlignPointXMenu.Click
+        AlignPointX()
+    End Sub
+
+    Public Sub AlignPointX()
+        Try
+            DeselectToolBoxes()
+            AlignPointXMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignPointInX"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.AlignPointInXStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub AlignPointYButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlignPointYMenu.Click
+        AlignPointY()
+    End Sub
+
+    Public Sub AlignPointY()
+        Try
+            DeselectToolBoxes()
+            AlignPointYMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignPointInY"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.AlignPointInYStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Undo and redo leave the current mode and menu checks unchanged. Any exception from the
+    ''' canvas is discarded.
+    ''' </summary>
+    Private Sub UndoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoMenu.Click
+        Try
+            StartUp.MyNewCurrentDocument.MyCanvasControl.UndoOperation()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ReversePointOrderButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReversePointOrderMenu.Click
+        ReversePointOrder()
+    End Sub
+
+    ''' <summary>
+    ''' This does not repaint, so the canvas keeps its current drawing until something else repaints
+    ''' it.
+    ''' </summary>
+    Public Sub ReversePointOrder()
+        Try
+            DeselectToolBoxes()
+            ReversePointOrderMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "ReversePointOrder"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.ReversePointOrder
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub RedoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedoMenu.Click
+        Try
+            StartUp.MyNewCurrentDocument.MyCanvasControl.RedoOperation()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub JoinCurvesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JoinCurvesMenu.Click
+        JoinCurves()
+    End Sub
+
+    Public Sub JoinCurves()
+        Try
+            DeselectToolBoxes()
+            JoinCurvesMenu.Checked = True
+            IsOverHighlightedActive = True              ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "JoinCurves"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.JoinCurvesStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub AlignCurvesXButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlignCurvesXMenu.Click
+        AlignCurvesX()
+    End Sub
+
+    Public Sub AlignCurvesX()
+        Try
+            DeselectToolBoxes()
+            AlignCurvesXMenu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignCurveInX"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.AlignCurveInXStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub AlignCurvesYButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlignCurvesYMenu.Click
+        AlignCurvesY()
+    End Sub
+
+    Public Sub AlignCurvesY()
+        Try
+            DeselectToolBoxes()
+            AlignCurvesYMenu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignCurveInY"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.AlignCurveInYStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' This sets up the canvas for a rotation but does not call PaintMe itself. The angle it stores
+    ''' can later be replaced by whatever is typed in the angle box.
+    ''' </summary>
+    Private Sub Rotate90Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rotate90Menu.Click
+        Try
+            DeselectToolBoxes()
+            Rotate90Menu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Rotate"
+            StartUp.AppSettings.Defaults.RotationAngle = -90.0
+            ' The Double is converted to text implicitly, so -(-90.0) appears as "90".
+            RotateAngleTextBox.Text = -StartUp.AppSettings.Defaults.RotationAngle
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Rotate
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The menu shows the angle as positive while RotationAngle is stored negated. Choosing 180
+    ''' stores -180.0 and puts 180 back in the angle box, which is the value RotateAtThisAngle
+    ''' reads.
+    ''' </summary>
+    Private Sub Rotate180ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rotate180Menu.Click
+        Try
+            DeselectToolBoxes()
+            Rotate180Menu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Rotate"
+            StartUp.AppSettings.Defaults.RotationAngle = -180.0
+            RotateAngleTextBox.Text = -StartUp.AppSettings.Defaults.RotationAngle
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Rotate
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub Rotate270ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Rotate270Menu.Click
+        Try
+            DeselectToolBoxes()
+            Rotate270Menu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Rotate"
+            StartUp.AppSettings.Defaults.RotationAngle = -270.0
+            RotateAngleTextBox.Text = -StartUp.AppSettings.Defaults.RotationAngle
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Rotate
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ClickHereWhenDoneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateClickHereWhenDoneButton.Click
+        RotateAtThisAngle()
+    End Sub
+
+    Public Sub RotateAtThisAngle()
+        Try
+            DeselectToolBoxes()
+            RotateAtThisAngleMenu.Checked = True
+            RotateClickHereWhenDoneButton.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Rotate"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Rotate
+            ' Val reads only the leading number of the text, so "45 deg" gives 45 and is stored as
+            ' -45. Text with no leading number gives 0, which stores a zero rotation. The angle is
+            ' set after the mode, so it is in place before the next canvas click.
+            StartUp.AppSettings.Defaults.RotationAngle = -Val(RotateAngleTextBox.Text)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub MirrorPointInXButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MirrorPointInXMenu.Click
+        MirrorPointInX()
+    End Sub
+
+    Public Sub MirrorPointInX()
+        Try
+            DeselectToolBoxes()
+            MirrorPointInXMenu.Checked = True
+            IsOverHighlightedActive = True ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "MirrorPointInX"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.MirrorPointInXStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub MirrorPointInYButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MirrorPointInYMenu.Click
+        MirrorPointInY()
+    End Sub
+
+    Public Sub MirrorPointInY()
+        Try
+            DeselectToolBoxes()
+            MirrorPointInYMenu.Checked = True
+            IsOverHighlightedActive = True ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "MirrorPointInY"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.MirrorPointInYStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub AlignCurvesXYButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlignCurvesXYMenu.Click
+        AlignCurvesXYGraphic()
+    End Sub
+
+    Public Sub AlignCurvesXYGraphic()
+        Try
+            DeselectToolBoxes()
+            AlignCurvesXYMenu.Checked = True
+            IsOverHighlightedActive = True     ' This will caues OK Point to go to a crosshair.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignCurveInXY"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.AlignCurveInXYStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub SplitCurvesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SplitCurvesMenu.Click
+        SplitCurves()
+    End Sub
+
+    Public Sub SplitCurves()
+        Try
+            DeselectToolBoxes()
+            SplitCurvesMenu.Checked = True
+            IsOverHighlightedActive = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "SplitCurves"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.SplitCurves
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+
+#End Region
+
+#Region "Reset Last"
+
+    ''' <summary>
+    ''' The toggle is outside the Try, so the check always flips even if the repaint throws.
+    ''' </summary>
+    Private Sub GridLinesButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridLinesMenu.Click
+        If GridLinesMenu.Checked Then
+            GridLinesMenu.Checked = False
+        Else
+            GridLinesMenu.Checked = True
+        End If
+        Try
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#End Region
+
+    ''' <summary>
+    ''' Each selected object gets its own new list built from the clipboard points. Later edits to
+    ''' one object then do not change the others or the clipboard.
+    ''' </summary>
+    Private Sub PasteStichesToStichObjectMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+    Handles PasteStichesToStichObjectMenu.Click
+        Try
+            SelectingItems()
+
+            For Each iGraphicObject As GraphicOject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If iGraphicObject.Selected Then
+                    iGraphicObject.StichObjectPoints = New List(Of PointF)(MyCurrentStichObject)
+                End If
+            Next
+
+        Catch ex As Exception
+        End Try
+        ' This sits outside the Try, so the undo buffer is updated even when the paste loop throws
+        ' part way.
+        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+    End Sub
+
+    ''' <summary>
+    ''' The copied stitches replace the clipboard; they are not added to it. If nothing is selected,
+    ''' the clipboard ends up empty.
+    ''' </summary>
+    Private Sub CopyStichesMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+        Handles CopyStichesMenu.Click
+        Try
+            SelectingItems()
+            ' Every object, selected or not, is flagged and the objects are redrawn before the
+            ' copy loop. The stitch points read below are therefore the ones the redraw leaves
+            ' behind.
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
+            Next
+            StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
+            MyCurrentStichObject.Clear()
+            Dim Pos As PointF
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+                If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected Then
+                    ' Each copied object is deselected as it is read, so after a copy none of the
+                    ' copied objects remain selected.
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected = False
+                    ' Points from several selected objects are appended in collection order, one
+                    ' after another, into a single list.
+                    For J = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints.Count - 1
+                        Pos = New PointF( _
+                            StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).X, _
+                            StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).Y)
+                        MyCurrentStichObject.Add(Pos)
+                    Next
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' PasteOffset grows by 20 on every paste and is never reset here. Successive pastes are
+    ''' therefore placed 20, 40, 60 units further along both X and Y than the starting offset, so
+    ''' copies do not land on top of each other.
+    ''' </summary>
+    Private Sub PasteStichesToNewPathMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteStichesToNewPathMenu.Click
+        SelectingItems()
+        PasteOffset += 20
+        PasteStitches(PasteOffset, PasteOffset)
+    End Sub
+
+    Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllMenu.Click
+        SelectAll()
+        SelectingItems()
+    End Sub
+
+End Class
