@@ -1,3 +1,25 @@
+' The right-click menu items carry these values as their Tag.
+Public Enum MouseModes
+    MouseModeNothing = 1
+    EndCurve = 2
+    EndCurve_Line = 3
+    ToggleSelectAll = 4
+    ToggleSelectEnd = 5
+    SetUnSelecting = 6
+    SetSelecting = 7
+    ModifyCurve = 8
+    TranslateObject = 9
+    ScaleByTwoClick = 10
+    AlignPoint = 11
+    AlignLine = 12
+    AlignCurveToGrid = 13
+    DeleteLines = 14
+    AddLine = 15
+    AddCurve = 16
+    FreeRotate = 17
+    ToggleSnap = 18
+End Enum
+
 Partial Public Class CanvasControl
     Inherits System.Windows.Forms.UserControl
 

@@ -718,7 +718,7 @@ Partial Public Class CanvasControl
                             For Each Child In Graphic.ChildGraphic
                                 If Child.LetterID = tmp Then
                                     TempXLength += Child.TextStartOffset
-                                    RedrawPathAlreadyCreated(Child)
+                                    RedrawPathAlreadyCreated(Child, Nothing, False, Nothing)
                                     TempSpacing = 0
                                     Try
                                         ' A missing TextSpacing entry leaves the spacing at 0.
@@ -785,7 +785,7 @@ EndSearching:
                                 End If
                                 DiffTimes = DiffTimes & "Scle " & GetTickCount() - CurrentTime & ":"
                                 CurrentTime = GetTickCount()
-                                RedrawPathAlreadyCreated(CurrentChild)
+                                RedrawPathAlreadyCreated(CurrentChild, Nothing, False, Nothing)
                                 DiffTimes = DiffTimes & "Rdrw " & GetTickCount() - CurrentTime & ":"
                                 For Each CurrentChildsChild In CurrentChild.ChildGraphic
                                     For H = 0 To CurrentChildsChild.StichLinePoints.Count - 1

@@ -352,16 +352,79 @@ End Class
 
 <Serializable()> Public Class ApplicationSettings
     ''' <summary>
-    ''' These start as Nothing until assigned, and each type must itself be Serializable or saving
+    ''' Each part starts with its defaults, and each type must itself be Serializable or saving
     ''' the settings fails.
     ''' </summary>
-    Public Grid As GridSettings
-    Public LinearPattern As LinearPatternSettings
-    Public CircularPattern As CircularPatternSettings
-    Public MoveByDimension As MoveByDimensionSettings
-    Public Defaults As ProgramDefaults
+    Public Grid As New GridSettings
+    Public LinearPattern As New LinearPatternSettings
+    Public CircularPattern As New CircularPatternSettings
+    Public MoveByDimension As New MoveByDimensionSettings
+    Public Defaults As New ProgramDefaults
 
 End Class
+Public Enum UnitOfMeasurement
+    Millimeter
+    Centimeter
+    Inch
+End Enum
+
+' Lengths are in design units, tenths of a millimetre: the default hoop is 120 x 120 mm.
+<Serializable()> Public Class GridSettings
+    Public Units As UnitOfMeasurement = UnitOfMeasurement.Millimeter
+    Public Height As Single = 1200
+    Public Width As Single = 1200
+    Public MajorDivision As Single = 100
+    Public MinorDivision As Single = 10
+    Public SnapDistance As Single = 10
+End Class
+
+<Serializable()> Public Class LinearPatternSettings
+End Class
+
+' ArcOrCenter: 0 = around an arc from the graphic's centre, 1 = around the centre X, Y.
+<Serializable()> Public Class CircularPatternSettings
+    Public Radius As Single = 200
+    Public StartAngle As Single = 0
+    Public X As Single = 0
+    Public Y As Single = 0
+    Public Number As Integer = 6
+    Public TotalAngle As Single = 360
+    Public AngleBetween As Single = 60
+    Public ArcOrCenter As Integer = 0
+End Class
+
+<Serializable()> Public Class MoveByDimensionSettings
+    Public NudgeX As String = "10"
+    Public NudgeY As String = "10"
+End Class
+
+' The Show/Hide defaults are the menus' designer check states.
+<Serializable()> Public Class ProgramDefaults
+    Public ObjectScale As Single = 1
+    Public RotationAngle As Double = 90
+    Public ShowStitchLine As Boolean = True
+    Public ShowStitchLinePoints As Boolean = True
+    Public ShowPathPoints As Boolean = True
+    Public ShowAllCurveHandles As Boolean = True
+    Public ShowConstructionLines As Boolean = True
+    Public ShowGridLines As Boolean = True
+    Public ShowStitchStartStop As Boolean = True
+    Public ShowHandleIDs As Boolean = True
+    Public ShowJumpLines As Boolean
+    Public ShowStitchGuideMarker As Boolean
+    Public SnapOn As Boolean
+    Public Ruler As Boolean
+    Public AddEndPointsPercentage As String = "50"
+    Public Splitter1Distace As Integer
+    Public Splitter2Distace As Integer
+    Public CurrentDirectory As String = ""
+    Public StitchDistanceGuideMarker As Single = 30
+    Public FontText As String = ""
+    Public MyFont As Font = New Font("Arial", 72)
+    Public FontScale As String = "2"
+    Public FontResolution As String = "1"
+End Class
+
 <Serializable()> Public Class MultiPointsClass
     Public Handle As Integer
     Public ParentCurve As Integer

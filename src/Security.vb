@@ -7,6 +7,41 @@ Module Security
     Public MyKeyValue As String = "[Your Key Value]"
     Public MyIVValue As String = "[Your IV  Value]"
 
+    Public Enum EWVersion
+        Trial
+        Release
+        Upgrade
+    End Enum
+
+    ' CheckLicense returns an EWStatus that the welcome screen reads as the LicenseModes twin of
+    ' the same value, so the two lists stay in step.
+    Public Enum EWStatus
+        TrialVersion = 0
+        RegisteredUser = 1
+        Expired = 2
+        ReleaseVersion = 3
+        Active = 4
+        InvalidLicenseCode = 5
+        NotEligible = 6
+    End Enum
+
+    Public Enum LicenseModes
+        LicenseInvalid = 0
+        TrialLicensed = 1
+        TrialExpired = 2
+        PurchasedUnlicenced = 3
+        PurchasedLicensed = 4
+        EmailOrKeyNotEnteredCorrectly = 5
+        UpgradePastDate = 6
+    End Enum
+
+    Public VersionIsTrialReleasedUpgrade As EWVersion = EWVersion.Release
+    ' The earliest key date (yyyyMMdd) that the upgrade build accepts.
+    Public UpgradeDate As String = "20260101"
+    Public LicenseMode As Integer
+    Public LicensedDate As String = ""
+    Public EngineeringMode As Boolean = False
+
     Public Function encrypt(ByVal stuff As String) As String
         Dim EncryptedByteStream() As Byte = Nothing
         Using MyCryptoProvider As New RijndaelManaged

@@ -199,6 +199,8 @@ Module StartUp
 
     Public Sub GetDefaultsData(ByVal FileName As String, ByVal SecondAttempt As Boolean)
         ' If SecondAttempt = True then this is the attempt to get defaults from the ApplicationDirectory
+        ' On a first run there is no settings file yet, and the defaults already in AppSettings stand.
+        If Not File.Exists(FileName) Then Exit Sub
 
         Try
             Dim objBinaryFormatter As BinaryFormatter = New BinaryFormatter

@@ -94,7 +94,7 @@ Partial Public Class TopForm
                 Case 5
                     MsgBox("Your email address or key is not entered correctly. Restart QuadaFen and enter the correct information to enable DST output.")
                 Case 0
-                    MsgBox("Your trial Of EmbroiderWare is not licensed yet.  Enter the license key to enable DST output.")
+                    MsgBox("Your trial of QuadaFen is not licensed yet.  Enter the license key to enable DST output.")
                 Case 2
                     MsgBox("Your trial of QuadaFen is expired.  You must install the purchased version of QuadaFen to enable DST output.")
                 Case 3

@@ -1,0 +1,151 @@
+' Placeholders for members whose issues are still open. Each throws NotImplementedException
+' naming the issue that owns it, and goes when that issue lands.
+Imports System.Drawing.Drawing2D
+
+Partial Public Class CanvasControl
+
+    ' Issue 4: canvas drawing
+    Public Sub RedrawJustObjects()
+        Throw New NotImplementedException("Issue 4: RedrawJustObjects")
+    End Sub
+
+    Public Sub RedrawAll(Graphic As GraphicOject)
+        Throw New NotImplementedException("Issue 4: RedrawAll")
+    End Sub
+
+    Public Sub CreatePaths(Graphic As GraphicOject)
+        Throw New NotImplementedException("Issue 4: CreatePaths")
+    End Sub
+
+    Public Sub HighlightWhichHandleOver(Graphic As GraphicOject, g As Graphics)
+        Throw New NotImplementedException("Issue 4: HighlightWhichHandleOver")
+    End Sub
+
+    Public Function SetImageOpacity(MyImage As Image, Opacity As Single) As Image
+        Throw New NotImplementedException("Issue 4: SetImageOpacity")
+    End Function
+
+    ' Issue 5: canvas mouse input
+    Public Function IsOverWhichCurveAndHandle(Canvas As CanvasControl, ByRef Curve As Integer, ByRef ChildCurve As Integer, ByRef Handle As Integer, ByRef IsChild As Boolean) As Boolean
+        Throw New NotImplementedException("Issue 5: IsOverWhichCurveAndHandle")
+    End Function
+
+    ' Issue 6: point and path tools
+    Public Sub ReversePointOrder(Index As Integer)
+        Throw New NotImplementedException("Issue 6: ReversePointOrder")
+    End Sub
+
+    Public Sub JoinTheseTwoCurves(First As Integer, Second As Integer)
+        Throw New NotImplementedException("Issue 6: JoinTheseTwoCurves")
+    End Sub
+
+    ' Issue 7: curve and object tools
+    Public Sub GetMaxRectangle(ByRef MyMaxRec As RectangleF)
+        Throw New NotImplementedException("Issue 7: GetMaxRectangle")
+    End Sub
+
+    Public Sub GetCopyPasteGraphicMaxRectangle(ByRef MyMaxRec As RectangleF)
+        Throw New NotImplementedException("Issue 7: GetCopyPasteGraphicMaxRectangle")
+    End Sub
+
+    ' Issue 8: stitch generation
+    Public Sub OffsetGraphic(Graphic As GraphicOject)
+        Throw New NotImplementedException("Issue 8: OffsetGraphic")
+    End Sub
+
+    Public Sub GetBoundingBox(Graphic As GraphicOject, ByRef Extent() As PointF)
+        Throw New NotImplementedException("Issue 8: GetBoundingBox")
+    End Sub
+
+    Public Sub GetBoundingBox(Graphic As GraphicOject, ByRef Extent() As PointF, Angle As Single)
+        Throw New NotImplementedException("Issue 8: GetBoundingBox")
+    End Sub
+
+    Public Sub OrderPointColSectionList(Index As Integer, Groups As List(Of PointColumnGroup), Graphic As GraphicOject)
+        Throw New NotImplementedException("Issue 8: OrderPointColSectionList")
+    End Sub
+
+    Public Sub GroupColSectionList(Groups As List(Of PointColumnGroup), Graphic As GraphicOject)
+        Throw New NotImplementedException("Issue 8: GroupColSectionList")
+    End Sub
+
+    Public Sub GroupColSectionList(Groups As List(Of PointColumnGroup), Keep As Integer, Merge As Integer)
+        Throw New NotImplementedException("Issue 8: GroupColSectionList")
+    End Sub
+
+    Public Sub ScaleOnlyThisGraphic(Graphic As GraphicOject, Scale As Single)
+        Throw New NotImplementedException("Issue 8: ScaleOnlyThisGraphic")
+    End Sub
+
+    Public Sub ReverseInsideOutsideOrder(Index As Integer)
+        Throw New NotImplementedException("Issue 8: ReverseInsideOutsideOrder")
+    End Sub
+
+End Class
+
+Partial Public Class TopForm
+
+    ' Issue 5: canvas mouse input
+    Public Sub LineColumnButtonMode()
+        Throw New NotImplementedException("Issue 5: LineColumnButtonMode")
+    End Sub
+
+    Public Sub CurveColumnButtonMode()
+        Throw New NotImplementedException("Issue 5: CurveColumnButtonMode")
+    End Sub
+
+    ' Issue 6: point and path tools
+    Public Sub AddLineAfter()
+        Throw New NotImplementedException("Issue 6: AddLineAfter")
+    End Sub
+
+    Public Sub AddCurveAfter()
+        Throw New NotImplementedException("Issue 6: AddCurveAfter")
+    End Sub
+
+    ' Issue 7: curve and object tools
+    Public Sub FreeRotate()
+        Throw New NotImplementedException("Issue 7: FreeRotate")
+    End Sub
+
+    Public Sub ScaleUsingTwoPoints()
+        Throw New NotImplementedException("Issue 7: ScaleUsingTwoPoints")
+    End Sub
+
+    ' Issue 10: files
+    Public Sub ExportDSTFile(MyGraphicObjects As List(Of GraphicOject), FileName As String)
+        Throw New NotImplementedException("Issue 10: ExportDSTFile")
+    End Sub
+
+End Class
+
+' Issue 9: dialogs
+Public Class LicenseKeyForm
+    Inherits Form
+    Public Sub New()
+        Throw New NotImplementedException("Issue 9: LicenseKeyForm")
+    End Sub
+End Class
+
+Public Class EditJumpsForm
+    Inherits Form
+    Public Sub New()
+        Throw New NotImplementedException("Issue 9: EditJumpsForm")
+    End Sub
+End Class
+
+Public Class LetteringSpacingForm
+    Inherits Form
+    Public Sub New()
+        Throw New NotImplementedException("Issue 9: LetteringSpacingForm")
+    End Sub
+End Class
+
+' Issue 10: files
+Namespace Global.PesfileModule
+    Public Class PesFile
+        Public Sub New(FileName As String)
+            Throw New NotImplementedException("Issue 10: PesFile")
+        End Sub
+    End Class
+End Namespace
