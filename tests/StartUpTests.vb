@@ -1,0 +1,42 @@
+Public Class StartUpTests
+
+    <Fact>
+    Public Sub StartReadsDefaultsAndMakesTheSpecialFolders()
+        StartProgram()
+        Assert.Equal(65, Misc.ThreadColors.Count)
+        Assert.True(StartUp.MyTopForm.GridLinesMenu.Checked)
+        Assert.False(StartUp.MyTopForm.RulerMenu.Checked)
+        Assert.True(Directory.Exists(Path.Combine(StartUp.CommonApplicationDataFolderLocation, "FillPatterns")))
+    End Sub
+
+    <Fact>
+    Public Sub ClosingWritesSettingsThatTheNextStartReadsBack()
+        StartProgram()
+        Dim SettingsFile = Path.Combine(StartUp.CommonApplicationDataFolderLocation, StartUp.DefaultsFileName)
+        StartUp.MyTopForm.RulerMenu.Checked = True
+        StartUp.MyTopForm.RotateAngleTextBox.Text = "45"
+        StartUp.EndProgram()
+        Assert.True(File.Exists(SettingsFile))
+
+        StartUp.MyTopForm.RulerMenu.Checked = False
+        StartUp.AppSettings = New ApplicationSettings()
+        StartUp.GetDefaultsData(SettingsFile)
+        Assert.True(StartUp.MyTopForm.RulerMenu.Checked)
+        Assert.Equal(45.0, StartUp.AppSettings.Defaults.RotationAngle)
+        StartUp.MyTopForm.RulerMenu.Checked = False
+    End Sub
+
+    <Fact>
+    Public Sub WithNoKeyStoredTheLicenceIsRefusedAndTheKeyCanBeEntered()
+        Dim Mode = Security.CheckLicense("", "")
+        Assert.Equal(CInt(LicenseModes.PurchasedUnlicenced), Mode)
+        Assert.Equal(CInt(LicenseModes.EmailOrKeyNotEnteredCorrectly), Security.CheckLicense("someone@example.org", "not a key"))
+        Security.LicenseMode = Mode
+        Using Welcome As New WelcomeScreen
+            Welcome.Show()
+            Assert.True(Welcome.EnterLicenseKeyButton.Visible)
+            Assert.Contains("not licensed", Welcome.WelcomeMessageLabel.Text)
+        End Using
+    End Sub
+
+End Class
