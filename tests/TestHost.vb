@@ -19,4 +19,13 @@ Public Module TestHost
         StartUp.Main()
         Started = True
     End Sub
+
+    ' A new document, as File › New opens it.
+    Public Function NewDocument() As MyDocument
+        StartProgram()
+        StartUp.MyTopForm.CreateNewDocument()
+        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+        StartUp.MyNewCurrentDocument.DocumentStatus = "Saved"
+        Return StartUp.MyNewCurrentDocument
+    End Function
 End Module
