@@ -92,7 +92,7 @@ Partial Public Class CanvasControl
                                     Case 0 To 22.5, 337.5 To 360, 157.5 To 202.5
                                         Graphic.ChildGraphic.Item(1).StichLinePoints.Add(Pts(0))
                                         Graphic.ChildGraphic.Item(1).StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
-                                    Case 22.5 To 67.7, 202.5 To 247.5
+                                    Case 22.5 To 67.5, 202.5 To 247.5
                                         Graphic.ChildGraphic.Item(2).StichLinePoints.Add(Pts(0))
                                         Graphic.ChildGraphic.Item(2).StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
                                     Case 67.5 To 112.5, 247.5 To 292.5
@@ -123,7 +123,7 @@ Partial Public Class CanvasControl
                                         Case 0 To 22.5, 337.5 To 360, 157.5 To 202.5
                                             Graphic.ChildGraphic.Item(1).StichLinePoints.Add(Pts(0))
                                             Graphic.ChildGraphic.Item(1).StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
-                                        Case 22.5 To 67.7, 202.5 To 247.5
+                                        Case 22.5 To 67.5, 202.5 To 247.5
                                             Graphic.ChildGraphic.Item(2).StichLinePoints.Add(Pts(0))
                                             Graphic.ChildGraphic.Item(2).StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
                                         Case 67.5 To 112.5, 247.5 To 292.5
@@ -150,6 +150,7 @@ Partial Public Class CanvasControl
                 OutlinePen = New Pen(Brushes.Yellow, 0.05)
                 Graphic.MainPathFlattened.Widen(OutlinePen)
                 Graphic.StichLinePoints.Clear()
+                Graphic.StitchLineInfo.Clear()
                 Dim R As New Random()
                 ' ProgWidth and ProgHeight are also the tiling steps below, and a zero step would
                 ' never advance.
@@ -179,8 +180,9 @@ Partial Public Class CanvasControl
                                 ' row.
                                 If Not oldY = j - 1 Then
                                     NewY = j + RandomNumber
-                                    ' The shifted point is clamped to 0 through ProgHeight.
-                                    If NewY > Graphic.ProgHeight Then NewY = Graphic.ProgHeight
+                                    ' The shifted point is clamped to the grid's rows, 0 through
+                                    ' ProgHeight - 1.
+                                    If NewY > Graphic.ProgHeight - 1 Then NewY = Graphic.ProgHeight - 1
                                     If NewY < 0 Then NewY = 0
                                     Graphic.StichObjectPoints.Add(New PointF(i, NewY))
                                 End If
@@ -1246,5 +1248,189 @@ DoPatternCheck:
 
     End Sub
 
+    ''' <summary>
+    ''' Makes the rails of an automatic satin from its path. ChildGraphic(0), the inside rail, lies
+    ''' SatinWidthInside to the right of the drawing direction (Y grows downward) and
+    ''' ChildGraphic(1), the outside rail, SatinWidthOutside to the left; a negative width puts the
+    ''' rail on the other side (ReverseInsideOutsideOrder). "Curve" offsets the path's own points,
+    ''' control points included, so the rails stay curves; "Line" offsets the flattened path, so
+    ''' the rails are line segments. A closed path's rails end where they start. Underlay children
+    ''' are left as they are.
+    ''' </summary>
+    Public Sub OffsetGraphic(Graphic As GraphicOject)
+        Dim Points As List(Of PointF) = Graphic.PathPoints
+        Dim Types As List(Of String) = Graphic.PointTypes
+        If Points.Count < 2 Then Exit Sub
+        If Graphic.SatinEditType = "Line" Then
+            CreatePaths(Graphic)
+            Dim Flat As GraphicsPath = CType(Graphic.MainPathFlattened.Clone(), GraphicsPath)
+            Flat.Flatten(New Matrix(), Graphic.CurveCloseness)
+            Points = Flat.PathPoints.ToList()
+            Types = Enumerable.Repeat("EndPoint", Points.Count).ToList()
+        End If
+        For Rail = 0 To 1
+            Dim Width As Single = If(Rail = 0, Graphic.SatinWidthInside, -Graphic.SatinWidthOutside)
+            Graphic.ChildGraphic(Rail).PathPoints = OffsetPoints(Points, Graphic.Closed, Width)
+            Graphic.ChildGraphic(Rail).PointTypes = New List(Of String)(Types)
+            If Graphic.Closed Then
+                Graphic.ChildGraphic(Rail).PathPoints.Add(Graphic.ChildGraphic(Rail).PathPoints(0))
+                Graphic.ChildGraphic(Rail).PointTypes.Add("EndPoint")
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Moves each point Width along the normal (-dY, dX) of the polygon's edges. Where two edges
+    ''' meet, the point goes to where both offset edges cross (at most four widths away), so every
+    ''' edge keeps its direction; repeated points are skipped when finding the edges.
+    ''' </summary>
+    Private Function OffsetPoints(Points As List(Of PointF), Closed As Boolean, Width As Single) As List(Of PointF)
+        Dim Result As New List(Of PointF)
+        For i = 0 To Points.Count - 1
+            Dim Before As PointF = EdgeDirection(Points, i, -1, Closed)
+            Dim After As PointF = EdgeDirection(Points, i, 1, Closed)
+            Dim Nx As Single = -Before.Y - After.Y, Ny As Single = Before.X + After.X
+            Dim Length As Single = CSng(Math.Sqrt(Nx * Nx + Ny * Ny))
+            Dim Factor As Single = 0
+            If Length > 0.000001 Then
+                Nx /= Length : Ny /= Length
+                ' Cosine of the angle between this normal and the normal of either edge.
+                Dim Cosine As Single = If(Before.IsEmpty, -After.Y * Nx + After.X * Ny, -Before.Y * Nx + Before.X * Ny)
+                Factor = 1 / Math.Max(Cosine, 0.25F)
+            End If
+            Result.Add(New PointF(Points(i).X + Nx * Width * Factor, Points(i).Y + Ny * Width * Factor))
+        Next
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Unit direction of the edge from the nearest different point before Index (Stepping -1) to
+    ''' it, or from it to the nearest different point after it (Stepping 1); empty at an open end.
+    ''' </summary>
+    Private Function EdgeDirection(Points As List(Of PointF), Index As Integer, Stepping As Integer, Closed As Boolean) As PointF
+        Dim j As Integer = Index
+        For Tries = 1 To Points.Count - 1
+            j += Stepping
+            If j < 0 Or j >= Points.Count Then
+                If Not Closed Then Exit For
+                j = (j + Points.Count) Mod Points.Count
+            End If
+            Dim dX As Single = (Points(j).X - Points(Index).X) * Stepping, dY As Single = (Points(j).Y - Points(Index).Y) * Stepping
+            Dim Length As Single = CSng(Math.Sqrt(dX * dX + dY * dY))
+            If Length > 0.000001 Then Return New PointF(dX / Length, dY / Length)
+        Next
+        Return PointF.Empty
+    End Function
+
+    ''' <summary>
+    ''' Extent(0) is the centre of the fill's box, the point the fill is turned about, and
+    ''' Extent(1) to (4) are the box's corners: top left, top right, bottom right, bottom left. The
+    ''' box holds the outline and its added and hole children, since all of them shape the fill
+    ''' region, and is one unit larger on every side, so each column's first and last rows lie
+    ''' outside the region and every run of covered rows has a start and an end.
+    ''' </summary>
+    Public Sub GetBoundingBox(Graphic As GraphicOject, ByRef Extent() As PointF)
+        GetBoundingBox(Graphic, Extent, 0)
+    End Sub
+
+    ''' <summary>
+    ''' The same box after the fill is turned by Angle about Extent(0), the centre of the unturned
+    ''' box.
+    ''' </summary>
+    Public Sub GetBoundingBox(Graphic As GraphicOject, ByRef Extent() As PointF, Angle As Single)
+        Dim Outline As New GraphicsPath
+        Outline.AddPath(Graphic.MainPathFlattened, False)
+        For Each Child In Graphic.ChildGraphic
+            If Child.IsAdded Or Child.IsHole Then Outline.AddPath(Child.MainPathFlattened, False)
+        Next
+        Dim Box As RectangleF = Outline.GetBounds()
+        Dim Centre As New PointF(Box.X + Box.Width / 2, Box.Y + Box.Height / 2)
+        Dim Turn As New Matrix
+        Turn.RotateAt(Angle, Centre)
+        Outline.Transform(Turn)
+        Box = Outline.GetBounds()
+        Box.Inflate(1, 1)
+        Extent(0) = Centre
+        Extent(1) = New PointF(Box.Left, Box.Top)
+        Extent(2) = New PointF(Box.Right, Box.Top)
+        Extent(3) = New PointF(Box.Right, Box.Bottom)
+        Extent(4) = New PointF(Box.Left, Box.Bottom)
+    End Sub
+
+    ''' <summary>
+    ''' Moves the section whose first stitch is nearest to the last stitch of section Index to
+    ''' Index + 1, keeping the order of the others. Called for each Index in turn, this sews each
+    ''' section after the nearest one left. The number of sections does not change.
+    ''' </summary>
+    Public Sub OrderPointColSectionList(Index As Integer, Groups As List(Of PointColumnGroup), Graphic As GraphicOject)
+        Dim Nearest As Integer = Index + 1, NearestDistance As Single = Single.MaxValue
+        For k = Index + 1 To Groups.Count - 1
+            Dim Distance As Single = PointDistance(GroupEndPoint(Groups(Index)), GroupStartPoint(Groups(k)))
+            If Distance < NearestDistance Then
+                Nearest = k
+                NearestDistance = Distance
+            End If
+        Next
+        Dim Group As PointColumnGroup = Groups(Nearest)
+        Groups.RemoveAt(Nearest)
+        Groups.Insert(Index + 1, Group)
+    End Sub
+
+    ''' <summary>
+    ''' Joins each section to the one before it when it can be sewn straight on: its first column
+    ''' is the next column over (one column spacing on, give or take half) and the step from the
+    ''' earlier section's last stitch to its first stitch is no longer than a stitch.
+    ''' </summary>
+    Public Sub GroupColSectionList(Groups As List(Of PointColumnGroup), Graphic As GraphicOject)
+        Dim k As Integer = 0
+        Do While k < Groups.Count - 1
+            Dim LastPoint As PointF = GroupEndPoint(Groups(k)), NextPoint As PointF = GroupStartPoint(Groups(k + 1))
+            Dim Spacing As Single = Groups(k).Columns.Last.ColumnSpacing
+            Dim Gap As Single = Math.Abs(NextPoint.X - LastPoint.X)
+            If Gap > Spacing / 2 And Gap <= Spacing * 1.5 And PointDistance(LastPoint, NextPoint) <= Graphic.StichLength Then
+                Groups(k).Columns.AddRange(Groups(k + 1).Columns)
+                Groups.RemoveAt(k + 1)
+            Else
+                k += 1
+            End If
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' A "Combine" pair from SectionSorting: section Merge's columns are sewn after section Keep's,
+    ''' and Merge goes. A pair naming a section that is not there is passed over.
+    ''' </summary>
+    Public Sub GroupColSectionList(Groups As List(Of PointColumnGroup), Keep As Integer, Merge As Integer)
+        If Keep = Merge Or Keep < 0 Or Merge < 0 Or Keep >= Groups.Count Or Merge >= Groups.Count Then Exit Sub
+        Groups(Keep).Columns.AddRange(Groups(Merge).Columns)
+        Groups.RemoveAt(Merge)
+    End Sub
+
+    ' First and last stitch of a section, in the order its columns are sewn.
+    Private Function GroupStartPoint(Group As PointColumnGroup) As PointF
+        Return Group.Columns.First(Function(C) C.Points.Count > 0).Points.First
+    End Function
+
+    Private Function GroupEndPoint(Group As PointColumnGroup) As PointF
+        Return Group.Columns.Last(Function(C) C.Points.Count > 0).Points.Last
+    End Function
+
+    Private Function PointDistance(A As PointF, B As PointF) As Single
+        Return CSng(Math.Sqrt((A.X - B.X) ^ 2 + (A.Y - B.Y) ^ 2))
+    End Function
+
+    ''' <summary>
+    ''' Scales a lettering letter's part, its children and jump anchors about the origin, where the
+    ''' letters are laid out from, and marks it for rebuilding so its stitches follow the scale.
+    ''' </summary>
+    Public Sub ScaleOnlyThisGraphic(Graphic As GraphicOject, Scale As Single)
+        Graphic.PathPoints = Graphic.PathPoints.Select(Function(P) New PointF(P.X * Scale, P.Y * Scale)).ToList()
+        Graphic.JumpAnchorPoints = Graphic.JumpAnchorPoints.Select(Function(P) New PointF(P.X * Scale, P.Y * Scale)).ToList()
+        For Each Child In Graphic.ChildGraphic
+            ScaleOnlyThisGraphic(Child, Scale)
+        Next
+        Graphic.PathNeedsUpdate = True
+        Graphic.StichesNeedUpdate = True
+    End Sub
 
 End Class

@@ -270,6 +270,84 @@ Partial Public Class CanvasControl
 
     End Sub
 #End Region
+#Region " Holes, Added Graphics, Underlay and Satin Sides "
+
+    ''' <summary>
+    ''' A pick in the AddHole, AddGraphic or AddUnderlay mode. The first pick chooses the object,
+    ''' the second the object that becomes its hole (IsHole), added part (IsAdded) or underlay
+    ''' (IsUnderlay): it leaves the list and is kept as a child of the first.
+    ''' </summary>
+    Public Sub PickChildGraphic(Index As Integer)
+        Select Case MultiStepIndex
+            Case 0
+                If CurrentMode = "AddUnderlay" AndAlso MyGraphicObjects(Index).ChildGraphic.Exists(Function(C) C.IsUnderlay) Then
+                    MsgBox("This graphic already has an underlay.")
+                    Exit Sub
+                End If
+                MultiStepParentCurve1 = Index
+                MultiStepIndex = 1
+                StartUp.MyTopForm.InstructionStatusBar.Text = If(CurrentMode = "AddHole", My.Resources.AddHoleStep2, If(CurrentMode = "AddGraphic", My.Resources.AddGraphicStep2, My.Resources.AddUnderlayStep2))
+            Case 1
+                MultiStepIndex = 0
+                StartUp.MyTopForm.InstructionStatusBar.Text = If(CurrentMode = "AddHole", My.Resources.AddHoleStep1, If(CurrentMode = "AddGraphic", My.Resources.AddGraphicStep1, My.Resources.AddUnderlayStep1))
+                If Index = MultiStepParentCurve1 Then Exit Sub
+                Dim Part As GraphicOject = MyGraphicObjects(Index)
+                Part.IsHole = CurrentMode = "AddHole"
+                Part.IsAdded = CurrentMode = "AddGraphic"
+                Part.IsUnderlay = CurrentMode = "AddUnderlay"
+                Part.IsSectionStartPath = False
+                Part.Selected = False
+                MyGraphicObjects(MultiStepParentCurve1).ChildGraphic.Add(Part)
+                MyGraphicObjects.Remove(Part)
+                UpdateUndoBuffer()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' A pick in the RemoveHole or RemoveGraphic mode on object Index: its hole (or added part)
+    ''' under the mouse becomes an object of its own again, placed after it.
+    ''' </summary>
+    Public Sub ReleaseChildGraphic(Index As Integer)
+        Dim Graphic As GraphicOject = MyGraphicObjects(Index)
+        For Each Part In Graphic.ChildGraphic
+            If If(CurrentMode = "RemoveHole", Part.IsHole, Part.IsAdded) AndAlso Part.MainPath.IsVisible(CurrentMousePoint) Then
+                Graphic.ChildGraphic.Remove(Part)
+                Part.IsHole = False
+                Part.IsAdded = False
+                MyGraphicObjects.Insert(Index + 1, Part)
+                UpdateUndoBuffer()
+                Exit Sub
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A pick in the RemoveUnderlay mode: object Index loses its underlay.
+    ''' </summary>
+    Public Sub RemoveUnderlay(Index As Integer)
+        If MyGraphicObjects(Index).ChildGraphic.RemoveAll(Function(C) C.IsUnderlay) > 0 Then UpdateUndoBuffer()
+    End Sub
+
+    ''' <summary>
+    ''' Swaps the inside and outside rails of satin Index. The widths change places with their
+    ''' signs turned, so an automatic satin's rails, offset again from the path, stay where they
+    ''' are with the sides swapped.
+    ''' </summary>
+    Public Sub ReverseInsideOutsideOrder(Index As Integer)
+        Dim Graphic As GraphicOject = MyGraphicObjects(Index)
+        If Not Graphic.TypeOfStichLine = "Satin" Then Exit Sub
+        If Graphic.ChildGraphic.Count >= 2 Then
+            Dim Inside As GraphicOject = Graphic.ChildGraphic(0)
+            Graphic.ChildGraphic(0) = Graphic.ChildGraphic(1)
+            Graphic.ChildGraphic(1) = Inside
+        End If
+        Dim InsideWidth As Single = Graphic.SatinWidthInside
+        Graphic.SatinWidthInside = -Graphic.SatinWidthOutside
+        Graphic.SatinWidthOutside = -InsideWidth
+        UpdateUndoBuffer()
+    End Sub
+
+#End Region
 #Region " Return Point Functions "
 
     ''' <summary>

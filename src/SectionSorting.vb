@@ -88,8 +88,8 @@ Public Class SectionSorting
 
         Next
 
-        ' A saved scroll row above RowCount or below zero falls back to the top row.
-        If Graphic.CurrentTopOfGridItem > SectionsDataGridView.RowCount Then
+        ' A saved scroll row at or past RowCount, or below zero, falls back to the top row.
+        If Graphic.CurrentTopOfGridItem >= SectionsDataGridView.RowCount Then
             Graphic.CurrentTopOfGridItem = 0
         End If
 
@@ -381,6 +381,7 @@ Public Class SectionSorting
         Dim Column1List As New List(Of String)
         Dim Column2List As New List(Of String)
         Dim Column3List As New List(Of String)
+        Dim Column4List As New List(Of String)
 
         ' With no row clicked, or a negative index, the move starts from row 0.
         If CurrentRowIndex < 1 Then CurrentRowIndex = 0
@@ -393,14 +394,16 @@ Public Class SectionSorting
                 Column1List.Add(SectionsDataGridView(1, Index).Value)
                 Column2List.Add(SectionsDataGridView(2, Index).Value)
                 Column3List.Add(SectionsDataGridView(3, Index).Value)
+                Column4List.Add(SectionsDataGridView(4, Index).Value)
             Next
 
-            Dim Temp0, Temp1, Temp2, Temp3 As String
+            Dim Temp0, Temp1, Temp2, Temp3, Temp4 As String
 
             Temp0 = Column0List(CurrentRowIndex)
             Temp1 = Column1List(CurrentRowIndex)
             Temp2 = Column2List(CurrentRowIndex)
             Temp3 = Column3List(CurrentRowIndex)
+            Temp4 = Column4List(CurrentRowIndex)
 
             Column0List.RemoveAt(CurrentRowIndex)
             Column0List.Insert(CurrentRowIndex + Increment, Temp0)
@@ -414,12 +417,16 @@ Public Class SectionSorting
             Column3List.RemoveAt(CurrentRowIndex)
             Column3List.Insert(CurrentRowIndex + Increment, Temp3)
 
+            Column4List.RemoveAt(CurrentRowIndex)
+            Column4List.Insert(CurrentRowIndex + Increment, Temp4)
+
             For Index As Integer = 0 To SectionsDataGridView.RowCount - 1
                 SectionsDataGridView(0, Index).Value = Column0List(Index)
                 SectionsDataGridView(1, Index).Value = Column1List(Index)
                 SectionsDataGridView(1, Index).Style.BackColor = Color.White
                 SectionsDataGridView(2, Index).Value = Column2List(Index)
                 SectionsDataGridView(3, Index).Value = Column3List(Index)
+                SectionsDataGridView(4, Index).Value = Column4List(Index)
 
             Next
 

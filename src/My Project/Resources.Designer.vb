@@ -19,9 +19,27 @@ Namespace My.Resources
 
         Friend Property Culture As Global.System.Globalization.CultureInfo
 
+        Friend ReadOnly Property AddGraphicStep1() As String
+            Get
+                Return ResourceManager.GetString("AddGraphicStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property AddGraphicStep2() As String
+            Get
+                Return ResourceManager.GetString("AddGraphicStep2", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property AddHoleStep1() As String
             Get
                 Return ResourceManager.GetString("AddHoleStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property AddHoleStep2() As String
+            Get
+                Return ResourceManager.GetString("AddHoleStep2", Culture)
             End Get
         End Property
 
@@ -301,6 +319,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property RemoveGraphicStep1() As String
+            Get
+                Return ResourceManager.GetString("RemoveGraphicStep1", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property RemoveHoleStep1() As String
             Get
                 Return ResourceManager.GetString("RemoveHoleStep1", Culture)
@@ -310,6 +334,18 @@ Namespace My.Resources
         Friend ReadOnly Property RemoveLineStep1() As String
             Get
                 Return ResourceManager.GetString("RemoveLineStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property RemoveUnderlayStep1() As String
+            Get
+                Return ResourceManager.GetString("RemoveUnderlayStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ReverseInsideOutside() As String
+            Get
+                Return ResourceManager.GetString("ReverseInsideOutside", Culture)
             End Get
         End Property
 
