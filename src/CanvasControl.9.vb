@@ -235,7 +235,8 @@ Partial Public Class CanvasControl
 
     ''' <summary>
     ''' Removes the children flagged IsSectionStartPath and keeps copies of the others in their
-    ''' order. It then rebuilds each child's handles at the current zoom and canvas offset.
+    ''' order. It then rebuilds each child's paths and handles at the current zoom and canvas
+    ''' offset, since the copies come without them.
     ''' </summary>
     Public Sub ClearSectionChildGraphics(ByVal Graphic As GraphicOject)
         'remove section starting graphics
@@ -258,6 +259,8 @@ Partial Public Class CanvasControl
         For Each gra In Graphic.ChildGraphic
 
             gra.InitializeComponents()
+            CreatePaths(gra)
+            gra.MainPath.Transform(transform)
 
             Misc.CreateHandles(gra)
 

@@ -99,6 +99,11 @@ Public Class SectionSorting
 
         SectionsDataGridView.FirstDisplayedScrollingRowIndex = Graphic.CurrentTopOfGridItem
 
+        ' Combining sections leaves fewer rows, so a selected row past them falls back to the top.
+        If Graphic.CurrentSectionSelectedItem >= SectionsDataGridView.RowCount Then
+            Graphic.CurrentSectionSelectedItem = 0
+        End If
+
         CyanIndicatedCells()
 
     End Sub
