@@ -112,11 +112,6 @@ Partial Public Class TopForm
         Throw New NotImplementedException("Issue 7: ScaleUsingTwoPoints")
     End Sub
 
-    ' Issue 10: files
-    Public Sub ExportDSTFile(MyGraphicObjects As List(Of GraphicOject), FileName As String)
-        Throw New NotImplementedException("Issue 10: ExportDSTFile")
-    End Sub
-
 End Class
 
 ' Issue 9: dialogs
@@ -140,12 +135,3 @@ Public Class LetteringSpacingForm
         Throw New NotImplementedException("Issue 9: LetteringSpacingForm")
     End Sub
 End Class
-
-' Issue 10: files
-Namespace Global.PesfileModule
-    Public Class PesFile
-        Public Sub New(FileName As String)
-            Throw New NotImplementedException("Issue 10: PesFile")
-        End Sub
-    End Class
-End Namespace
