@@ -231,8 +231,7 @@ Partial Public Class TopForm
                     AppSettings.Defaults.CurrentDirectory = MyDirectoryInfo.Parent.FullName
 
 
-                    Save(SaveAsDialog.FileName)
-                    Exit Function
+                    Return Save(SaveAsDialog.FileName)
                 End If
             End If
         Catch ex As Exception

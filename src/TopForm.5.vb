@@ -80,8 +80,62 @@ Partial Public Class TopForm
         Dim ofd As New OpenFileDialog
         ofd.Filter = "pes files (*.pes)|*.pes"
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Dim loadedPesFile As New PesFile(ofd.FileName)
+            Try
+                Dim loadedPesFile As New PesFile(ofd.FileName)
+                If MdiChildren.Length = 0 Then CreateNewDocument()
+                ' One as-drawn stitch object per colour block, built as PasteStitches builds one.
+                For I = 0 To loadedPesFile.ColorBlocks.Count - 1
+                    If loadedPesFile.ColorBlocks(I).Count = 0 Then Continue For
+                    Dim MyAddedGraphic As New GraphicOject
+                    MyAddedGraphic.InitializeComponents()
+                    MyAddedGraphic.SetToDefaults()
+                    MyAddedGraphic.PathPoints = loadedPesFile.ColorBlocks(I)
+                    For Each StitchPoint In MyAddedGraphic.PathPoints
+                        MyAddedGraphic.PointTypes.Add("EndPoint")
+                        MyAddedGraphic.NodeSnaps.Add(New NodeSnapsClass)
+                    Next
+                    MyAddedGraphic.TypeOfStichLine = "AsDrawnSingle"
+                    MyAddedGraphic.ColorNumber = loadedPesFile.ColorIndices(I)
+                    MyAddedGraphic.Color = Misc.getColorFromIndex(MyAddedGraphic.ColorNumber)
+                    MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(MyAddedGraphic)
+                Next
+                MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+                MyNewCurrentDocument.MyCanvasControl.PaintMe()
+            Catch ex As Exception
+                MessageBox.Show("Exception:" & ex.ToString, "Load error:")
+            End Try
         End If
+    End Sub
+
+    Private Sub ImportSVGFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImportSVGFileToolStripMenuItem.Click
+        Dim ofd As New OpenFileDialog
+        ofd.Filter = "svg files (*.svg)|*.svg"
+        If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If MdiChildren.Length = 0 Then CreateNewDocument()
+            Dim ObjectCount As Integer = MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count
+            Try
+                MyNewCurrentDocument.MyCanvasControl.OpenXMLFile(ofd.FileName)
+            Catch ex As Exception
+                ' The paths read before the fault are taken out again.
+                MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.RemoveRange(ObjectCount, MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - ObjectCount)
+                MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject = Nothing
+                MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+                SelectingItems()
+                MyNewCurrentDocument.MyCanvasControl.PaintMe()
+                MessageBox.Show("Exception:" & ex.ToString, "Load error:")
+            End Try
+        End If
+    End Sub
+
+    Private Sub InstallStitchPatternsLetteringFillPatternsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InstallStitchPatternsLetteringFillPatternsToolStripMenuItem.Click
+        Try
+            Dim fbd As New FolderBrowserDialog
+            If fbd.ShowDialog = Windows.Forms.DialogResult.OK Then
+                StartUp.CopyFillLetteringStitchPatternsToCommonApplicationDataFolderLocation(fbd.SelectedPath)
+            End If
+        Catch ex As Exception
+            MessageBox.Show("Exception:" & ex.ToString, "Install error:")
+        End Try
     End Sub
 
     ''' <summary>
@@ -585,6 +639,31 @@ Partial Public Class TopForm
         SelectingItems()
         PasteOffset += 20
         PasteStitches(PasteOffset, PasteOffset)
+    End Sub
+
+    Private Sub PasteStichesToNewPathAtSameLocationButton_Click(sender As Object, e As EventArgs) Handles PasteStichesToNewPathAtSameLocationButton.Click
+        SelectingItems()
+        PasteStitches(0, 0)
+    End Sub
+
+    ''' <summary>
+    ''' Saves the copied stitches as a stitch pattern file: the List(Of PointF) that Open and the
+    ''' "PatternFilename" row read back.
+    ''' </summary>
+    Private Sub PasteStitchesToStitchPatternFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PasteStitchesToStitchPatternFileToolStripMenuItem.Click
+        Try
+            Dim SaveAsDialog As New SaveFileDialog
+            SaveAsDialog.Filter = "Stitch Pattern files (*.stipat)|*.stipat"
+            SaveAsDialog.InitialDirectory = StartUp.AppSettings.Defaults.CurrentDirectory
+            If SaveAsDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+                Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                Dim FS As New IO.FileStream(SaveAsDialog.FileName, IO.FileMode.Create, IO.FileAccess.Write)
+                BF.Serialize(FS, MyCurrentStichObject)
+                FS.Close()
+            End If
+        Catch ex As Exception
+            MessageBox.Show("Exception:" & ex.ToString, "Save error:")
+        End Try
     End Sub
 
     Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllMenu.Click
