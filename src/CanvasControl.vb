@@ -6,7 +6,9 @@ Partial Public Class CanvasControl
     ''' after about 24.9 days of uptime and later wraps, so only differences between nearby readings
     ''' are meaningful.
     ''' </summary>
-    Declare Function GetTickCount Lib "kernel32" () As Integer
+    Public Shared Function GetTickCount() As Integer
+        Return Environment.TickCount
+    End Function
 
     Public MyGraphicObjects As New List(Of GraphicOject)
     Public MyUndoBuffer As New List(Of UndoBuffer)

@@ -51,8 +51,17 @@ Public Module Misc
         Return ThreadColors(Index).Color
     End Function
 
+    ' One filled square (end point) or circle (control point) per path point, in design units,
+    ' 8 pixels wide on screen at the current zoom; the caller moves them to the screen.
     Public Sub CreateHandles(Graphic As GraphicOject)
-        Throw New NotImplementedException("Issue 4: CreateHandles")
+        Dim HandleSize As Single = 8 / StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentZoomValue
+        Graphic.HandlePath.Clear()
+        For i = 0 To Graphic.PathPoints.Count - 1
+            Dim Handle As New GraphicsPath
+            Dim Bounds As New RectangleF(Graphic.PathPoints(i).X - HandleSize / 2, Graphic.PathPoints(i).Y - HandleSize / 2, HandleSize, HandleSize)
+            If i < Graphic.PointTypes.Count AndAlso Graphic.PointTypes(i) = "ControlPoint" Then Handle.AddEllipse(Bounds) Else Handle.AddRectangle(Bounds)
+            Graphic.HandlePath.Add(Handle)
+        Next
     End Sub
 
     Public Function IsOdd(Number As Integer) As Boolean

@@ -4,27 +4,6 @@ Imports System.Drawing.Drawing2D
 
 Partial Public Class CanvasControl
 
-    ' Issue 4: canvas drawing
-    Public Sub RedrawJustObjects()
-        Throw New NotImplementedException("Issue 4: RedrawJustObjects")
-    End Sub
-
-    Public Sub RedrawAll(Graphic As GraphicOject)
-        Throw New NotImplementedException("Issue 4: RedrawAll")
-    End Sub
-
-    Public Sub CreatePaths(Graphic As GraphicOject)
-        Throw New NotImplementedException("Issue 4: CreatePaths")
-    End Sub
-
-    Public Sub HighlightWhichHandleOver(Graphic As GraphicOject, g As Graphics)
-        Throw New NotImplementedException("Issue 4: HighlightWhichHandleOver")
-    End Sub
-
-    Public Function SetImageOpacity(MyImage As Image, Opacity As Single) As Image
-        Throw New NotImplementedException("Issue 4: SetImageOpacity")
-    End Function
-
     ' Issue 5: canvas mouse input
     Public Function IsOverWhichCurveAndHandle(Canvas As CanvasControl, ByRef Curve As Integer, ByRef ChildCurve As Integer, ByRef Handle As Integer, ByRef IsChild As Boolean) As Boolean
         Throw New NotImplementedException("Issue 5: IsOverWhichCurveAndHandle")

@@ -76,6 +76,7 @@ Partial Public Class TopForm
                         ' file.
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.Image = CType(NewImage.Clone(), Bitmap)
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.ShowImage = True
+                        StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.Opacity = 1
                     Catch ex As Exception
                     End Try
                 End If
@@ -452,6 +453,28 @@ Partial Public Class TopForm
                 ConstructionLinesMenu.Checked = True
             End If
             StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ShowHideLayerMenu_Click(sender As Object, e As EventArgs) Handles StitchStartStopMenu.Click, HandleIDsMenu.Click, JumpStichesMenu.Click, StitchDistanceGuideMarkerMenu.Click, RulerMenu.Click
+        Try
+            ' Same toggle-and-repaint pattern as for stitch points, for the item clicked.
+            Dim LayerMenu As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
+            LayerMenu.Checked = Not LayerMenu.Checked
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub PanToCenterMenu_Click(sender As Object, e As EventArgs) Handles PanToCenterMenu.Click
+        Try
+            ' As the canvas Load does: the design origin goes to the centre of the canvas.
+            With StartUp.MyNewCurrentDocument.MyCanvasControl
+                .CanvasStartX = CSng(.Width / 2)
+                .CanvasStartY = CSng(.Height / 2)
+                .UpdateGraphicsNow()
+            End With
         Catch ex As Exception
         End Try
     End Sub
