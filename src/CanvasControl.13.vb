@@ -83,10 +83,12 @@ Partial Public Class CanvasControl
                 ControlGraphics.DrawImageUnscaled(OffScreenBitmap, 0, 0)
             End Using
 
-            ' Y is shown growing upward, as the dialogs show it.
-            MyTopForm.XPosStatusBar.Text = "X " & Format(MousePoint.X, "0")
-            MyTopForm.YPosStatusBar.Text = "Y " & Format(-MousePoint.Y, "0")
-            MyTopForm.NumberOfStiches.Text = CStr(NumberOfStitches)
+            ' The status bar shows the current document; Y is shown growing upward, as the dialogs show it.
+            If Me Is MyNewCurrentDocument.MyCanvasControl Then
+                MyTopForm.XPosStatusBar.Text = "X " & Format(MousePoint.X, "0")
+                MyTopForm.YPosStatusBar.Text = "Y " & Format(-MousePoint.Y, "0")
+                MyTopForm.NumberOfStiches.Text = CStr(NumberOfStitches)
+            End If
 
             Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
             If Not IsNothing(Document) Then
@@ -95,7 +97,7 @@ Partial Public Class CanvasControl
                         .Rows.Clear()
                         For i = 0 To MyGraphicObjects.Count - 1
                             .Rows.Add(MyGraphicObjects(i).Selected, MyGraphicObjects(i).Hide, MyGraphicObjects(i).ID, Thumbnails(i))
-                            .Rows(i).Height = 40
+                            .Rows(i).Height = 60
                         Next
                         UpdateGrid = False
                     Else

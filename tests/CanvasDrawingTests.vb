@@ -55,6 +55,20 @@ Public Class CanvasDrawingTests
     End Sub
 
     <Fact>
+    Public Sub ObjectBeingDrawnShowsItsRubberBandToTheMouse()
+        Dim Canvas = NewDocument().MyCanvasControl
+        StartUp.MyTopForm.LineButtonMode()
+        Canvas.MyCurrentGraphObject.PathPoints.Add(New PointF(0, 0))
+        Canvas.MyCurrentGraphObject.PointTypes.Add("EndPoint")
+        Canvas.CurrentTransformedMousePoint = New PointF(0, 200)
+        Canvas.RedrawAll(Canvas.MyCurrentGraphObject)
+        Dim Middle = ToScreen(Canvas, New PointF(0, 100))
+        Assert.Equal(Color.Red.ToArgb, StartUp.OffScreenBitmap.GetPixel(CInt(Middle.X), CInt(Middle.Y)).ToArgb)
+        Assert.Equal("Y -200", StartUp.MyTopForm.YPosStatusBar.Text)
+        StartUp.MyTopForm.DoneDrawingAddGraphicToList()
+    End Sub
+
+    <Fact>
     Public Sub ThumbnailRowsListTheObjectsAndFollowSelectAndHide()
         Dim Document = NewDocument()
         Dim Canvas = Document.MyCanvasControl
