@@ -19,8 +19,8 @@ Partial Public Class CanvasControl
     ''' <summary>
     ''' Draws the hoop grid, every object, the object being drawn (Graphic, may be Nothing) with its
     ''' rubber band, the ruler and the guide marker onto StartUp.OffScreenBitmap, then copies it onto
-    ''' the control. When UpdateGrid is set the document's thumbnail grid is refilled, one row per
-    ''' object in list order.
+    ''' the control. When UpdateGrid is set, or its rows no longer match the objects, the document's
+    ''' thumbnail grid is refilled, one row per object in list order; otherwise only its checks follow.
     ''' </summary>
     Public Sub RedrawAll(Graphic As GraphicOject)
         Try
@@ -32,6 +32,8 @@ Partial Public Class CanvasControl
             ScreenMatrix.Translate(CanvasStartX, CanvasStartY)
             ScreenMatrix.Scale(CurrentZoomValue, CurrentZoomValue)
             Dim Thumbnails As New List(Of Bitmap)
+            Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
+            If Not IsNothing(Document) AndAlso Document.GraphicObjectThumbnailGrid.Rows.Count <> MyGraphicObjects.Count Then UpdateGrid = True
             Dim NumberOfStitches As Integer
 
             Using g As Graphics = Graphics.FromImage(OffScreenBitmap)
@@ -90,10 +92,9 @@ Partial Public Class CanvasControl
                 MyTopForm.NumberOfStiches.Text = CStr(NumberOfStitches)
             End If
 
-            Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
             If Not IsNothing(Document) Then
                 With Document.GraphicObjectThumbnailGrid
-                    If UpdateGrid Or .Rows.Count <> MyGraphicObjects.Count Then
+                    If UpdateGrid Then
                         .Rows.Clear()
                         For i = 0 To MyGraphicObjects.Count - 1
                             .Rows.Add(MyGraphicObjects(i).Selected, MyGraphicObjects(i).Hide, MyGraphicObjects(i).ID, Thumbnails(i))
