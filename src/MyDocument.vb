@@ -70,14 +70,14 @@ Public Class MyDocument
 
                             If g.TypeOfStichLine <> "Fill" And e.ChangedItem.Value = "Fill" Then
                                 g.AddStitchesToLines = True
-                                g.Filename = "C:\QuadaFen\QuadaFen\bin\Debug\FillPatterns\DefaultFillPattern.filpat"
+                                g.Filename = StartUp.CommonApplicationDataFolderLocation & "\FillPatterns\DefaultFillPattern.filpat"
                             End If
+                            g.SatinManual = False
+                            g.TypeOfStichLine = e.ChangedItem.Value
                             If g.PathPoints.Count <= 2 And g.TypeOfStichLine = "Fill" Then 'can't create fill with two points
                                 MsgBox("Cannot create a fill with a two point graphic.")
                                 g.TypeOfStichLine = "Single"
                             End If
-                            g.SatinManual = False
-                            g.TypeOfStichLine = e.ChangedItem.Value
                         Case "LockAtStart"
                             g.LockAtStart = e.ChangedItem.Value
                         Case "LockAtEnd"
@@ -231,7 +231,7 @@ Public Class MyDocument
                             g.LetteringScale = e.ChangedItem.Value
                         Case "FitToLine"
                             g.FitToLine = e.ChangedItem.Value
-                        Case "TextSpacing"
+                        Case "SpacingAuto"
                             g.TextSpacingAuto = e.ChangedItem.Value
                         Case "TextStartOffset"
                             g.TextStartOffset = e.ChangedItem.Value
