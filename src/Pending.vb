@@ -119,28 +119,6 @@ Partial Public Class TopForm
 
 End Class
 
-' Issue 9: dialogs
-Public Class LicenseKeyForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: LicenseKeyForm")
-    End Sub
-End Class
-
-Public Class EditJumpsForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: EditJumpsForm")
-    End Sub
-End Class
-
-Public Class LetteringSpacingForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: LetteringSpacingForm")
-    End Sub
-End Class
-
 ' Issue 10: files
 Namespace Global.PesfileModule
     Public Class PesFile

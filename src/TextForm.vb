@@ -52,7 +52,7 @@ Public Class TextForm
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.SatinWidthInside = 10
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.SatinWidthOutside = 10
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.AddStitchesToLines = False
-                        StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.Filename = "C:\ProgramData\Zalvito\QuadaFen\Defaults\FillPatterns\DefaultFillPattern.filpat"
+                        StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.Filename = StartUp.CommonApplicationDataFolderLocation & "\FillPatterns\DefaultFillPattern.filpat"
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.SoftFillEdge = True
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.Angle = 45
                     End If

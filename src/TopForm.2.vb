@@ -41,4 +41,42 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    ' The Help menu opens the same pages as the welcome screen's buttons.
+    Private Sub ContentsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContentsToolStripMenuItem.Click
+        OpenWebPage("https://www.youtube.com/channel/EXAMPLE_CHANNEL_ID")
+    End Sub
+
+    Private Sub QuadaFenWebsiteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuadaFenWebsiteToolStripMenuItem.Click
+        OpenWebPage("https://www.stitchvendor.example")
+    End Sub
+
+    Private Sub QuadaFenFacebookPageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuadaFenFacebookPageToolStripMenuItem.Click
+        OpenWebPage("https://www.facebook.com/examplevendorpage")
+    End Sub
+
+    Private Sub QuadaFenTwitterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuadaFenTwitterToolStripMenuItem.Click
+        OpenWebPage("https://twitter.com/examplevendorpage")
+    End Sub
+
+    Private Sub QuadaFenStoreToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuadaFenStoreToolStripMenuItem.Click
+        OpenWebPage("https://www.stitchvendor.example/shop")
+    End Sub
+
+    Sub OpenWebPage(Address As String)
+        Try
+            Process.Start(Address)
+        Catch ex As Exception
+            MsgBox("No web browser could be started to open " & Address & ".")
+        End Try
+    End Sub
+
+    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
+        Try
+            ' The licence text is the one the welcome screen shows for the current LicenseMode.
+            MsgBox(My.Application.Info.ProductName & " " & My.Application.Info.Version.ToString() & vbCrLf & vbCrLf &
+                   MyWelcomeScreen.WelcomeMessageLabel.Text, MsgBoxStyle.Information, "About " & My.Application.Info.ProductName)
+        Catch ex As Exception
+        End Try
+    End Sub
+
 End Class

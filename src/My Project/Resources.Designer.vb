@@ -205,6 +205,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property JumpAnchorPointsStep1() As String
+            Get
+                Return ResourceManager.GetString("JumpAnchorPointsStep1", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property LineCreateStep1() As String
             Get
                 Return ResourceManager.GetString("LineCreateStep1", Culture)

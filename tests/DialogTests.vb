@@ -1,0 +1,144 @@
+' Issue 9: the licence key, jump stitch, lettering spacing and hoop dialogs, opened as the program
+' opens them.
+Public Class DialogIssue9Tests
+
+    ' Runs Act on the dialog of type T once the program shows it (ShowDialog holds the test until
+    ' the dialog closes).
+    Private Shared Sub WhenOpen(Of T As Form)(Act As Action(Of T))
+        Dim Poll As New Timer With {.Interval = 20}
+        AddHandler Poll.Tick, Sub()
+                                  Dim Dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                  If Dialog Is Nothing Then Exit Sub
+                                  Poll.Dispose()
+                                  Try
+                                      Act(Dialog)
+                                  Catch ex As Exception
+                                      ' Closed, so a failing step fails the asserts instead of hanging the test.
+                                      Dialog.Close()
+                                  End Try
+                              End Sub
+        Poll.Start()
+    End Sub
+
+    ' A selected object in a new document, as the property grid sees it.
+    Private Shared Function SelectedObject(Canvas As CanvasControl) As GraphicOject
+        Dim Graphic As New GraphicOject
+        Graphic.InitializeComponents()
+        Graphic.SetToDefaults()
+        Graphic.PathPoints.AddRange({New PointF(100, 100), New PointF(300, 100)})
+        Graphic.Selected = True
+        Canvas.MyGraphicObjects.Add(Graphic)
+        Return Graphic
+    End Function
+
+    <Fact>
+    Public Sub AMadeUpKeyIsRefusedAndKeptForTheNextStart()
+        StartProgram()
+        Try
+            StartUp.MyWelcomeScreen = New WelcomeScreen
+            StartUp.MyWelcomeScreen.Show()
+            WhenOpen(Of LicenseKeyForm)(Sub(KeyForm)
+                                             KeyForm.EmailAddressTextBox.Text = "someone@example.org"
+                                             KeyForm.LicenseKeyTextBox.Text = "ABCD-1234-MADE-UP"
+                                             KeyForm.OKButton.PerformClick()
+                                         End Sub)
+            StartUp.MyWelcomeScreen.EnterLicenseKeyButton.PerformClick()
+            Assert.Equal(CInt(LicenseModes.EmailOrKeyNotEnteredCorrectly), LicenseMode)
+            Assert.Contains("not entered correctly", StartUp.MyWelcomeScreen.WelcomeMessageLabel.Text)
+
+            Using NextStart As New WelcomeScreen
+                NextStart.Show()
+                Assert.Contains("not entered correctly", NextStart.WelcomeMessageLabel.Text)
+                Assert.Equal("ABCD-1234-MADE-UP", StartUp.LicenseKey)
+            End Using
+        Finally
+            WriteRegistryKey("", "")
+            StartUp.MyWelcomeScreen.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AddingJumpAnchorsHandsTheCanvasANewPathAndClearingThemEndsAsAuto()
+        Dim Canvas = NewDocument().MyCanvasControl
+        Dim Graphic = SelectedObject(Canvas)
+        Graphic.JumpAnchorPoints.Add(New PointF(50, 50))
+        Canvas.UpdatePropertyGrid()
+
+        WhenOpen(Of EditJumpsForm)(Sub(Dialog) Dialog.AddAnchorPointsButton.PerformClick())
+        Assert.Equal("Manual", Canvas.EditJumpStitches(Nothing, EventArgs.Empty))
+        Assert.Equal("AddingJumpAnchorPoints", Canvas.CurrentMode)
+        Assert.True(Canvas.EditingJumpStitches)
+        Assert.Empty(Canvas.MyCurrentGraphObject.PathPoints)
+        Assert.Equal("Manual", Graphic.EditJumpStitches)
+
+        Canvas.CurrentMode = "Selecting"
+        Graphic.StichesNeedUpdate = False
+        WhenOpen(Of EditJumpsForm)(Sub(Dialog)
+                                        Dialog.ClearAnchorPointsButton.PerformClick()
+                                        Dialog.AutoRadioButton.PerformClick()
+                                        Dialog.OKButton.PerformClick()
+                                    End Sub)
+        Assert.Equal("Auto", Canvas.EditJumpStitches(Nothing, EventArgs.Empty))
+        Assert.Empty(Graphic.JumpAnchorPoints)
+        Assert.True(Graphic.StichesNeedUpdate)
+        Assert.False(Canvas.EditingJumpStitches)
+        Assert.Equal("Auto", Graphic.EditJumpStitches)
+    End Sub
+
+    <Fact>
+    Public Sub TheSpacingDialogHasARowPerLetterAndWritesManualSpacing()
+        Dim Canvas = NewDocument().MyCanvasControl
+        Dim Graphic = SelectedObject(Canvas)
+        Graphic.TypeOfStichLine = "Lettering"
+        Graphic.LetteringText = "AB"
+        Graphic.TextSpacingValue = 10
+        Graphic.TextSpacing.AddRange({10, 10})
+        Graphic.LetterIsNotStitched.AddRange({False, False})
+        Canvas.UpdatePropertyGrid()
+        Graphic.StichesNeedUpdate = False
+
+        Dim Rows As Integer
+        WhenOpen(Of LetteringSpacingForm)(Sub(Dialog)
+                                              Rows = Dialog.SpacingDataGridView.RowCount
+                                              Dialog.ManualRadioButton.PerformClick()
+                                              Dialog.SpacingDataGridView(1, 1).Value = "25"
+                                              Dialog.SpacingDataGridView(2, 0).Value = True
+                                              Dialog.OKButton.PerformClick()
+                                          End Sub)
+        Assert.Equal("Manual", Canvas.EditTextSpacing(Nothing, EventArgs.Empty))
+        Assert.Equal(2, Rows)
+        Assert.Equal({10, 25}, Graphic.TextSpacing)
+        Assert.Equal({True, False}, Graphic.LetterIsNotStitched)
+        Assert.True(Graphic.StichesNeedUpdate)
+
+        WhenOpen(Of LetteringSpacingForm)(Sub(Dialog)
+                                              Dialog.AutoRadioButton.PerformClick()
+                                              Dialog.OKButton.PerformClick()
+                                          End Sub)
+        Assert.Equal("Auto", Canvas.EditTextSpacing(Nothing, EventArgs.Empty))
+        Assert.Equal({10, 10}, Graphic.TextSpacing)
+    End Sub
+
+    <Fact>
+    Public Sub SetHoopStoresThePresetAndTypedGridAndUpdatesTheCanvasGrid()
+        Dim Canvas = NewDocument().MyCanvasControl
+        Try
+            StartUp.MyTopForm.SetHoopMenu.PerformClick()
+            Dim Hoop = Application.OpenForms.OfType(Of HoopSettings)().Single()
+            Hoop.Hoop5X7Button.PerformClick()
+            Assert.True(Hoop.InchesRadioButton.Checked)
+            Assert.Equal("7", Hoop.WidthTextBox.Text)
+            Hoop.MajorDivisionTextBox.Text = "0.5"
+            Canvas.UpdateGrid = False
+            Hoop.Close()
+
+            Assert.Equal(UnitOfMeasurement.Inch, StartUp.AppSettings.Grid.Units)
+            Assert.Equal(1778.0F, StartUp.AppSettings.Grid.Width)
+            Assert.Equal(127.0F, StartUp.AppSettings.Grid.MajorDivision)
+            Assert.True(Canvas.UpdateGrid)
+        Finally
+            StartUp.AppSettings.Grid = New GridSettings
+        End Try
+    End Sub
+
+End Class
