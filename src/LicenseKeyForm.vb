@@ -17,7 +17,6 @@ Public Class LicenseKeyForm
         WriteRegistryKey(StartUp.EmailAddress, StartUp.LicenseKey)
         LicenseMode = CheckLicense(StartUp.EmailAddress, StartUp.LicenseKey)
         MyWelcomeScreen.UpdateLicenseScreen()
-        Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 

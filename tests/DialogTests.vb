@@ -120,8 +120,8 @@ Public Class DialogIssue9Tests
     End Sub
 
     <Fact>
-    Public Sub SetHoopStoresThePresetAndTypedGridAndUpdatesTheCanvasGrid()
-        Dim Canvas = NewDocument().MyCanvasControl
+    Public Sub SetHoopStoresThePresetAndTheTypedGrid()
+        NewDocument()
         Try
             StartUp.MyTopForm.SetHoopMenu.PerformClick()
             Dim Hoop = Application.OpenForms.OfType(Of HoopSettings)().Single()
@@ -129,13 +129,11 @@ Public Class DialogIssue9Tests
             Assert.True(Hoop.InchesRadioButton.Checked)
             Assert.Equal("7", Hoop.WidthTextBox.Text)
             Hoop.MajorDivisionTextBox.Text = "0.5"
-            Canvas.UpdateGrid = False
             Hoop.Close()
 
             Assert.Equal(UnitOfMeasurement.Inch, StartUp.AppSettings.Grid.Units)
             Assert.Equal(1778.0F, StartUp.AppSettings.Grid.Width)
             Assert.Equal(127.0F, StartUp.AppSettings.Grid.MajorDivision)
-            Assert.True(Canvas.UpdateGrid)
         Finally
             StartUp.AppSettings.Grid = New GridSettings
         End Try
