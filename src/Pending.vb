@@ -4,27 +4,6 @@ Imports System.Drawing.Drawing2D
 
 Partial Public Class CanvasControl
 
-    ' Issue 4: canvas drawing
-    Public Sub RedrawJustObjects()
-        Throw New NotImplementedException("Issue 4: RedrawJustObjects")
-    End Sub
-
-    Public Sub RedrawAll(Graphic As GraphicOject)
-        Throw New NotImplementedException("Issue 4: RedrawAll")
-    End Sub
-
-    Public Sub CreatePaths(Graphic As GraphicOject)
-        Throw New NotImplementedException("Issue 4: CreatePaths")
-    End Sub
-
-    Public Sub HighlightWhichHandleOver(Graphic As GraphicOject, g As Graphics)
-        Throw New NotImplementedException("Issue 4: HighlightWhichHandleOver")
-    End Sub
-
-    Public Function SetImageOpacity(MyImage As Image, Opacity As Single) As Image
-        Throw New NotImplementedException("Issue 4: SetImageOpacity")
-    End Function
-
     ' Issue 5: canvas mouse input
     Public Function IsOverWhichCurveAndHandle(Canvas As CanvasControl, ByRef Curve As Integer, ByRef ChildCurve As Integer, ByRef Handle As Integer, ByRef IsChild As Boolean) As Boolean
         Throw New NotImplementedException("Issue 5: IsOverWhichCurveAndHandle")
@@ -79,40 +58,5 @@ Partial Public Class TopForm
         Throw New NotImplementedException("Issue 7: ScaleUsingTwoPoints")
     End Sub
 
-    ' Issue 10: files
-    Public Sub ExportDSTFile(MyGraphicObjects As List(Of GraphicOject), FileName As String)
-        Throw New NotImplementedException("Issue 10: ExportDSTFile")
-    End Sub
-
 End Class
 
-' Issue 9: dialogs
-Public Class LicenseKeyForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: LicenseKeyForm")
-    End Sub
-End Class
-
-Public Class EditJumpsForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: EditJumpsForm")
-    End Sub
-End Class
-
-Public Class LetteringSpacingForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: LetteringSpacingForm")
-    End Sub
-End Class
-
-' Issue 10: files
-Namespace Global.PesfileModule
-    Public Class PesFile
-        Public Sub New(FileName As String)
-            Throw New NotImplementedException("Issue 10: PesFile")
-        End Sub
-    End Class
-End Namespace
