@@ -47,11 +47,12 @@ Public Class SettingsListTests
     End Sub
 
     <Fact>
-    Public Sub TypeSatinMarksTheStitchesForRebuilding()
+    Public Sub TypeSatinRebuildsTheStitches()
         Dim g = Selected("Single", 3)
         Change(Row("Type"), "Satin")
         Assert.Equal("Satin", g.TypeOfStichLine)
-        Assert.True(g.StichesNeedUpdate)
+        Assert.False(g.StichesNeedUpdate)
+        Assert.Equal(2, g.ChildGraphic.Count)
     End Sub
 
     <Fact>
