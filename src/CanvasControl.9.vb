@@ -276,11 +276,19 @@ Partial Public Class CanvasControl
 #Region " Holes, Added Graphics, Underlay and Satin Sides "
 
     ''' <summary>
+    ''' The first object whose outline is under the mouse, as Select finds it, or -1.
+    ''' </summary>
+    Public Function ObjectUnderMouse() As Integer
+        Return MyGraphicObjects.FindIndex(Function(G) Not G.Hide AndAlso G.MainPath.IsOutlineVisible(CurrentMousePoint, PathSelectionPen))
+    End Function
+
+    ''' <summary>
     ''' A pick in the AddHole, AddGraphic or AddUnderlay mode. The first pick chooses the object,
     ''' the second the object that becomes its hole (IsHole), added part (IsAdded) or underlay
     ''' (IsUnderlay): it leaves the list and is kept as a child of the first.
     ''' </summary>
     Public Sub PickChildGraphic(Index As Integer)
+        If Index < 0 Then Exit Sub
         Select Case MultiStepIndex
             Case 0
                 If CurrentMode = "AddUnderlay" AndAlso MyGraphicObjects(Index).ChildGraphic.Exists(Function(C) C.IsUnderlay) Then
@@ -301,26 +309,29 @@ Partial Public Class CanvasControl
                 Part.IsSectionStartPath = False
                 Part.Selected = False
                 MyGraphicObjects(MultiStepParentCurve1).ChildGraphic.Add(Part)
-                MyGraphicObjects.Remove(Part)
+                MyGraphicObjects.RemoveAt(Index)
                 UpdateUndoBuffer()
         End Select
     End Sub
 
     ''' <summary>
-    ''' A pick in the RemoveHole or RemoveGraphic mode on object Index: its hole (or added part)
-    ''' under the mouse becomes an object of its own again, placed after it.
+    ''' A pick in the RemoveHole or RemoveGraphic mode: the hole (or added part) under the mouse
+    ''' becomes an object of its own again, placed after the object it belonged to.
     ''' </summary>
-    Public Sub ReleaseChildGraphic(Index As Integer)
-        Dim Graphic As GraphicOject = MyGraphicObjects(Index)
-        For Each Part In Graphic.ChildGraphic
-            If If(CurrentMode = "RemoveHole", Part.IsHole, Part.IsAdded) AndAlso Part.MainPath.IsVisible(CurrentMousePoint) Then
-                Graphic.ChildGraphic.Remove(Part)
-                Part.IsHole = False
-                Part.IsAdded = False
-                MyGraphicObjects.Insert(Index + 1, Part)
-                UpdateUndoBuffer()
-                Exit Sub
-            End If
+    Public Sub ReleaseChildGraphic()
+        For i = 0 To MyGraphicObjects.Count - 1
+            Dim Children As List(Of GraphicOject) = MyGraphicObjects(i).ChildGraphic
+            For c = 0 To Children.Count - 1
+                Dim Part As GraphicOject = Children(c)
+                If If(CurrentMode = "RemoveHole", Part.IsHole, Part.IsAdded) AndAlso (Part.MainPath.IsVisible(CurrentMousePoint) Or Part.MainPath.IsOutlineVisible(CurrentMousePoint, PathSelectionPen)) Then
+                    Children.RemoveAt(c)
+                    Part.IsHole = False
+                    Part.IsAdded = False
+                    MyGraphicObjects.Insert(i + 1, Part)
+                    UpdateUndoBuffer()
+                    Exit Sub
+                End If
+            Next
         Next
     End Sub
 
@@ -328,6 +339,7 @@ Partial Public Class CanvasControl
     ''' A pick in the RemoveUnderlay mode: object Index loses its underlay.
     ''' </summary>
     Public Sub RemoveUnderlay(Index As Integer)
+        If Index < 0 Then Exit Sub
         If MyGraphicObjects(Index).ChildGraphic.RemoveAll(Function(C) C.IsUnderlay) > 0 Then UpdateUndoBuffer()
     End Sub
 
@@ -337,6 +349,7 @@ Partial Public Class CanvasControl
     ''' are with the sides swapped.
     ''' </summary>
     Public Sub ReverseInsideOutsideOrder(Index As Integer)
+        If Index < 0 Then Exit Sub
         Dim Graphic As GraphicOject = MyGraphicObjects(Index)
         If Not Graphic.TypeOfStichLine = "Satin" Then Exit Sub
         If Graphic.ChildGraphic.Count >= 2 Then

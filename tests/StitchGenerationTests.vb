@@ -225,7 +225,7 @@ Public Class StitchGenerationTests
         ' Remove Hole: the hole under the mouse becomes an object again.
         StartUp.MyTopForm.RemoveHoleToolStripMenu.PerformClick()
         Canvas.CurrentMousePoint = New PointF(Canvas.CanvasStartX + 100 * Canvas.CurrentZoomValue, Canvas.CanvasStartY + 100 * Canvas.CurrentZoomValue)
-        Canvas.ReleaseChildGraphic(0)
+        Canvas.ReleaseChildGraphic()
         Assert.Equal(2, Canvas.MyGraphicObjects.Count)
         Assert.False(Canvas.MyGraphicObjects(1).IsHole)
         Assert.Contains(G.StichLinePoints, Function(P) P.X > 82 And P.X < 118 And P.Y > 82 And P.Y < 118)
