@@ -6,17 +6,165 @@ Partial Public Class CanvasControl
 
 #Region "Variables"
 
+    ''' <summary>
+    ''' Where the right button went down. A right drag farther than a few pixels from here counts as
+    ''' a pan, and the right release then holds back the full menu.
+    ''' </summary>
+    Public PanStartMousePoint As New PointF
+
 #End Region
 
 #Region "Panning"
 
+    ''' <summary>
+    ''' Moves the canvas by the mouse travel since LastMousePoint: the right drag in every mode and
+    ''' the left drag in Pan mode. UpdateGraphicsNow rebuilds every path, because paths move to the
+    ''' screen only when rebuilt.
+    ''' </summary>
+    Private Sub PanCanvasWithMouse(MousePoint As PointF)
+        CanvasStartX += MousePoint.X - LastMousePoint.X
+        CanvasStartY += MousePoint.Y - LastMousePoint.Y
+        LastMousePoint = MousePoint
+        UpdateGraphicsNow()
+    End Sub
 
 #End Region
 
 #Region "Columns"
+
+    ''' <summary>
+    ''' Starts a satin column: a manual satin whose ChildGraphic(0) is the inside rail and
+    ''' ChildGraphic(1) the outside rail. The rails stay point for point with the parent.
+    ''' </summary>
+    Public Sub CreateNewColumnObject()
+        CreateNewGraphObject()
+        MyCurrentGraphObject.TypeOfStichLine = "Satin"
+        MyCurrentGraphObject.SatinManual = True
+        For Rail = 0 To 1
+            MyCurrentGraphObject.ChildGraphic.Add(New GraphicOject)
+            MyCurrentGraphObject.ChildGraphic.Last.InitializeComponents()
+            MyCurrentGraphObject.ChildGraphic.Last.SetToDefaults()
+        Next
+        CurrentColumnPoint = 0
+        CurrentBiezerPoint0 = 0
+        CurrentBiezerPoint1 = 0
+        ColumnPoints0.Clear()
+        ColumnPoints1.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks alternate between the rails: an even CurrentColumnPoint places the inside point, an
+    ''' odd one the outside point of the same index. The inside click adds the point to the parent
+    ''' and to both rails, so all three keep the same count; the outside click then moves the
+    ''' outside rail's point to the click and the parent's point midway between the rails. A curved
+    ''' column takes its point types from the curve cycle, which moves on once a pair is placed.
+    ''' </summary>
+    Private Sub AddColumnPoint(P As PointF)
+        Dim Inside As GraphicOject = MyCurrentGraphObject.ChildGraphic(0)
+        Dim Outside As GraphicOject = MyCurrentGraphObject.ChildGraphic(1)
+        ' A line column places end points only.
+        Dim BiezerPoint As Integer = 0
+        If StartUp.MyTopForm.CurveColumnMenu.Checked Then BiezerPoint = CurrentBiezerPoint0
+        If IsOdd(CurrentColumnPoint) Then
+            Dim Last As Integer = MyCurrentGraphObject.PathPoints.Count - 1
+            Outside.PathPoints(Last) = P
+            MyCurrentGraphObject.PathPoints(Last) = New PointF((Inside.PathPoints(Last).X + P.X) / 2, (Inside.PathPoints(Last).Y + P.Y) / 2)
+            AddToSegment(ColumnPoints1, BiezerPoint, P)
+            If StartUp.MyTopForm.CurveColumnMenu.Checked Then
+                CurrentBiezerPoint0 = NextBiezerPoint(CurrentBiezerPoint0)
+                CurrentBiezerPoint1 = CurrentBiezerPoint0
+            End If
+        Else
+            For Each Graphic As GraphicOject In {MyCurrentGraphObject, Inside, Outside}
+                AddPoint(Graphic, P, CurvePointType(BiezerPoint))
+            Next
+            AddToSegment(ColumnPoints0, BiezerPoint, P)
+        End If
+        CurrentColumnPoint += 1
+        UpdateColumnStatusText()
+        MyCurrentGraphObject.PathNeedsUpdate = True
+        RedrawAll(MyCurrentGraphObject)
+    End Sub
+
+    ''' <summary>
+    ''' Drops the last point of the object being drawn and of its column rails, from PathPoints,
+    ''' PointTypes and NodeSnaps alike.
+    ''' </summary>
+    Public Sub RemoveLastCreatedPoint()
+        For Each Graphic As GraphicOject In {MyCurrentGraphObject}.Concat(MyCurrentGraphObject.ChildGraphic)
+            Graphic.PathPoints.RemoveAt(Graphic.PathPoints.Count - 1)
+            Graphic.PointTypes.RemoveAt(Graphic.PointTypes.Count - 1)
+            If Graphic.NodeSnaps.Count > Graphic.PathPoints.Count Then Graphic.NodeSnaps.RemoveAt(Graphic.NodeSnaps.Count - 1)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The column status text: the rail by CurrentColumnPoint and the point type by
+    ''' CurrentBiezerPoint0, as the column's Delete Last Point chooses it.
+    ''' </summary>
+    Public Sub UpdateColumnStatusText()
+        If IsOdd(CurrentColumnPoint) Then
+            Select Case CurrentBiezerPoint0
+                Case 0, 3
+                    StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.OutsideCurveColumnEndPoint
+                Case 1, 2
+                    StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.OutsideCurveColumnControlPoint
+            End Select
+        Else
+            Select Case CurrentBiezerPoint0
+                Case 0, 3
+                    StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.InsideCurveColumnEndPoint
+                Case 1, 2
+                    StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.InsideCurveColumnControlPoint
+            End Select
+        End If
+    End Sub
+
 #End Region
 
 #Region "Mouse Events"
+
+    'Mouse down. Starts the right-drag pan in every mode and the left drags of the modes.
+    Private Sub MyDocument_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
+        Try
+            ' The shortcuts of Me_KeyDown and the Ctrl/Shift snap flags need the keyboard focus.
+            Me.Focus()
+            CurrentMousePoint = New PointF(e.X, e.Y)
+            If e.Button = Windows.Forms.MouseButtons.Right Then
+                LastMousePoint = CurrentMousePoint
+                PanStartMousePoint = CurrentMousePoint
+                PanActivated = True
+            ElseIf e.Button = Windows.Forms.MouseButtons.Left Then
+                SnapMousePoint()
+                LeftMouseDownByMode(e)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    'Mouse move. Pans, snaps, then lets the mode follow the mouse.
+    Private Sub MyDocument_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
+        Try
+            CurrentMousePoint = New PointF(e.X, e.Y)
+            If e.Button = Windows.Forms.MouseButtons.Right And PanActivated Then
+                If Math.Abs(e.X - PanStartMousePoint.X) + Math.Abs(e.Y - PanStartMousePoint.Y) > 3 Then RightMousePanJustOccured = True
+                PanCanvasWithMouse(CurrentMousePoint)
+            End If
+            SnapMousePoint()
+            MouseMoveByMode(e)
+            ' In the handle-picking modes the cursor becomes a crosshair over a handle, and the
+            ' redraw highlights that handle.
+            If StartUp.MyTopForm.IsOverHighlightedActive And Not MoveActivated Then
+                If IsOverWhichCurveAndHandle(Me, 0, 0, 0, False) Then
+                    Cursor = Cursors.Cross
+                Else
+                    Cursor = Cursors.Default
+                End If
+                RedrawJustObjects()
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
 
     'Mouse up. Used to handle Mouse release events. 
     Private Sub MyDocument_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
@@ -27,6 +175,16 @@ Partial Public Class CanvasControl
         ' dividing by zoom. Example: X 300, CanvasStartX 100 and zoom 2 give 100. Dividing a
         ' Single by a zero zoom gives infinity or NaN, not an exception.
         CurrentTransformedMousePoint = New PointF((CurrentMousePoint.X - CanvasStartX) / CurrentZoomValue, (CurrentMousePoint.Y - CanvasStartY) / CurrentZoomValue)
+
+        'Left mouse click. The lines above took the raw position, so the snaps are applied again.
+        If e.Button = Windows.Forms.MouseButtons.Left Then
+            Try
+                SnapMousePoint()
+                LastClickMousePoint = CurrentMousePoint
+                LeftMouseUpByMode(e)
+            Catch ex As Exception
+            End Try
+        End If
 
 
         'RightMouse click subroutine. Behavior of right mouse click depends on the current mode
@@ -94,9 +252,8 @@ Partial Public Class CanvasControl
                     AddHandler DeleteLastPoint.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
                     AddHandler EndDrawing.Click, AddressOf Me.CreatingLineOrCurveRightMouseClick
 
-                    ' The position is the top form's Left and Top plus the mouse position in this
-                    ' control's coordinates.
-                    MyContextStrip.Show(New Point(StartUp.MyTopForm.Left + e.Location.X, StartUp.MyTopForm.Top + e.Location.Y))
+                    ' The menu opens at the mouse, in screen coordinates.
+                    MyContextStrip.Show(Me.PointToScreen(e.Location))
 
             
                 ' Same items and tags as Creating, but clicks go to the column handler, which also
@@ -159,7 +316,7 @@ Partial Public Class CanvasControl
                     AddHandler DeleteLastPoint.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
                     AddHandler EndDrawing.Click, AddressOf Me.CreatingLineOrCurveColumnRightMouseClick
 
-                    MyContextStrip.Show(New Point(StartUp.MyTopForm.Left + e.Location.X, StartUp.MyTopForm.Top + e.Location.Y))
+                    MyContextStrip.Show(Me.PointToScreen(e.Location))
 
                 ' The mode is reset before the dialog opens, so the next right release is handled
                 ' as Selecting.
@@ -343,16 +500,275 @@ Partial Public Class CanvasControl
                     ' With no point selected and a pan just done, no items were added and no menu
                     ' is shown.
                     If OptionExists = True Then
-                        MyContextStrip.Show(New Point(StartUp.MyTopForm.Left + e.Location.X, StartUp.MyTopForm.Top + e.Location.Y))
+                        MyContextStrip.Show(Me.PointToScreen(e.Location))
                     End If
             End Select
             ' Cleared after every right release in every mode, so a pan suppresses the full menu
             ' for one release only. In the section and jump modes this runs only after the modal
             ' dialog closes.
             RightMousePanJustOccured = False
+            PanActivated = False
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Left button down, by mode: the drags start here. Snapping has been applied.
+    ''' </summary>
+    Private Sub LeftMouseDownByMode(e As MouseEventArgs)
+        Select Case CurrentMode
+            Case "Pan"
+                MoveActivated = True
+                LastMousePoint = New PointF(e.X, e.Y)
+            Case "Moving"
+                MoveActivated = True
+                LastTransformedMousePoint = ClickPoint()
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Mouse move, by mode: the drags and the previews of the object being drawn. Snapping has been
+    ''' applied.
+    ''' </summary>
+    Private Sub MouseMoveByMode(e As MouseEventArgs)
+        Select Case CurrentMode
+            Case "Pan"
+                If MoveActivated Then PanCanvasWithMouse(New PointF(e.X, e.Y))
+            Case "Moving"
+                If MoveActivated Then MoveSelectedObjectsWithMouse()
+            Case "Creating", "CreatingColumn", "Image", "AddingSectionStartPath", "AddingJumpAnchorPoints"
+                ' The object being drawn follows the mouse with its rubber band.
+                If Not IsNothing(MyCurrentGraphObject) Then
+                    MyCurrentGraphObject.PathNeedsUpdate = True
+                    RedrawAll(MyCurrentGraphObject)
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Left button released, by mode: the clicks and the ends of the drags. Snapping has been
+    ''' applied, and ClickPoint gives the design point clicked.
+    ''' </summary>
+    Private Sub LeftMouseUpByMode(e As MouseEventArgs)
+        Select Case CurrentMode
+            Case "Creating"
+                AddCreatingPoint(ClickPoint())
+            Case "CreatingColumn"
+                AddColumnPoint(ClickPoint())
+            Case "Selecting"
+                SelectItemAtClick()
+            Case "Unselecting"
+                UnSelectItems()
+                RedrawJustObjects()
+            Case "Pan"
+                MoveActivated = False
+            Case "Moving"
+                ' One undo step for the whole drag.
+                If MoveActivated Then
+                    MoveActivated = False
+                    UpdateUndoBuffer()
+                End If
+            Case "Image"
+                AddImageCorner(ClickPoint())
+            Case "Pasting"
+                PasteAtClick(ClickPoint())
+            Case "PastingStitches"
+                PasteStitchesAtClick(ClickPoint())
+            Case "AddingSectionStartPath", "AddingJumpAnchorPoints"
+                AddPoint(MyCurrentGraphObject, ClickPoint(), "EndPoint")
+                MyCurrentGraphObject.PathNeedsUpdate = True
+                RedrawAll(MyCurrentGraphObject)
+            Case "CircularPatternSelectCenter"
+                SetCircularPatternCenter(ClickPoint())
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Applies the snaps to CurrentMousePoint: with Ctrl held to the end points of the objects,
+    ''' with Shift held while drawing to the axis of the last click. Then it works out the design
+    ''' point again, and its nearest grid point (AppSettings.Grid.SnapDistance apart, through the
+    ''' design origin).
+    ''' </summary>
+    Private Sub SnapMousePoint()
+        If IsControlKeyPressed Then SnapToPointsUsingGraphicsPaths()
+        If IsShiftKeyPressed AndAlso (CurrentMode = "Creating" Or CurrentMode = "CreatingColumn") AndAlso MyCurrentGraphObject.PathPoints.Count > 0 Then SnapToPoints()
+        CurrentTransformedMousePoint = New PointF((CurrentMousePoint.X - CanvasStartX) / CurrentZoomValue, (CurrentMousePoint.Y - CanvasStartY) / CurrentZoomValue)
+        Dim SnapDistance As Single = StartUp.AppSettings.Grid.SnapDistance
+        CurrentSnapToGridTransformedMousePoint = New PointF(CSng(Math.Round(CurrentTransformedMousePoint.X / SnapDistance) * SnapDistance),
+                                                            CSng(Math.Round(CurrentTransformedMousePoint.Y / SnapDistance) * SnapDistance))
+    End Sub
+
+    ''' <summary>
+    ''' The design point a click places: the grid point while Snap to Hoop is on.
+    ''' </summary>
+    Private Function ClickPoint() As PointF
+        If StartUp.MyTopForm.SnapToHoopMenu.Checked Then Return CurrentSnapToGridTransformedMousePoint
+        Return CurrentTransformedMousePoint
+    End Function
+
+    ''' <summary>
+    ''' Adds a point of the given type, keeping PathPoints, PointTypes and NodeSnaps the same length.
+    ''' </summary>
+    Private Sub AddPoint(Graphic As GraphicOject, P As PointF, PointType As String)
+        Graphic.PathPoints.Add(P)
+        Graphic.PointTypes.Add(PointType)
+        Graphic.NodeSnaps.Add(New NodeSnapsClass)
+    End Sub
+
+    ''' <summary>
+    ''' The curve cycle, as the SVG import runs it: at 0 or 3 the click places an end point, at 1
+    ''' and 2 a control point, and 3 goes on to 1.
+    ''' </summary>
+    Private Function CurvePointType(BiezerPoint As Integer) As String
+        If BiezerPoint = 1 Or BiezerPoint = 2 Then Return "ControlPoint"
+        Return "EndPoint"
+    End Function
+
+    Private Function NextBiezerPoint(BiezerPoint As Integer) As Integer
+        If BiezerPoint = 3 Then Return 1
+        Return BiezerPoint + 1
+    End Function
+
+    ''' <summary>
+    ''' Keeps the points of the unfinished segment for the rubber band: an end point starts it anew.
+    ''' </summary>
+    Private Sub AddToSegment(Segment As List(Of PointF), BiezerPoint As Integer, P As PointF)
+        If CurvePointType(BiezerPoint) = "EndPoint" Then Segment.Clear()
+        Segment.Add(P)
+    End Sub
+
+    ''' <summary>
+    ''' A click while drawing: a line adds an end point; a curve adds the point the curve cycle
+    ''' gives and shows the status text for the next one.
+    ''' </summary>
+    Private Sub AddCreatingPoint(P As PointF)
+        If StartUp.MyTopForm.CurveMenu.Checked Then
+            AddPoint(MyCurrentGraphObject, P, CurvePointType(CurrentBiezerPoint0))
+            AddToSegment(ColumnPoints0, CurrentBiezerPoint0, P)
+            CurrentBiezerPoint0 = NextBiezerPoint(CurrentBiezerPoint0)
+            Select Case CurrentBiezerPoint0
+                Case 0, 3
+                    StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.CurveCreateStep1
+                Case 1, 2
+                    StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.CurveCreateStep2
+            End Select
+        Else
+            AddPoint(MyCurrentGraphObject, P, "EndPoint")
+            AddToSegment(ColumnPoints0, 0, P)
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.LineCreateStep1
+        End If
+        MyCurrentGraphObject.PathNeedsUpdate = True
+        RedrawAll(MyCurrentGraphObject)
+    End Sub
+
+    Private Sub SelectItemAtClick()
+        Dim Hit As Boolean = SelectItems()
+        RedrawJustObjects()
+        If Hit Then ScrollToGraphicCell()
+    End Sub
+
+    ''' <summary>
+    ''' Moves the selected objects, with their children and jump anchors, by the mouse travel since
+    ''' LastTransformedMousePoint, as NudgeObjects does. The undo step is recorded on release.
+    ''' </summary>
+    Private Sub MoveSelectedObjectsWithMouse()
+        Dim P As PointF = ClickPoint()
+        Dim DX As Single = P.X - LastTransformedMousePoint.X
+        Dim DY As Single = P.Y - LastTransformedMousePoint.Y
+        LastTransformedMousePoint = P
+        For Each Graphic As GraphicOject In MyGraphicObjects
+            If Graphic.Selected And Not Graphic.ConstructionLine Then
+                Graphic.PathPoints = TranslatePoints(Graphic.PathPoints.ToArray, DX, DY)
+                Graphic.JumpAnchorPoints = TranslatePoints(Graphic.JumpAnchorPoints.ToArray, DX, DY)
+                For Each Child As GraphicOject In Graphic.ChildGraphic
+                    Child.PathPoints = TranslatePoints(Child.PathPoints.ToArray, DX, DY)
+                Next
+                Graphic.PathNeedsUpdate = True
+            End If
+        Next
+        RedrawJustObjects()
+    End Sub
+
+    ''' <summary>
+    ''' The first click places the image's top left corner, the second its right edge, which sizes
+    ''' it; the image is then added to the document.
+    ''' </summary>
+    Private Sub AddImageCorner(P As PointF)
+        AddPoint(MyCurrentGraphObject, P, "EndPoint")
+        If MyCurrentGraphObject.PathPoints.Count < 2 Then
+            MyCurrentGraphObject.PathNeedsUpdate = True
+            RedrawAll(MyCurrentGraphObject)
+        Else
+            StartUp.MyTopForm.DoneDrawingAddGraphicToList()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Pastes the copied objects so that the first point of the first one lands on the click.
+    ''' </summary>
+    Private Sub PasteAtClick(P As PointF)
+        If StartUp.MyTopForm.MyCutCopyPasteGraphic.Count = 0 Then Exit Sub
+        Dim First As PointF = StartUp.MyTopForm.MyCutCopyPasteGraphic(0).PathPoints(0)
+        StartUp.MyTopForm.Paste(P.X - First.X, P.Y - First.Y)
+        UpdateUndoBuffer()
+        StartUp.MyTopForm.SelectingItems()
+    End Sub
+
+    ''' <summary>
+    ''' Pastes the copied stitches to a new path that starts at the click.
+    ''' </summary>
+    Private Sub PasteStitchesAtClick(P As PointF)
+        If StartUp.MyTopForm.MyCurrentStichObject.Count = 0 Then Exit Sub
+        Dim First As PointF = StartUp.MyTopForm.MyCurrentStichObject(0)
+        StartUp.MyTopForm.PasteStitches(P.X - First.X, P.Y - First.Y)
+        StartUp.MyTopForm.SelectingItems()
+    End Sub
+
+    ''' <summary>
+    ''' Stores the clicked centre for the circular pattern, with Y negated as the dialog shows it,
+    ''' and opens the dialog again.
+    ''' </summary>
+    Private Sub SetCircularPatternCenter(P As PointF)
+        StartUp.AppSettings.CircularPattern.X = P.X
+        StartUp.AppSettings.CircularPattern.Y = -P.Y
+        StartUp.AppSettings.CircularPattern.ArcOrCenter = 1
+        CircularPatternForm.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Hit test of CurrentMousePoint against the handles of the objects whose handles are shown
+    ''' (selected, or all with Show All Handles), then against their children's handles (not for
+    ''' Lettering). On a hit it sets the indexes and returns True; on a miss it returns False and
+    ''' leaves them as they were.
+    ''' </summary>
+    Public Function IsOverWhichCurveAndHandle(Canvas As CanvasControl, ByRef Curve As Integer, ByRef ChildCurve As Integer, ByRef Handle As Integer, ByRef IsChild As Boolean) As Boolean
+        For i = 0 To Canvas.MyGraphicObjects.Count - 1
+            Dim Graphic As GraphicOject = Canvas.MyGraphicObjects(i)
+            If Graphic.Hide Or Not (Graphic.Selected Or StartUp.MyTopForm.ShowAllHandlesMenu.Checked) Then Continue For
+            For h = 0 To Math.Min(Graphic.HandlePath.Count, Graphic.PathPoints.Count) - 1
+                If Graphic.HandlePath(h).IsVisible(Canvas.CurrentMousePoint) Then
+                    Curve = i
+                    Handle = h
+                    IsChild = False
+                    Return True
+                End If
+            Next
+            If Graphic.TypeOfStichLine = "Lettering" Then Continue For
+            For c = 0 To Graphic.ChildGraphic.Count - 1
+                Dim Child As GraphicOject = Graphic.ChildGraphic(c)
+                For h = 0 To Math.Min(Child.HandlePath.Count, Child.PathPoints.Count) - 1
+                    If Child.HandlePath(h).IsVisible(Canvas.CurrentMousePoint) Then
+                        Curve = i
+                        ChildCurve = c
+                        Handle = h
+                        IsChild = True
+                        Return True
+                    End If
+                Next
+            Next
+        Next
+        Return False
+    End Function
 
     ''' <summary>
     ''' Handles clicks from the Creating context menu by Tag. Every choice, including Continue

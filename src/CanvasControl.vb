@@ -165,7 +165,7 @@ Partial Public Class CanvasControl
     ''' Shift, Insert and End are tracked as held flags set here and cleared in KeyUp. For C and L,
     ''' Insert is checked before End, and End before Shift.
     ''' </summary>
-    Private Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Friend Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         'sends keyboard shortcuts to commands
 

@@ -25,11 +25,6 @@ Partial Public Class CanvasControl
         Throw New NotImplementedException("Issue 4: SetImageOpacity")
     End Function
 
-    ' Issue 5: canvas mouse input
-    Public Function IsOverWhichCurveAndHandle(Canvas As CanvasControl, ByRef Curve As Integer, ByRef ChildCurve As Integer, ByRef Handle As Integer, ByRef IsChild As Boolean) As Boolean
-        Throw New NotImplementedException("Issue 5: IsOverWhichCurveAndHandle")
-    End Function
-
     ' Issue 6: point and path tools
     Public Sub ReversePointOrder(Index As Integer)
         Throw New NotImplementedException("Issue 6: ReversePointOrder")
@@ -84,15 +79,6 @@ Partial Public Class CanvasControl
 End Class
 
 Partial Public Class TopForm
-
-    ' Issue 5: canvas mouse input
-    Public Sub LineColumnButtonMode()
-        Throw New NotImplementedException("Issue 5: LineColumnButtonMode")
-    End Sub
-
-    Public Sub CurveColumnButtonMode()
-        Throw New NotImplementedException("Issue 5: CurveColumnButtonMode")
-    End Sub
 
     ' Issue 6: point and path tools
     Public Sub AddLineAfter()

@@ -218,6 +218,27 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    ''' <summary>
+    ''' KeyPreview is on, so keys reach the form first. When the focus is neither on the canvas,
+    ''' which handles its keys itself, nor in a text box, the canvas takes the focus and the key
+    ''' goes to its shortcuts.
+    ''' </summary>
+    Private Sub TopForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        Try
+            If IsNothing(MyNewCurrentDocument) OrElse MyNewCurrentDocument.MyCanvasControl.Focused Then Exit Sub
+            Dim FocusedControl As Control = Me
+            If Not IsNothing(ActiveMdiChild) AndAlso ActiveMdiChild.ContainsFocus Then FocusedControl = ActiveMdiChild
+            Do While TypeOf FocusedControl Is ContainerControl AndAlso Not IsNothing(CType(FocusedControl, ContainerControl).ActiveControl)
+                FocusedControl = CType(FocusedControl, ContainerControl).ActiveControl
+            Loop
+            If TypeOf FocusedControl Is TextBoxBase Or TypeOf FocusedControl Is ComboBox Then Exit Sub
+            MyNewCurrentDocument.MyCanvasControl.Focus()
+            MyNewCurrentDocument.MyCanvasControl.Me_KeyDown(MyNewCurrentDocument.MyCanvasControl, e)
+            e.Handled = True
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
     Private Sub me_MouseWheel(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         UpdateMouseWheel(e.Delta)
     End Sub
@@ -331,6 +352,52 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    Private Sub LineColumnButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineColumnMenu.Click
+        LineColumnButtonMode()
+    End Sub
+
+    Sub LineColumnButtonMode()
+        Try
+            ' As LineButtonMode: a column in progress is kept, a line or curve in progress is
+            ' committed first and a new column is started.
+            If MyNewCurrentDocument.MyCanvasControl.CurrentMode <> "CreatingColumn" Then
+                If MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Creating" Then
+                    MyTopForm.DoneDrawingAddGraphicToList()
+                End If
+                MyTopForm.UnselectAll()
+                MyNewCurrentDocument.MyCanvasControl.CreateNewColumnObject()
+            End If
+            DeselectToolBoxes()
+            LineColumnMenu.Checked = True
+            MyNewCurrentDocument.MyCanvasControl.UpdateColumnStatusText()
+            MyNewCurrentDocument.MyCanvasControl.CurrentMode = "CreatingColumn"
+            MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
+    Private Sub CurveColumnButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurveColumnMenu.Click
+        CurveColumnButtonMode()
+    End Sub
+
+    Sub CurveColumnButtonMode()
+        Try
+            If MyNewCurrentDocument.MyCanvasControl.CurrentMode <> "CreatingColumn" Then
+                If MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Creating" Then
+                    MyTopForm.DoneDrawingAddGraphicToList()
+                End If
+                MyTopForm.UnselectAll()
+                MyNewCurrentDocument.MyCanvasControl.CreateNewColumnObject()
+            End If
+            DeselectToolBoxes()
+            CurveColumnMenu.Checked = True
+            MyNewCurrentDocument.MyCanvasControl.UpdateColumnStatusText()
+            MyNewCurrentDocument.MyCanvasControl.CurrentMode = "CreatingColumn"
+            MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Every tool entry point calls this and then checks its own item, so one tool shows checked at
     ''' a time. A new tool item has to be unchecked here too. This also clears
@@ -421,6 +488,13 @@ Partial Public Class TopForm
         MyTopForm.InstructionStatusBar.Text = My.Resources.SelectStep1
     End Sub
 
+    Private Sub UnselectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnselectMenu.Click
+        Try
+            UnSelectingItems()
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
     Sub UnSelectingItems()
         DeselectToolBoxes()
         UnselectMenu.Checked = True
@@ -432,15 +506,13 @@ Partial Public Class TopForm
         Try
             If MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Creating" Or MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Image" Or MyNewCurrentDocument.MyCanvasControl.CurrentMode = "CreatingColumn" Then
                 ' A curve in progress can end with at most two trailing control points and no end
-                ' point after them. Both checks drop them, removing from PointTypes and PathPoints
-                ' together so the two lists stay the same length.
+                ' point after them. Both checks drop them, removing from PointTypes, PathPoints and
+                ' NodeSnaps together, and from a column's rails, so all stay the same length.
                 If MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Last = "ControlPoint" Then
-                    MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.RemoveAt(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Count - 1)
-                    MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.RemoveAt(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.Count - 1)
+                    MyNewCurrentDocument.MyCanvasControl.RemoveLastCreatedPoint()
                 End If
                 If MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Last = "ControlPoint" Then
-                    MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.RemoveAt(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Count - 1)
-                    MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.RemoveAt(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.Count - 1)
+                    MyNewCurrentDocument.MyCanvasControl.RemoveLastCreatedPoint()
                 End If
                 MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject)
                 ' The ID is the list count right after adding. With four objects already in the

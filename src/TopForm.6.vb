@@ -493,6 +493,17 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    Private Sub PasteStitchesToNewPathAtMouseClickMenu_Click(sender As Object, e As EventArgs) Handles PasteStitchesToNewPathAtMouseClickMenu.Click
+        Try
+            DeselectToolBoxes()
+            PasteStitchesToNewPathAtMouseClickMenu.Checked = True
+            ' As Paste at Mouse Click: the copied stitches wait for a canvas click.
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "PastingStitches"
+            MyTopForm.InstructionStatusBar.Text = My.Resources.PasteStitchesAtClick
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Sub AddHoleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddHoleToolStripMenu.Click
         Try
             DeselectToolBoxes()

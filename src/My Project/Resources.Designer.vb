@@ -289,6 +289,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property PasteStitchesAtClick() As String
+            Get
+                Return ResourceManager.GetString("PasteStitchesAtClick", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property PurchasedLicensed() As String
             Get
                 Return ResourceManager.GetString("PurchasedLicensed", Culture)
