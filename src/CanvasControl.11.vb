@@ -152,16 +152,17 @@ Partial Public Class CanvasControl
             End If
             SnapMousePoint()
             MouseMoveByMode(e)
-            ' In the handle-picking modes the cursor becomes a crosshair over a handle, and the
-            ' redraw highlights that handle.
-            If StartUp.MyTopForm.IsOverHighlightedActive And Not MoveActivated Then
+            ' In the handle-picking modes the cursor becomes a crosshair over a handle.
+            If StartUp.MyTopForm.IsOverHighlightedActive Then
                 If IsOverWhichCurveAndHandle(Me, 0, 0, 0, False) Then
                     Cursor = Cursors.Cross
                 Else
                     Cursor = Cursors.Default
                 End If
-                RedrawJustObjects()
             End If
+            ' The redraw shows the rubber band, the handle under the mouse, the guide marker and
+            ' the X/Y read-outs. A pan has redrawn already.
+            If Not (PanActivated Or (CurrentMode = "Pan" And MoveActivated)) Then RedrawJustObjects()
         Catch ex As Exception
         End Try
     End Sub
@@ -527,8 +528,8 @@ Partial Public Class CanvasControl
     End Sub
 
     ''' <summary>
-    ''' Mouse move, by mode: the drags and the previews of the object being drawn. Snapping has been
-    ''' applied.
+    ''' Mouse move, by mode: the drags. Snapping has been applied; the canvas is redrawn after, with
+    ''' the object being drawn and its rubber band.
     ''' </summary>
     Private Sub MouseMoveByMode(e As MouseEventArgs)
         Select Case CurrentMode
@@ -536,12 +537,6 @@ Partial Public Class CanvasControl
                 If MoveActivated Then PanCanvasWithMouse(New PointF(e.X, e.Y))
             Case "Moving"
                 If MoveActivated Then MoveSelectedObjectsWithMouse()
-            Case "Creating", "CreatingColumn", "Image", "AddingSectionStartPath", "AddingJumpAnchorPoints"
-                ' The object being drawn follows the mouse with its rubber band.
-                If Not IsNothing(MyCurrentGraphObject) Then
-                    MyCurrentGraphObject.PathNeedsUpdate = True
-                    RedrawAll(MyCurrentGraphObject)
-                End If
         End Select
     End Sub
 
@@ -686,7 +681,6 @@ Partial Public Class CanvasControl
                 Graphic.PathNeedsUpdate = True
             End If
         Next
-        RedrawJustObjects()
     End Sub
 
     ''' <summary>

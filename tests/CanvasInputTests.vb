@@ -1,0 +1,194 @@
+Imports System.Reflection
+
+Public Class CanvasInputTests
+
+    ' Raises one of the canvas's own events (OnMouseDown, OnMouseMove, OnMouseUp, OnKeyDown).
+    Private Sub Raise(Canvas As CanvasControl, EventName As String, Args As EventArgs)
+        GetType(Control).GetMethod("On" & EventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Canvas, {Args})
+    End Sub
+
+    Private Sub Mouse(Canvas As CanvasControl, EventName As String, Button As MouseButtons, X As Integer, Y As Integer)
+        Raise(Canvas, EventName, New MouseEventArgs(Button, 1, X, Y, 0))
+    End Sub
+
+    ' A left click at control point (X, Y): the mouse moves there, goes down and comes up.
+    Private Sub Click(Canvas As CanvasControl, X As Integer, Y As Integer)
+        Mouse(Canvas, "MouseMove", MouseButtons.None, X, Y)
+        Mouse(Canvas, "MouseDown", MouseButtons.Left, X, Y)
+        Mouse(Canvas, "MouseUp", MouseButtons.Left, X, Y)
+    End Sub
+
+    Private Sub Drag(Canvas As CanvasControl, Button As MouseButtons, X As Integer, Y As Integer, ToX As Integer, ToY As Integer)
+        Mouse(Canvas, "MouseDown", Button, X, Y)
+        Mouse(Canvas, "MouseMove", Button, (X + ToX) \ 2, (Y + ToY) \ 2)
+        Mouse(Canvas, "MouseMove", Button, ToX, ToY)
+        Mouse(Canvas, "MouseUp", Button, ToX, ToY)
+    End Sub
+
+    Private Sub Key(Canvas As CanvasControl, KeyData As Keys)
+        Raise(Canvas, "KeyDown", New KeyEventArgs(KeyData))
+    End Sub
+
+    ' The points match to a hundredth of a design unit.
+    Private Sub AssertPoints(Expected As PointF(), Actual As IEnumerable(Of PointF))
+        Assert.Equal(Expected.Length, Actual.Count)
+        For i = 0 To Expected.Length - 1
+            Assert.Equal(Expected(i).X, Actual(i).X, 2)
+            Assert.Equal(Expected(i).Y, Actual(i).Y, 2)
+        Next
+    End Sub
+
+    ' The design point under control point (X, Y).
+    Private Function Design(Canvas As CanvasControl, X As Integer, Y As Integer) As PointF
+        Return New PointF((X - Canvas.CanvasStartX) / Canvas.CurrentZoomValue, (Y - Canvas.CanvasStartY) / Canvas.CurrentZoomValue)
+    End Function
+
+    Private Function NewCanvas() As CanvasControl
+        Dim Canvas = NewDocument().MyCanvasControl
+        StartUp.MyTopForm.SnapToHoopMenu.Checked = False
+        Return Canvas
+    End Function
+
+    ' A three-point line drawn with the Line tool (L) and ended with Enter.
+    Private Function DrawLine(Canvas As CanvasControl) As GraphicOject
+        Key(Canvas, Keys.L)
+        Click(Canvas, 100, 100)
+        Click(Canvas, 300, 100)
+        Click(Canvas, 300, 200)
+        Key(Canvas, Keys.Enter)
+        Return Canvas.MyGraphicObjects.Last
+    End Function
+
+    <Fact>
+    Public Sub ClicksDrawALineAndATwoSegmentCurve()
+        Dim Canvas = NewCanvas()
+        Dim Line = DrawLine(Canvas)
+        AssertPoints({Design(Canvas, 100, 100), Design(Canvas, 300, 100), Design(Canvas, 300, 200)}, Line.PathPoints)
+        Assert.Equal({"EndPoint", "EndPoint", "EndPoint"}, Line.PointTypes)
+        Assert.Equal(3, Line.NodeSnaps.Count)
+        Assert.True(Line.StichLinePoints.Count > 3)
+
+        Key(Canvas, Keys.C)
+        For Each X In {100, 150, 250, 300, 350, 450, 500, 550}
+            Click(Canvas, X, 300 + (X Mod 100))
+            If X = 100 Then Assert.StartsWith("Curve: click to place the control point", StartUp.MyTopForm.InstructionStatusBar.Text)
+        Next
+        Key(Canvas, Keys.Enter)
+        Dim Curve = Canvas.MyGraphicObjects.Last
+        Assert.Equal({"EndPoint", "ControlPoint", "ControlPoint", "EndPoint", "ControlPoint", "ControlPoint", "EndPoint"}, Curve.PointTypes)
+        AssertPoints({Design(Canvas, 500, 300)}, {Curve.PathPoints.Last})
+        Assert.Equal(7, Curve.NodeSnaps.Count)
+        Assert.True(Curve.StichLinePoints.Count > 3)
+        Assert.Equal(2, StartUp.MyNewCurrentDocument.GraphicObjectThumbnailGrid.Rows.Count)
+        Assert.Equal("Selecting", Canvas.CurrentMode)
+    End Sub
+
+    <Fact>
+    Public Sub ALineColumnAlternatesRailsAndGetsSatinStitches()
+        Dim Canvas = NewCanvas()
+        StartUp.MyTopForm.LineColumnMenu.PerformClick()
+        Click(Canvas, 100, 100)
+        Assert.Contains("end point on the outside rail", StartUp.MyTopForm.InstructionStatusBar.Text)
+        Click(Canvas, 100, 140)
+        Click(Canvas, 400, 100)
+        Click(Canvas, 400, 140)
+        Click(Canvas, 500, 100)
+        Key(Canvas, Keys.Enter)
+        Dim Column = Canvas.MyGraphicObjects.Last
+        Assert.True(Column.TypeOfStichLine = "Satin" And Column.SatinManual)
+        AssertPoints({Design(Canvas, 100, 100), Design(Canvas, 400, 100), Design(Canvas, 500, 100)}, Column.ChildGraphic(0).PathPoints)
+        AssertPoints({Design(Canvas, 100, 140), Design(Canvas, 400, 140), Design(Canvas, 500, 100)}, Column.ChildGraphic(1).PathPoints)
+        AssertPoints({Design(Canvas, 100, 120), Design(Canvas, 400, 120), Design(Canvas, 500, 100)}, Column.PathPoints)
+        Assert.Equal(3, Column.ChildGraphic(1).PointTypes.Count)
+        Assert.True(Column.StichLinePoints.Count > 20)
+    End Sub
+
+    <Fact>
+    Public Sub EndingACurvedColumnTrimsTheRailsWithTheParent()
+        Dim Canvas = NewCanvas()
+        Key(Canvas, Keys.ShiftKey)
+        Key(Canvas, Keys.Shift Or Keys.C)
+        Raise(Canvas, "KeyUp", New KeyEventArgs(Keys.C))
+        Click(Canvas, 100, 100)
+        Click(Canvas, 100, 140)
+        Click(Canvas, 200, 100)
+        Assert.Contains("control point on the outside rail", StartUp.MyTopForm.InstructionStatusBar.Text)
+        Click(Canvas, 200, 140)
+        Key(Canvas, Keys.Enter)
+        Dim Column = Canvas.MyGraphicObjects.Last
+        Assert.Equal(1, Column.PathPoints.Count)
+        Assert.Equal(1, Column.NodeSnaps.Count)
+        Assert.Equal({"EndPoint"}, Column.ChildGraphic(0).PointTypes)
+        AssertPoints({Design(Canvas, 100, 140)}, Column.ChildGraphic(1).PathPoints)
+    End Sub
+
+    <Fact>
+    Public Sub AClickSelectsAndUnselectsAnObject()
+        Dim Canvas = NewCanvas()
+        Dim Line = DrawLine(Canvas)
+        Click(Canvas, 200, 150)
+        Assert.False(Line.Selected)
+        Click(Canvas, 200, 101)
+        Assert.True(Line.Selected)
+        StartUp.MyTopForm.UnselectMenu.PerformClick()
+        Click(Canvas, 300, 150)
+        Assert.False(Line.Selected)
+    End Sub
+
+    <Fact>
+    Public Sub DraggingMovesTheSelectionAndOneUndoPutsItBack()
+        Dim Canvas = NewCanvas()
+        DrawLine(Canvas)
+        Click(Canvas, 200, 100)
+        Key(Canvas, Keys.M)
+        Drag(Canvas, MouseButtons.Left, 200, 100, 240, 180)
+        Dim Moved = Canvas.MyGraphicObjects.Last
+        AssertPoints({Design(Canvas, 340, 280)}, {Moved.PathPoints.Last})
+        Canvas.UndoOperation()
+        AssertPoints({Design(Canvas, 300, 200)}, {Canvas.MyGraphicObjects.Last.PathPoints.Last})
+    End Sub
+
+    <Fact>
+    Public Sub RightDragPansTheCanvasAndHoldsBackTheMenu()
+        Dim Canvas = NewCanvas()
+        Dim StartX = Canvas.CanvasStartX
+        Drag(Canvas, MouseButtons.Right, 100, 100, 160, 90)
+        Assert.Equal(StartX + 60, Canvas.CanvasStartX)
+        Assert.False(Canvas.PanActivated Or Canvas.RightMousePanJustOccured)
+    End Sub
+
+    <Fact>
+    Public Sub PasteAtClickPlacesTheCopyAtTheMouse()
+        Dim Canvas = NewCanvas()
+        DrawLine(Canvas)
+        Click(Canvas, 200, 100)
+        StartUp.MyTopForm.CopyGraphics()
+        StartUp.MyTopForm.PasteAtMouseClickMenuItem.PerformClick()
+        Click(Canvas, 400, 300)
+        Assert.Equal(2, Canvas.MyGraphicObjects.Count)
+        AssertPoints({Design(Canvas, 400, 300), Design(Canvas, 600, 300), Design(Canvas, 600, 400)}, Canvas.MyGraphicObjects.Last.PathPoints)
+
+        StartUp.MyTopForm.CopyStichesMenu.PerformClick()
+        Dim Stitches = StartUp.MyTopForm.MyCurrentStichObject.Count
+        StartUp.MyTopForm.PasteStitchesToNewPathAtMouseClickMenu.PerformClick()
+        Click(Canvas, 50, 50)
+        Assert.Equal(Stitches, Canvas.MyGraphicObjects.Last.PathPoints.Count)
+        AssertPoints({Design(Canvas, 50, 50)}, {Canvas.MyGraphicObjects.Last.PathPoints(0)})
+    End Sub
+
+    <Fact>
+    Public Sub AHandleMissLeavesTheHitTestOutputsAlone()
+        Dim Canvas = NewCanvas()
+        DrawLine(Canvas)
+        Click(Canvas, 200, 100)
+        Dim Curve = 7, Child = 7, Handle = 7, IsChild = True
+        Canvas.CurrentMousePoint = New PointF(300, 200)
+        Assert.True(Canvas.IsOverWhichCurveAndHandle(Canvas, Curve, Child, Handle, IsChild))
+        Assert.Equal({0, 2}, {Curve, Handle})
+        Assert.False(IsChild)
+        Canvas.CurrentMousePoint = New PointF(250, 250)
+        Assert.False(Canvas.IsOverWhichCurveAndHandle(Canvas, Curve, Child, Handle, IsChild))
+        Assert.Equal({0, 7, 2}, {Curve, Child, Handle})
+    End Sub
+
+End Class
