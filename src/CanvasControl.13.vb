@@ -35,6 +35,7 @@ Partial Public Class CanvasControl
             Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
             If Not IsNothing(Document) AndAlso Document.GraphicObjectThumbnailGrid.Rows.Count <> MyGraphicObjects.Count Then UpdateGrid = True
             Dim NumberOfStitches As Integer
+            Dim MovieStitchesLeft As Integer = MovieStitch
 
             Using g As Graphics = Graphics.FromImage(OffScreenBitmap)
                 g.Clear(BackColor)
@@ -48,7 +49,9 @@ Partial Public Class CanvasControl
                     ' Any bitmap asks RedrawPathAlreadyCreated for a thumbnail and is replaced by it.
                     Dim Thumbnail As Bitmap = Nothing
                     If UpdateGrid Then Thumbnail = New Bitmap(1, 1)
-                    RedrawPathAlreadyCreated(MyGraphicObject, g, DrawControlPoints, Thumbnail)
+                    ' While the movie plays, the first call only rebuilds; the object is drawn cut to the stitches sewn so far.
+                    RedrawPathAlreadyCreated(MyGraphicObject, If(PlayingMovieNow, Nothing, g), DrawControlPoints, Thumbnail)
+                    If PlayingMovieNow Then DrawMovieFrame(MyGraphicObject, g, DrawControlPoints, MovieStitchesLeft)
                     Thumbnails.Add(Thumbnail)
                     If Not MyGraphicObject.ConstructionLine Then
                         If MyGraphicObject.TypeOfStichLine = "Cutwork" Then
@@ -89,7 +92,7 @@ Partial Public Class CanvasControl
             If Me Is MyNewCurrentDocument.MyCanvasControl Then
                 MyTopForm.XPosStatusBar.Text = "X " & Format(MousePoint.X, "0")
                 MyTopForm.YPosStatusBar.Text = "Y " & Format(-MousePoint.Y, "0")
-                MyTopForm.NumberOfStiches.Text = CStr(NumberOfStitches)
+                MyTopForm.NumberOfStiches.Text = If(PlayingMovieNow, MovieState, CStr(NumberOfStitches))
             End If
 
             If Not IsNothing(Document) Then

@@ -360,6 +360,7 @@ Partial Public Class CanvasControl
     Public Sub UpdateUndoBuffer()
         'updates the undobuffer
         Try
+            StopMovie()
             Dim G As Integer
             Dim UndoBufferInstance As New UndoBuffer
 
@@ -437,6 +438,7 @@ Partial Public Class CanvasControl
     End Sub
     Public Sub UndoOperation()
         Try
+            StopMovie()
 
             ' Needs at least two states and a current state above 0, so an earlier entry exists to
             ' go back to.
@@ -471,6 +473,7 @@ Partial Public Class CanvasControl
     End Sub
     Public Sub RedoOperation()
         Try
+            StopMovie()
 
             ' A later entry exists only when the index is below Count - 1. After a new change is
             ' recorded, this is false until another undo.

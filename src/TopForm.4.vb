@@ -270,6 +270,17 @@ Partial Public Class TopForm
         ZoomOut()
     End Sub
 
+    Private Sub StitchSimulatorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+        Try
+            If MyNewCurrentDocument.MyCanvasControl.PlayingMovieNow Then
+                MyNewCurrentDocument.MyCanvasControl.StopMovie()
+            Else
+                MyNewCurrentDocument.MyCanvasControl.StartMovie()
+            End If
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
     Private Sub ZoomInButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomInMenu.Click
         ZoomIn()
     End Sub
@@ -334,7 +345,7 @@ Partial Public Class TopForm
     ''' <summary>
     ''' Every tool entry point calls this and then checks its own item, so one tool shows checked at
     ''' a time. A new tool item has to be unchecked here too. This also clears
-    ''' IsOverHighlightedActive.
+    ''' IsOverHighlightedActive and stops the current document's stitch simulator.
     ''' </summary>
     Sub DeselectToolBoxes()
         IsOverHighlightedActive = False
@@ -405,6 +416,7 @@ Partial Public Class TopForm
         PasteStitchesToNewPathAtMouseClickMenu.Checked = False
         SwapInsideOutsideSatinLineMenu.Checked = False
         AlignPointToGridMenu.Checked = False
+        MyNewCurrentDocument.MyCanvasControl.StopMovie()
     End Sub
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectMenu.Click
