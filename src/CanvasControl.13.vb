@@ -49,7 +49,8 @@ Partial Public Class CanvasControl
                     ' Any bitmap asks RedrawPathAlreadyCreated for a thumbnail and is replaced by it.
                     Dim Thumbnail As Bitmap = Nothing
                     If UpdateGrid Then Thumbnail = New Bitmap(1, 1)
-                    ' While the movie plays, the first call only rebuilds; the object is drawn cut to the stitches sewn so far.
+                    ' While the stitch simulator plays, this call only rebuilds, and the object is then
+                    ' drawn with just the stitches sewn so far.
                     RedrawPathAlreadyCreated(MyGraphicObject, If(PlayingMovieNow, Nothing, g), DrawControlPoints, Thumbnail)
                     If PlayingMovieNow Then DrawMovieFrame(MyGraphicObject, g, DrawControlPoints, MovieStitchesLeft)
                     Thumbnails.Add(Thumbnail)
