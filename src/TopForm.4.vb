@@ -416,7 +416,7 @@ Partial Public Class TopForm
         PasteStitchesToNewPathAtMouseClickMenu.Checked = False
         SwapInsideOutsideSatinLineMenu.Checked = False
         AlignPointToGridMenu.Checked = False
-        MyNewCurrentDocument.MyCanvasControl.StopMovie()
+        If Not IsNothing(MyNewCurrentDocument) Then MyNewCurrentDocument.MyCanvasControl.StopMovie()
     End Sub
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectMenu.Click
