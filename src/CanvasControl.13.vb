@@ -19,8 +19,8 @@ Partial Public Class CanvasControl
     ''' <summary>
     ''' Draws the hoop grid, every object, the object being drawn (Graphic, may be Nothing) with its
     ''' rubber band, the ruler and the guide marker onto StartUp.OffScreenBitmap, then copies it onto
-    ''' the control. When UpdateGrid is set the document's thumbnail grid is refilled, one row per
-    ''' object in list order.
+    ''' the control. When UpdateGrid is set, or its rows no longer match the objects, the document's
+    ''' thumbnail grid is refilled, one row per object in list order; otherwise only its checks follow.
     ''' </summary>
     Public Sub RedrawAll(Graphic As GraphicOject)
         Try
@@ -32,7 +32,10 @@ Partial Public Class CanvasControl
             ScreenMatrix.Translate(CanvasStartX, CanvasStartY)
             ScreenMatrix.Scale(CurrentZoomValue, CurrentZoomValue)
             Dim Thumbnails As New List(Of Bitmap)
+            Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
+            If Not IsNothing(Document) AndAlso Document.GraphicObjectThumbnailGrid.Rows.Count <> MyGraphicObjects.Count Then UpdateGrid = True
             Dim NumberOfStitches As Integer
+            Dim MovieStitchesLeft As Integer = MovieStitch
 
             Using g As Graphics = Graphics.FromImage(OffScreenBitmap)
                 g.Clear(BackColor)
@@ -46,7 +49,10 @@ Partial Public Class CanvasControl
                     ' Any bitmap asks RedrawPathAlreadyCreated for a thumbnail and is replaced by it.
                     Dim Thumbnail As Bitmap = Nothing
                     If UpdateGrid Then Thumbnail = New Bitmap(1, 1)
-                    RedrawPathAlreadyCreated(MyGraphicObject, g, DrawControlPoints, Thumbnail)
+                    ' While the stitch simulator plays, this call only rebuilds, and the object is then
+                    ' drawn with just the stitches sewn so far.
+                    RedrawPathAlreadyCreated(MyGraphicObject, If(PlayingMovieNow, Nothing, g), DrawControlPoints, Thumbnail)
+                    If PlayingMovieNow Then DrawMovieFrame(MyGraphicObject, g, DrawControlPoints, MovieStitchesLeft)
                     Thumbnails.Add(Thumbnail)
                     If Not MyGraphicObject.ConstructionLine Then
                         If MyGraphicObject.TypeOfStichLine = "Cutwork" Then
@@ -83,19 +89,20 @@ Partial Public Class CanvasControl
                 ControlGraphics.DrawImageUnscaled(OffScreenBitmap, 0, 0)
             End Using
 
-            ' Y is shown growing upward, as the dialogs show it.
-            MyTopForm.XPosStatusBar.Text = "X " & Format(MousePoint.X, "0")
-            MyTopForm.YPosStatusBar.Text = "Y " & Format(-MousePoint.Y, "0")
-            MyTopForm.NumberOfStiches.Text = CStr(NumberOfStitches)
+            ' The status bar shows the current document; Y is shown growing upward, as the dialogs show it.
+            If Me Is MyNewCurrentDocument.MyCanvasControl Then
+                MyTopForm.XPosStatusBar.Text = "X " & Format(MousePoint.X, "0")
+                MyTopForm.YPosStatusBar.Text = "Y " & Format(-MousePoint.Y, "0")
+                MyTopForm.NumberOfStiches.Text = If(PlayingMovieNow, MovieState, CStr(NumberOfStitches))
+            End If
 
-            Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
             If Not IsNothing(Document) Then
                 With Document.GraphicObjectThumbnailGrid
-                    If UpdateGrid Or .Rows.Count <> MyGraphicObjects.Count Then
+                    If UpdateGrid Then
                         .Rows.Clear()
                         For i = 0 To MyGraphicObjects.Count - 1
                             .Rows.Add(MyGraphicObjects(i).Selected, MyGraphicObjects(i).Hide, MyGraphicObjects(i).ID, Thumbnails(i))
-                            .Rows(i).Height = 40
+                            .Rows(i).Height = 60
                         Next
                         UpdateGrid = False
                     Else
