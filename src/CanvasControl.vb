@@ -167,7 +167,7 @@ Partial Public Class CanvasControl
     ''' Shift, Insert and End are tracked as held flags set here and cleared in KeyUp. For C and L,
     ''' Insert is checked before End, and End before Shift.
     ''' </summary>
-    Private Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Friend Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         'sends keyboard shortcuts to commands
 
@@ -360,6 +360,7 @@ Partial Public Class CanvasControl
     Public Sub UpdateUndoBuffer()
         'updates the undobuffer
         Try
+            StopMovie()
             Dim G As Integer
             Dim UndoBufferInstance As New UndoBuffer
 
@@ -437,6 +438,7 @@ Partial Public Class CanvasControl
     End Sub
     Public Sub UndoOperation()
         Try
+            StopMovie()
 
             ' Needs at least two states and a current state above 0, so an earlier entry exists to
             ' go back to.
@@ -471,6 +473,7 @@ Partial Public Class CanvasControl
     End Sub
     Public Sub RedoOperation()
         Try
+            StopMovie()
 
             ' A later entry exists only when the index is below Count - 1. After a new change is
             ' recorded, this is false until another undo.
