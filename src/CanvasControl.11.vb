@@ -575,6 +575,14 @@ Partial Public Class CanvasControl
                 RedrawAll(MyCurrentGraphObject)
             Case "CircularPatternSelectCenter"
                 SetCircularPatternCenter(ClickPoint())
+            Case "AddHole", "AddGraphic", "AddUnderlay"
+                PickChildGraphic(ObjectUnderMouse())
+            Case "RemoveHole", "RemoveGraphic"
+                ReleaseChildGraphic()
+            Case "RemoveUnderlay"
+                RemoveUnderlay(ObjectUnderMouse())
+            Case "ReverseInsideOutside"
+                ReverseInsideOutsideOrder(ObjectUnderMouse())
         End Select
     End Sub
 

@@ -21,6 +21,14 @@ Public Class StitchGenerationTests
         Type.GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Args})
     End Sub
 
+    ' A left click on the canvas at design point (X, Y), as the mouse gives it.
+    Private Sub ClickAt(Canvas As CanvasControl, X As Single, Y As Single)
+        Dim Args As New MouseEventArgs(MouseButtons.Left, 1, CInt(Canvas.CanvasStartX + X * Canvas.CurrentZoomValue), CInt(Canvas.CanvasStartY + Y * Canvas.CurrentZoomValue), 0)
+        For Each Name In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            Raise(Canvas, GetType(Control), Name, Args)
+        Next
+    End Sub
+
     ' G alone selected, and its grid row Name given Value as the user enters it.
     Private Sub SetProperty(G As GraphicOject, Name As String, Value As Object)
         Dim Canvas = StartUp.MyNewCurrentDocument.MyCanvasControl
@@ -109,15 +117,15 @@ Public Class StitchGenerationTests
         SetProperty(G, "LockAtStart", True)
         SetProperty(G, "LockAtEnd", True)
         StartUp.MyTopForm.AddUnderlayMenu.PerformClick()
-        Canvas.PickChildGraphic(0)
-        Canvas.PickChildGraphic(1)
+        ClickAt(Canvas, 150, 0)
+        ClickAt(Canvas, 150, 50)
         Assert.Equal(1, Canvas.MyGraphicObjects.Count)
         Dim S = Rounded(G.StichLinePoints)
         Assert.Equal({New PointF(0, 50), New PointF(10, 50), New PointF(0, 50), New PointF(10, 50), New PointF(0, 50), New PointF(30, 50)}, S.Take(6))
         Assert.Equal({New PointF(300, 0), New PointF(290, 0), New PointF(300, 0), New PointF(290, 0), New PointF(300, 0)}, S.Skip(S.Count - 5))
 
         StartUp.MyTopForm.RemoveUnderlayMenu.PerformClick()
-        Canvas.RemoveUnderlay(0)
+        ClickAt(Canvas, 150, 0)
         Assert.Equal(11 + 8, G.StichLinePoints.Count)
         Assert.Empty(G.ChildGraphic)
     End Sub
@@ -187,7 +195,7 @@ Public Class StitchGenerationTests
         Assert.Equal({New PointF(0, 10), New PointF(0, -30)}, Rounded(G.StichLinePoints.Take(2)))
         StartUp.MyTopForm.SwapInsideOutsideSatinLineMenu.PerformClick()
         Assert.Equal("ReverseInsideOutside", Canvas.CurrentMode)
-        Canvas.ReverseInsideOutsideOrder(0)
+        ClickAt(Canvas, 150, 0)
         Assert.Equal({New PointF(0, -30), New PointF(0, 10)}, Rounded(G.StichLinePoints.Take(2)))
         Assert.Equal({-30.0F, -10.0F}, {G.SatinWidthInside, G.SatinWidthOutside})
     End Sub
@@ -205,12 +213,12 @@ Public Class StitchGenerationTests
         Assert.Contains(G.StichLinePoints, Function(P) P.X > 82 And P.X < 118 And P.Y > 82 And P.Y < 118)
 
         StartUp.MyTopForm.AddHoleToolStripMenu.PerformClick()
-        Canvas.PickChildGraphic(0)
+        ClickAt(Canvas, 100, 0)
         Assert.StartsWith("Add Hole: now", StartUp.MyTopForm.InstructionStatusBar.Text)
-        Canvas.PickChildGraphic(1)
+        ClickAt(Canvas, 80, 100)
         StartUp.MyTopForm.AddGraphicMenu.PerformClick()
-        Canvas.PickChildGraphic(0)
-        Canvas.PickChildGraphic(1)
+        ClickAt(Canvas, 100, 0)
+        ClickAt(Canvas, 260, 75)
         Assert.Equal(1, Canvas.MyGraphicObjects.Count)
         Assert.DoesNotContain(G.StichLinePoints, Function(P) P.X > 82 And P.X < 118 And P.Y > 82 And P.Y < 118)
         Assert.Contains(G.StichLinePoints, Function(P) P.X > 240 And P.Y > 50 And P.Y < 100)
@@ -224,8 +232,7 @@ Public Class StitchGenerationTests
 
         ' Remove Hole: the hole under the mouse becomes an object again.
         StartUp.MyTopForm.RemoveHoleToolStripMenu.PerformClick()
-        Canvas.CurrentMousePoint = New PointF(Canvas.CanvasStartX + 100 * Canvas.CurrentZoomValue, Canvas.CanvasStartY + 100 * Canvas.CurrentZoomValue)
-        Canvas.ReleaseChildGraphic()
+        ClickAt(Canvas, 100, 100)
         Assert.Equal(2, Canvas.MyGraphicObjects.Count)
         Assert.False(Canvas.MyGraphicObjects(1).IsHole)
         Assert.Contains(G.StichLinePoints, Function(P) P.X > 82 And P.X < 118 And P.Y > 82 And P.Y < 118)
@@ -238,8 +245,8 @@ Public Class StitchGenerationTests
         Draw(Canvas, True, New PointF(80, 80), New PointF(120, 80), New PointF(120, 120), New PointF(80, 120))
         SetProperty(G, "Type", "Fill")
         StartUp.MyTopForm.AddHoleToolStripMenu.PerformClick()
-        Canvas.PickChildGraphic(0)
-        Canvas.PickChildGraphic(1)
+        ClickAt(Canvas, 100, 0)
+        ClickAt(Canvas, 80, 100)
         SetProperty(G, "EditFillOrder", "Manual")
         Assert.Equal(0, G.StitchLineInfo(0).SectionID)
         G.CurrentTopOfGridItem = G.SectionOrdering.Count
