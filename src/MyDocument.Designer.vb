@@ -221,7 +221,7 @@ Partial Class MyDocument
         Me.MyCanvasControl.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.MyCanvasControl.AutoSize = True
+        Me.MyCanvasControl.AutoSize = False
         Me.MyCanvasControl.BackColor = System.Drawing.SystemColors.ControlLightLight
         Me.MyCanvasControl.Location = New System.Drawing.Point(3, 3)
         Me.MyCanvasControl.Name = "MyCanvasControl"
