@@ -592,4 +592,162 @@ Partial Public Class TopForm
         SelectingItems()
     End Sub
 
+#Region "Engineering: lettering fonts"
+
+    ' A letter of a lettering font is an "EmbroideryFont" object whose ChildGraphic holds its
+    ' strokes; a font (.ewlet) is a document of letters. These items show only in EngineeringMode.
+
+    ''' <summary>
+    ''' The selected objects, in their order, become the strokes of one new selected letter at the
+    ''' end of the document. Its LetterID is then set in the property grid.
+    ''' </summary>
+    Private Sub AddFontToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddFontToolStripMenuItem.Click
+        Try
+            Dim Letter As New GraphicOject
+            Letter.InitializeComponents()
+            Letter.SetToDefaults()
+            Letter.TypeOfStichLine = "EmbroideryFont"
+            For I As Integer = MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1 To 0 Step -1
+                If MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Item(I).Selected Then
+                    MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Item(I).Selected = False
+                    Letter.ChildGraphic.Insert(0, MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Item(I))
+                    MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.RemoveAt(I)
+                End If
+            Next
+            If Letter.ChildGraphic.Count = 0 Then Exit Sub
+            Letter.Selected = True
+            MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(Letter)
+            MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Opens copies of the first selected letter's strokes in a new document. The letter's ID is
+    ''' kept in LetterIDBeingModified, and EditingLetter spares the new document the save prompt.
+    ''' </summary>
+    Private Sub EditSelectedLetterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EditSelectedLetterToolStripMenuItem.Click
+        Try
+            For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" Then
+                    LetterIDBeingModified = CInt(Letter.ID)
+                    CreateNewDocument()
+                    MyNewCurrentDocument.EditingLetter = True
+                    MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects = CopyOfStrokes(Letter.ChildGraphic)
+                    MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+                    SelectingItems()
+                    Exit For
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Run from the document Edit Selected Letter opened: copies of its objects replace the
+    ''' strokes of the letter being modified, still selected in its own document.
+    ''' </summary>
+    Private Sub SaveEditsToSelectedLetterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveEditsToSelectedLetterToolStripMenuItem.Click
+        Try
+            If Not MyNewCurrentDocument.EditingLetter Then Exit Sub
+            For Each FontDocument As MyDocument In MdiChildren
+                For Each Letter In FontDocument.MyCanvasControl.MyGraphicObjects
+                    If Not FontDocument.EditingLetter And Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" And CInt(Letter.ID) = LetterIDBeingModified Then
+                        Letter.ChildGraphic = CopyOfStrokes(MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects)
+                        FontDocument.MyCanvasControl.UpdateUndoBuffer()
+                        FontDocument.DocumentStatus = "Changed"
+                        Exit Sub
+                    End If
+                Next
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Function CopyOfStrokes(Strokes As List(Of GraphicOject)) As List(Of GraphicOject)
+        CopyOfStrokes = MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(Strokes)
+        For Each Stroke In CopyOfStrokes
+            Stroke.Selected = False
+            Stroke.InitializeComponents()
+            For Each Child In Stroke.ChildGraphic
+                Child.InitializeComponents()
+            Next
+        Next
+    End Function
+
+    ''' <summary>
+    ''' Copies pile up when one stroke is taken into a letter twice, e.g. a Paste at Same Location
+    ''' left on its original before Add Font, and the letter is then sewn twice over. In every
+    ''' letter, a stroke with the stitch type and path points of an earlier stroke is removed.
+    ''' </summary>
+    Private Sub CleanLettersOfMultipleChildObjectsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CleanLettersOfMultipleChildObjectsToolStripMenuItem.Click
+        Try
+            For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If Letter.TypeOfStichLine = "EmbroideryFont" Then
+                    For I As Integer = Letter.ChildGraphic.Count - 1 To 1 Step -1
+                        For J As Integer = 0 To I - 1
+                            If Letter.ChildGraphic(J).TypeOfStichLine = Letter.ChildGraphic(I).TypeOfStichLine And Letter.ChildGraphic(J).PathPoints.SequenceEqual(Letter.ChildGraphic(I).PathPoints) Then
+                                Letter.ChildGraphic.RemoveAt(I)
+                                Exit For
+                            End If
+                        Next
+                    Next
+                End If
+            Next
+            MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The last stroke of each selected letter ends with lock stitches.
+    ''' </summary>
+    Private Sub AddLockToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddLockToolStripMenuItem.Click
+        Try
+            For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" Then Letter.ChildGraphic.Last.LockAtEnd = True
+            Next
+            MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Lettering places the next letter TextEndOffset after this letter's last stitch, so the
+    ''' offset is how far the letter's stitches reach to the right of that stitch.
+    ''' </summary>
+    Private Sub SetEndOffsetToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SetEndOffsetToolStripMenuItem1.Click
+        Try
+            For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" Then
+                    Letter.TextEndOffset = CInt(Letter.ChildGraphic.SelectMany(Function(Stroke) Stroke.StichLinePoints).Max(Function(P) P.X) - Letter.ChildGraphic.Last.StichLinePoints.Last.X)
+                End If
+            Next
+            MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The strokes of every selected letter take the stitch length of the first selected object
+    ''' and get stitches added to their long lines.
+    ''' </summary>
+    Private Sub SetAddStichesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetAddStichesToolStripMenuItem.Click
+        Try
+            Dim Length As Single = MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.First(Function(G) G.Selected).StichLength
+            For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" Then
+                    For Each Stroke In Letter.ChildGraphic
+                        Stroke.StichLength = Length
+                        Stroke.AddStitchesToLines = True
+                    Next
+                End If
+            Next
+            MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#End Region
+
 End Class

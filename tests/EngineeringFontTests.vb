@@ -1,0 +1,170 @@
+Imports System.ComponentModel
+Imports System.Reflection
+
+' The Engineering menu (issue 12): building and editing lettering fonts (.ewlet) in EngineeringMode.
+Public Class EngineeringFontTests
+    Implements IDisposable
+
+    Private ReadOnly Canvas As CanvasControl
+
+    Public Sub New()
+        Security.EngineeringMode = True
+        Canvas = NewDocument().MyCanvasControl
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Security.EngineeringMode = False
+    End Sub
+
+    ' A selected AsDrawnSingle stroke through the points (X, Y, X, Y, ...) in the current
+    ' document, with its stitches made.
+    Private Function AddStroke(ParamArray XY As Single()) As GraphicOject
+        Dim Stroke As New GraphicOject
+        Stroke.InitializeComponents()
+        Stroke.SetToDefaults()
+        Stroke.TypeOfStichLine = "AsDrawnSingle"
+        For I = 0 To XY.Length - 1 Step 2
+            Stroke.PathPoints.Add(New PointF(XY(I), XY(I + 1)))
+            Stroke.PointTypes.Add("EndPoint")
+            Stroke.NodeSnaps.Add(New NodeSnapsClass)
+        Next
+        Stroke.Selected = True
+        ' The flattened path is what the canvas drawing (issue 4) builds before the stitches.
+        Stroke.MainPathFlattened.AddLines(Stroke.PathPoints.ToArray)
+        StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(Stroke)
+        StartUp.MyNewCurrentDocument.MyCanvasControl.CreateTheStiches(Stroke)
+        Return Stroke
+    End Function
+
+    ' Add Font over new strokes, with nothing else selected.
+    Private Function AddLetter(ParamArray Strokes As Single()()) As GraphicOject
+        For Each G In Canvas.MyGraphicObjects
+            G.Selected = False
+        Next
+        For Each XY In Strokes
+            AddStroke(XY)
+        Next
+        StartUp.MyTopForm.AddFontToolStripMenuItem.PerformClick()
+        Return Canvas.MyGraphicObjects.Last
+    End Function
+
+    ' A property grid row changed by the user, handed to the document as its grid does.
+    Private Sub ChangeProperty(Document As MyDocument, Name As String, Value As Object)
+        GetType(MyDocument).GetMethod("PropertyGrid1_PropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(Document, {Document.PropertyGrid1, New PropertyValueChangedEventArgs(New Row(Name, Value), Nothing)})
+    End Sub
+
+    Private Class Row
+        Inherits GridItem
+        Private ReadOnly RowName As String, RowValue As Object
+        Public Sub New(Name As String, Value As Object)
+            RowName = Name
+            RowValue = Value
+        End Sub
+        Public Overrides ReadOnly Property PropertyDescriptor As PropertyDescriptor
+            Get
+                Return TypeDescriptor.CreateProperty(GetType(GraphicOject), RowName, GetType(Object))
+            End Get
+        End Property
+        Public Overrides ReadOnly Property Value As Object
+            Get
+                Return RowValue
+            End Get
+        End Property
+        Public Overrides ReadOnly Property Label As String
+            Get
+                Return RowName
+            End Get
+        End Property
+        Public Overrides ReadOnly Property GridItems As GridItemCollection
+            Get
+                Return Nothing
+            End Get
+        End Property
+        Public Overrides ReadOnly Property GridItemType As GridItemType
+            Get
+                Return GridItemType.Property
+            End Get
+        End Property
+        Public Overrides ReadOnly Property Parent As GridItem
+            Get
+                Return Nothing
+            End Get
+        End Property
+        Public Overrides Function [Select]() As Boolean
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub AFontOfTwoLettersIsBuiltEditedSavedAndLaysOutAB()
+        Dim FontDocument = StartUp.MyNewCurrentDocument
+        Dim A = AddLetter({0, 0, 40, -100, 80, 0})
+        A.LetterID = "A"
+        Dim B = AddLetter({0, 0, 0, -100, 50, -100})
+        B.LetterID = "B"
+        Assert.Equal(2, Canvas.MyGraphicObjects.Count)
+        Assert.Equal("EmbroideryFont", B.TypeOfStichLine)
+
+        ' A's stroke opens in a letter document, which gets the cross bar, drawn right to left.
+        B.Selected = False
+        A.Selected = True
+        StartUp.MyTopForm.EditSelectedLetterToolStripMenuItem.PerformClick()
+        Dim LetterDocument = StartUp.MyNewCurrentDocument
+        Assert.True(LetterDocument.EditingLetter)
+        Assert.Equal(80, LetterDocument.MyCanvasControl.MyGraphicObjects.Single.PathPoints.Last.X)
+        AddStroke(60, -50, 20, -50)
+        StartUp.MyTopForm.SaveEditsToSelectedLetterToolStripMenuItem.PerformClick()
+        Assert.Equal(2, A.ChildGraphic.Count)
+        LetterDocument.Close()
+
+        ' A ends at X 20 but reaches X 80, so the next letter starts 60 after A's last stitch.
+        StartUp.MyNewCurrentDocument = FontDocument
+        StartUp.MyTopForm.SetEndOffsetToolStripMenuItem1.PerformClick()
+        Assert.Equal(60, A.TextEndOffset)
+        Dim FontFile = Path.Combine(TestHost.TempFolder, "Font.ewlet")
+        Assert.True(StartUp.MyTopForm.Save(FontFile))
+
+        Dim LetteringDocument = NewDocument()
+        Dim Lettering = AddStroke(0, 0, 1000, 0)
+        Lettering.TypeOfStichLine = "Lettering"
+        ChangeProperty(LetteringDocument, "LetteringFilename", FontFile)
+        ChangeProperty(LetteringDocument, "LetteringText", "AB")
+        Assert.Equal({"A", "B"}, Lettering.ChildGraphic.Select(Function(Letter) Letter.LetterID))
+        Assert.Equal(60, Lettering.ChildGraphic(0).TextEndOffset)
+        Assert.Equal(3, Lettering.ChildGraphic(0).ChildGraphic(0).StichLinePoints.Count)
+    End Sub
+
+    <Fact>
+    Public Sub CleanLettersDropsAStrokeThatCopiesAnEarlierOneInEveryLetter()
+        Dim Letter = AddLetter({0, 0, 40, -100}, {0, 0, 40, -100}, {40, -100, 80, 0})
+        Letter.Selected = False
+        StartUp.MyTopForm.CleanLettersOfMultipleChildObjectsToolStripMenuItem.PerformClick()
+        Assert.Equal(2, Letter.ChildGraphic.Count)
+        Assert.Equal(80, Letter.ChildGraphic.Last.PathPoints.Last.X)
+    End Sub
+
+    <Fact>
+    Public Sub EndLockLastChildLocksOnlyTheLastStrokeOfSelectedLetters()
+        Dim Other = AddLetter({0, 0, 10, 0}, {10, 0, 20, 0})
+        Dim Letter = AddLetter({0, 0, 40, -100}, {40, -100, 80, 0})
+        StartUp.MyTopForm.AddLockToolStripMenuItem.PerformClick()
+        Assert.True(Letter.ChildGraphic.Last.LockAtEnd)
+        Assert.False(Letter.ChildGraphic.First.LockAtEnd)
+        Assert.False(Other.ChildGraphic.Last.LockAtEnd)
+    End Sub
+
+    <Fact>
+    Public Sub SetStitchLengthGivesTheStrokesTheFirstSelectedObjectsLength()
+        Dim Source = AddStroke(0, 50, 10, 50)
+        Source.StichLength = 12
+        Dim Letter = AddLetter({0, 0, 100, 0}, {100, 0, 100, -100})
+        Source.Selected = True
+        StartUp.MyTopForm.SetAddStichesToolStripMenuItem.PerformClick()
+        For Each Stroke In Letter.ChildGraphic
+            Assert.Equal(12, Stroke.StichLength)
+            Assert.True(Stroke.AddStitchesToLines)
+        Next
+    End Sub
+
+End Class
