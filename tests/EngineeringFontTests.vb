@@ -17,7 +17,7 @@ Public Class EngineeringFontTests
     End Sub
 
     ' A selected AsDrawnSingle stroke through the points (X, Y, X, Y, ...) in the current
-    ' document, with its stitches made.
+    ' document; its stitches come with the next redraw.
     Private Function AddStroke(ParamArray XY As Single()) As GraphicOject
         Dim Stroke As New GraphicOject
         Stroke.InitializeComponents()
@@ -29,10 +29,7 @@ Public Class EngineeringFontTests
             Stroke.NodeSnaps.Add(New NodeSnapsClass)
         Next
         Stroke.Selected = True
-        ' The flattened path is what the canvas drawing (issue 4) builds before the stitches.
-        Stroke.MainPathFlattened.AddLines(Stroke.PathPoints.ToArray)
         StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(Stroke)
-        StartUp.MyNewCurrentDocument.MyCanvasControl.CreateTheStiches(Stroke)
         Return Stroke
     End Function
 
@@ -130,9 +127,13 @@ Public Class EngineeringFontTests
         Lettering.TypeOfStichLine = "Lettering"
         ChangeProperty(LetteringDocument, "LetteringFilename", FontFile)
         ChangeProperty(LetteringDocument, "LetteringText", "AB")
-        Assert.Equal({"A", "B"}, Lettering.ChildGraphic.Select(Function(Letter) Letter.LetterID))
-        Assert.Equal(60, Lettering.ChildGraphic(0).TextEndOffset)
-        Assert.Equal(3, Lettering.ChildGraphic(0).ChildGraphic(0).StichLinePoints.Count)
+        ' The change's undo step redraws the object, which lays the text along its line: A's
+        ' three and two stitches, then B's three moved to start at X 80.
+        Assert.Equal(8, Lettering.StichLinePoints.Count)
+        Assert.Equal(20, Lettering.StichLinePoints(4).X, 3)
+        Assert.Equal(80, Lettering.StichLinePoints(5).X, 3)
+        Assert.Equal(130, Lettering.StichLinePoints(7).X, 3)
+        Assert.Equal(-100, Lettering.StichLinePoints(7).Y, 3)
     End Sub
 
     <Fact>
