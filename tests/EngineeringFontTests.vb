@@ -16,8 +16,8 @@ Public Class EngineeringFontTests
         Security.EngineeringMode = False
     End Sub
 
-    ' A selected AsDrawnSingle stroke through the points (X, Y, X, Y, ...) in the current
-    ' document; its stitches come with the next redraw.
+    ' An AsDrawnSingle stroke through the points (X, Y, X, Y, ...) in the current document,
+    ' selected as a click on its thumbnail row does; its stitches come with the next redraw.
     Private Function AddStroke(ParamArray XY As Single()) As GraphicOject
         Dim Stroke As New GraphicOject
         Stroke.InitializeComponents()
@@ -28,8 +28,8 @@ Public Class EngineeringFontTests
             Stroke.PointTypes.Add("EndPoint")
             Stroke.NodeSnaps.Add(New NodeSnapsClass)
         Next
-        Stroke.Selected = True
         StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(Stroke)
+        StartUp.MyNewCurrentDocument.MyCanvasControl.SelectItems(StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1)
         Return Stroke
     End Function
 
@@ -45,63 +45,27 @@ Public Class EngineeringFontTests
         Return Canvas.MyGraphicObjects.Last
     End Function
 
-    ' A property grid row changed by the user, handed to the document as its grid does.
-    Private Sub ChangeProperty(Document As MyDocument, Name As String, Value As Object)
-        GetType(MyDocument).GetMethod("PropertyGrid1_PropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).
-            Invoke(Document, {Document.PropertyGrid1, New PropertyValueChangedEventArgs(New Row(Name, Value), Nothing)})
+    ' The selected object's property grid row of that name set to Value, as the grid commits it.
+    Private Sub Change(Name As String, Value As Object)
+        Dim Grid = StartUp.MyNewCurrentDocument.PropertyGrid1
+        Dim Item = Grid.SelectedGridItem
+        While Item.Parent IsNot Nothing : Item = Item.Parent : End While
+        Item = (From Category In Item.GridItems.Cast(Of GridItem)() From r In Category.GridItems.Cast(Of GridItem)() Where r.Label = Name Select r).Single()
+        Dim Old = Item.Value
+        Item.PropertyDescriptor.SetValue(Grid.SelectedObject, Value)
+        GetType(PropertyGrid).GetMethod("OnPropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {New PropertyValueChangedEventArgs(Item, Old)})
     End Sub
-
-    Private Class Row
-        Inherits GridItem
-        Private ReadOnly RowName As String, RowValue As Object
-        Public Sub New(Name As String, Value As Object)
-            RowName = Name
-            RowValue = Value
-        End Sub
-        Public Overrides ReadOnly Property PropertyDescriptor As PropertyDescriptor
-            Get
-                Return TypeDescriptor.CreateProperty(GetType(GraphicOject), RowName, GetType(Object))
-            End Get
-        End Property
-        Public Overrides ReadOnly Property Value As Object
-            Get
-                Return RowValue
-            End Get
-        End Property
-        Public Overrides ReadOnly Property Label As String
-            Get
-                Return RowName
-            End Get
-        End Property
-        Public Overrides ReadOnly Property GridItems As GridItemCollection
-            Get
-                Return Nothing
-            End Get
-        End Property
-        Public Overrides ReadOnly Property GridItemType As GridItemType
-            Get
-                Return GridItemType.Property
-            End Get
-        End Property
-        Public Overrides ReadOnly Property Parent As GridItem
-            Get
-                Return Nothing
-            End Get
-        End Property
-        Public Overrides Function [Select]() As Boolean
-            Return True
-        End Function
-    End Class
 
     <Fact>
     Public Sub AFontOfTwoLettersIsBuiltEditedSavedAndLaysOutAB()
         Dim FontDocument = StartUp.MyNewCurrentDocument
         Dim A = AddLetter({0, 0, 40, -100, 80, 0})
-        A.LetterID = "A"
+        Change("LetterID", "A")
         Dim B = AddLetter({0, 0, 0, -100, 50, -100})
-        B.LetterID = "B"
+        Change("LetterID", "B")
         Assert.Equal(2, Canvas.MyGraphicObjects.Count)
         Assert.Equal("EmbroideryFont", B.TypeOfStichLine)
+        Assert.Equal("A", A.LetterID)
 
         ' A's stroke opens in a letter document, which gets the cross bar, drawn right to left.
         B.Selected = False
@@ -124,9 +88,9 @@ Public Class EngineeringFontTests
 
         Dim LetteringDocument = NewDocument()
         Dim Lettering = AddStroke(0, 0, 1000, 0)
-        Lettering.TypeOfStichLine = "Lettering"
-        ChangeProperty(LetteringDocument, "LetteringFilename", FontFile)
-        ChangeProperty(LetteringDocument, "LetteringText", "AB")
+        Change("Type", "Lettering")
+        Change("LetteringFilename", FontFile)
+        Change("LetteringText", "AB")
         ' The change's undo step redraws the object, which lays the text along its line: A's
         ' three and two stitches, then B's three moved to start at X 80.
         Assert.Equal(8, Lettering.StichLinePoints.Count)
