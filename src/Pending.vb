@@ -4,11 +4,6 @@ Imports System.Drawing.Drawing2D
 
 Partial Public Class CanvasControl
 
-    ' Issue 5: canvas mouse input
-    Public Function IsOverWhichCurveAndHandle(Canvas As CanvasControl, ByRef Curve As Integer, ByRef ChildCurve As Integer, ByRef Handle As Integer, ByRef IsChild As Boolean) As Boolean
-        Throw New NotImplementedException("Issue 5: IsOverWhichCurveAndHandle")
-    End Function
-
     ' Issue 6: point and path tools
     Public Sub ReversePointOrder(Index As Integer)
         Throw New NotImplementedException("Issue 6: ReversePointOrder")
@@ -64,15 +59,6 @@ End Class
 
 Partial Public Class TopForm
 
-    ' Issue 5: canvas mouse input
-    Public Sub LineColumnButtonMode()
-        Throw New NotImplementedException("Issue 5: LineColumnButtonMode")
-    End Sub
-
-    Public Sub CurveColumnButtonMode()
-        Throw New NotImplementedException("Issue 5: CurveColumnButtonMode")
-    End Sub
-
     ' Issue 6: point and path tools
     Public Sub AddLineAfter()
         Throw New NotImplementedException("Issue 6: AddLineAfter")
@@ -91,40 +77,5 @@ Partial Public Class TopForm
         Throw New NotImplementedException("Issue 7: ScaleUsingTwoPoints")
     End Sub
 
-    ' Issue 10: files
-    Public Sub ExportDSTFile(MyGraphicObjects As List(Of GraphicOject), FileName As String)
-        Throw New NotImplementedException("Issue 10: ExportDSTFile")
-    End Sub
-
 End Class
 
-' Issue 9: dialogs
-Public Class LicenseKeyForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: LicenseKeyForm")
-    End Sub
-End Class
-
-Public Class EditJumpsForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: EditJumpsForm")
-    End Sub
-End Class
-
-Public Class LetteringSpacingForm
-    Inherits Form
-    Public Sub New()
-        Throw New NotImplementedException("Issue 9: LetteringSpacingForm")
-    End Sub
-End Class
-
-' Issue 10: files
-Namespace Global.PesfileModule
-    Public Class PesFile
-        Public Sub New(FileName As String)
-            Throw New NotImplementedException("Issue 10: PesFile")
-        End Sub
-    End Class
-End Namespace

@@ -205,6 +205,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property JumpAnchorPointsStep1() As String
+            Get
+                Return ResourceManager.GetString("JumpAnchorPointsStep1", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property LineCreateStep1() As String
             Get
                 Return ResourceManager.GetString("LineCreateStep1", Culture)
@@ -286,6 +292,12 @@ Namespace My.Resources
         Friend ReadOnly Property PasteAtClick() As String
             Get
                 Return ResourceManager.GetString("PasteAtClick", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property PasteStitchesAtClick() As String
+            Get
+                Return ResourceManager.GetString("PasteStitchesAtClick", Culture)
             End Get
         End Property
 
