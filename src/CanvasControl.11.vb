@@ -193,6 +193,9 @@ Partial Public Class CanvasControl
             Select Case CurrentMode
                 ' These modes take no action on right release; only the pan flag is cleared below.
                 Case "SpacePointsEquallyVertically", "SpacePointsEquallyHorizontally", "SpacePointsEquallyBoth"
+                ' curve and object tools: the right click spaces the picked curves.
+                Case "SpaceCurveEquallyVertical", "SpaceCurveEquallyHorizontal", "SpaceCurveEquallyBoth"
+                    SpaceCurvesEqually()
                 Case "Creating"
                     'Allow right mouse clicking on graphics object undo points
                     Dim MyContextStrip As ContextMenuStrip = New ContextMenuStrip
@@ -537,6 +540,9 @@ Partial Public Class CanvasControl
                 If MoveActivated Then PanCanvasWithMouse(New PointF(e.X, e.Y))
             Case "Moving"
                 If MoveActivated Then MoveSelectedObjectsWithMouse()
+            ' curve and object tools
+            Case "FreeRotate", "ScaleUsingTwoPoints"
+                TwoPointToolMove(ClickPoint())
         End Select
     End Sub
 
@@ -575,6 +581,26 @@ Partial Public Class CanvasControl
                 RedrawAll(MyCurrentGraphObject)
             Case "CircularPatternSelectCenter"
                 SetCircularPatternCenter(ClickPoint())
+            ' curve and object tools
+            Case "AlignCurveInX", "AlignCurveInY", "AlignCurveInXY", "AlignCurveToGrid"
+                AlignCurves()
+                RedrawJustObjects()
+            Case "MirrorCurveInX", "MirrorCurveInY"
+                MirrorCurve()
+                RedrawJustObjects()
+            Case "SpaceCurveEquallyVertical", "SpaceCurveEquallyHorizontal", "SpaceCurveEquallyBoth"
+                PickCurveToSpace()
+            Case "MirrorCurveAboutTwoPoints"
+                MirrorAboutTwoPointsClick(ClickPoint())
+            Case "Rotate"
+                RotateSelectedObjects(StartUp.AppSettings.Defaults.RotationAngle, ClickPoint())
+                UpdateUndoBuffer()
+            Case "Scale"
+                ScaleAtClick()
+            Case "FreeRotate", "ScaleUsingTwoPoints"
+                TwoPointToolClick(ClickPoint())
+            Case "OffsetCurve"
+                OffsetCurveClick(ClickPoint())
         End Select
     End Sub
 

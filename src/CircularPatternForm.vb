@@ -126,7 +126,7 @@ Public Class CircularPatternForm
             ' Centre mode derives radius and start angle back from the same two points. Graphic
             ' (100, 50) and centre (60, 50) give radius 40 and start angle 0.
             RadiusTextBox.Text = Format(((Val(GraphicXTextBox.Text) - Val(XTextBox.Text)) ^ 2 + (Val(GraphicYTextBox.Text) - Val(YTextBox.Text)) ^ 2) ^ 0.5, "0")
-            StartAngleTextBox.Text = Format((Math.Atan2(Val(GraphicYTextBox.Text) - Val(YTextBox.Text), Val(GraphicXTextBox.Text - Val(XTextBox.Text))) / (2 * Math.PI)) * 360, "0")
+            StartAngleTextBox.Text = Format((Math.Atan2(Val(GraphicYTextBox.Text) - Val(YTextBox.Text), Val(GraphicXTextBox.Text) - Val(XTextBox.Text)) / (2 * Math.PI)) * 360, "0")
 
         End If
 
@@ -151,8 +151,8 @@ Public Class CircularPatternForm
             ' Copy k is turned by k times AngleBetween. Number 6 with AngleBetween 60 gives 60,
             ' 120, 180, 240 and 300.
             MyAngle = MyAngle + Val(AngleBetweenTextBox.Text)
-            For Att As Integer = 0 To TopForm.MyCutCopyPasteGraphic.Count - 1
-                NewGraphicObject = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(TopForm.MyCutCopyPasteGraphic(Att))
+            For Att As Integer = 0 To StartUp.MyTopForm.MyCutCopyPasteGraphic.Count - 1
+                NewGraphicObject = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(StartUp.MyTopForm.MyCutCopyPasteGraphic(Att))
                 NewGraphicObject.InitializeComponents()
                 If NewGraphicObject.TypeOfStichLine = "Fill" Then
                     NewGraphicObject.Angle += MyAngle

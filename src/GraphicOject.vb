@@ -378,7 +378,11 @@ End Enum
     Public SnapDistance As Single = 10
 End Class
 
+' Number counts the original; X and Y are the step between copies, Y shown upward as the dialogs show it.
 <Serializable()> Public Class LinearPatternSettings
+    Public Number As Integer = 3
+    Public X As Single = 100
+    Public Y As Single = 0
 End Class
 
 ' ArcOrCenter: 0 = around an arc from the graphic's centre, 1 = around the centre X, Y.

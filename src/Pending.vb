@@ -13,15 +13,6 @@ Partial Public Class CanvasControl
         Throw New NotImplementedException("Issue 6: JoinTheseTwoCurves")
     End Sub
 
-    ' Issue 7: curve and object tools
-    Public Sub GetMaxRectangle(ByRef MyMaxRec As RectangleF)
-        Throw New NotImplementedException("Issue 7: GetMaxRectangle")
-    End Sub
-
-    Public Sub GetCopyPasteGraphicMaxRectangle(ByRef MyMaxRec As RectangleF)
-        Throw New NotImplementedException("Issue 7: GetCopyPasteGraphicMaxRectangle")
-    End Sub
-
     ' Issue 8: stitch generation
     Public Sub OffsetGraphic(Graphic As GraphicOject)
         Throw New NotImplementedException("Issue 8: OffsetGraphic")
@@ -66,15 +57,6 @@ Partial Public Class TopForm
 
     Public Sub AddCurveAfter()
         Throw New NotImplementedException("Issue 6: AddCurveAfter")
-    End Sub
-
-    ' Issue 7: curve and object tools
-    Public Sub FreeRotate()
-        Throw New NotImplementedException("Issue 7: FreeRotate")
-    End Sub
-
-    Public Sub ScaleUsingTwoPoints()
-        Throw New NotImplementedException("Issue 7: ScaleUsingTwoPoints")
     End Sub
 
 End Class

@@ -483,6 +483,7 @@ Partial Public Class TopForm
         PasteStitchesToNewPathAtMouseClickMenu.Checked = False
         SwapInsideOutsideSatinLineMenu.Checked = False
         AlignPointToGridMenu.Checked = False
+        OffsetCurveMenu.Checked = False
         If Not IsNothing(MyNewCurrentDocument) Then MyNewCurrentDocument.MyCanvasControl.StopMovie()
     End Sub
 

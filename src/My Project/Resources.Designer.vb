@@ -163,6 +163,24 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property FreeRotateStep1() As String
+            Get
+                Return ResourceManager.GetString("FreeRotateStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property FreeRotateStep2() As String
+            Get
+                Return ResourceManager.GetString("FreeRotateStep2", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property FreeRotateStep3() As String
+            Get
+                Return ResourceManager.GetString("FreeRotateStep3", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property ImageStep1() As String
             Get
                 Return ResourceManager.GetString("ImageStep1", Culture)
@@ -211,9 +229,27 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property LinearPatternMode() As String
+            Get
+                Return ResourceManager.GetString("LinearPatternMode", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property LineCreateStep1() As String
             Get
                 Return ResourceManager.GetString("LineCreateStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MirrorCurveAboutTwoPointsStep1() As String
+            Get
+                Return ResourceManager.GetString("MirrorCurveAboutTwoPointsStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MirrorCurveAboutTwoPointsStep2() As String
+            Get
+                Return ResourceManager.GetString("MirrorCurveAboutTwoPointsStep2", Culture)
             End Get
         End Property
 
@@ -268,6 +304,18 @@ Namespace My.Resources
         Friend ReadOnly Property MoveStep1() As String
             Get
                 Return ResourceManager.GetString("MoveStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property OffsetCurveStep1() As String
+            Get
+                Return ResourceManager.GetString("OffsetCurveStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property OffsetCurveStep2() As String
+            Get
+                Return ResourceManager.GetString("OffsetCurveStep2", Culture)
             End Get
         End Property
 
@@ -343,6 +391,24 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property ScaleUsingTwoPointsStep1() As String
+            Get
+                Return ResourceManager.GetString("ScaleUsingTwoPointsStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ScaleUsingTwoPointsStep2() As String
+            Get
+                Return ResourceManager.GetString("ScaleUsingTwoPointsStep2", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property ScaleUsingTwoPointsStep3() As String
+            Get
+                Return ResourceManager.GetString("ScaleUsingTwoPointsStep3", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property SectionStartingPath() As String
             Get
                 Return ResourceManager.GetString("SectionStartingPath", Culture)
@@ -352,6 +418,12 @@ Namespace My.Resources
         Friend ReadOnly Property SelectStep1() As String
             Get
                 Return ResourceManager.GetString("SelectStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property SpaceCurveEquallyStep1() As String
+            Get
+                Return ResourceManager.GetString("SpaceCurveEquallyStep1", Culture)
             End Get
         End Property
 
