@@ -191,8 +191,10 @@ Partial Public Class CanvasControl
         'RightMouse click subroutine. Behavior of right mouse click depends on the current mode
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Select Case CurrentMode
-                ' These modes take no action on right release; only the pan flag is cleared below.
+                ' point and path tools: the right release spaces the picked points; after a pan it
+                ' does nothing.
                 Case "SpacePointsEquallyVertically", "SpacePointsEquallyHorizontally", "SpacePointsEquallyBoth"
+                    If Not RightMousePanJustOccured Then SpacePickedPoints()
                 Case "Creating"
                     'Allow right mouse clicking on graphics object undo points
                     Dim MyContextStrip As ContextMenuStrip = New ContextMenuStrip
@@ -524,6 +526,9 @@ Partial Public Class CanvasControl
             Case "Moving"
                 MoveActivated = True
                 LastTransformedMousePoint = ClickPoint()
+            ' point and path tools
+            Case "ModifyPoints"
+                StartPointDrag()
         End Select
     End Sub
 
@@ -537,6 +542,9 @@ Partial Public Class CanvasControl
                 If MoveActivated Then PanCanvasWithMouse(New PointF(e.X, e.Y))
             Case "Moving"
                 If MoveActivated Then MoveSelectedObjectsWithMouse()
+            ' point and path tools
+            Case "ModifyPoints"
+                If MoveActivated Then DragPoint()
         End Select
     End Sub
 
@@ -575,6 +583,32 @@ Partial Public Class CanvasControl
                 RedrawAll(MyCurrentGraphObject)
             Case "CircularPatternSelectCenter"
                 SetCircularPatternCenter(ClickPoint())
+            ' point and path tools
+            Case "ModifyPoints"
+                ' One undo step for the whole drag.
+                If MoveActivated Then
+                    MoveActivated = False
+                    UpdateUndoBuffer()
+                End If
+            Case "AlignPointInX", "AlignPointInY", "AlignPointInXY", "MirrorPointInX", "MirrorPointInY", "AlignPointHorizontally", "AlignPointVertically"
+                PickPointPair()
+            Case "AlignPointToGrid"
+                AlignPointToGrid()
+            Case "SpacePointsEquallyVertically", "SpacePointsEquallyHorizontally", "SpacePointsEquallyBoth"
+                AddPointToSpace()
+            Case "RemoveLine"
+                RemoveLine()
+                RedrawJustObjects()
+            Case "InsertLineBefore", "InsertCurveBefore", "InsertLineAfter", "InsertCurveAfter"
+                InsertSegmentAtClick()
+            Case "PickAPointOnCurve", "PickAPercentagePointOnCurve"
+                AddEndPointOnCurve()
+            Case "ReversePointOrder"
+                ReverseAtClick()
+            Case "SplitCurves"
+                SplitAtClick()
+            Case "JoinCurves"
+                JoinAtClick()
         End Select
     End Sub
 

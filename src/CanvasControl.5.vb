@@ -22,7 +22,7 @@ Partial Public Class CanvasControl
                         MultiStepHandle1 = ActiveStitchObject.OverThisHandle
                         If (ActiveStitchObject.HandlePath.Count > 2) Then
 
-                            If (ActiveStitchObject.PointTypes.Item(j) = "EndPoint" And ActiveStitchObject.PointTypes.Item(j - 1) = "ControlPoint" And ActiveStitchObject.PointTypes.Item(j - 1) = "ControlPoint") Then
+                            If (j >= 2 AndAlso ActiveStitchObject.PointTypes.Item(j) = "EndPoint" AndAlso ActiveStitchObject.PointTypes.Item(j - 1) = "ControlPoint" AndAlso ActiveStitchObject.PointTypes.Item(j - 2) = "ControlPoint") Then
                                 ' Removing the highest index first keeps the lower indices valid.
                                 ' For example, handle 5 removes 5, 4 and 3: the endpoint and the
                                 ' two points before it.
@@ -102,6 +102,7 @@ Partial Public Class CanvasControl
                                     MyGraphicObjects.RemoveAt(i)
                                     MyTopForm.InstructionStatusBar.Text = "No more points left, Graphic deleted"
                                 End If
+                                UpdateUndoBuffer()
                             Else
                                 MyTopForm.InstructionStatusBar.Text = "Control points cannot be deleted directly choose an endpoint."
                             End If

@@ -4,15 +4,6 @@ Imports System.Drawing.Drawing2D
 
 Partial Public Class CanvasControl
 
-    ' Issue 6: point and path tools
-    Public Sub ReversePointOrder(Index As Integer)
-        Throw New NotImplementedException("Issue 6: ReversePointOrder")
-    End Sub
-
-    Public Sub JoinTheseTwoCurves(First As Integer, Second As Integer)
-        Throw New NotImplementedException("Issue 6: JoinTheseTwoCurves")
-    End Sub
-
     ' Issue 7: curve and object tools
     Public Sub GetMaxRectangle(ByRef MyMaxRec As RectangleF)
         Throw New NotImplementedException("Issue 7: GetMaxRectangle")
@@ -58,15 +49,6 @@ Partial Public Class CanvasControl
 End Class
 
 Partial Public Class TopForm
-
-    ' Issue 6: point and path tools
-    Public Sub AddLineAfter()
-        Throw New NotImplementedException("Issue 6: AddLineAfter")
-    End Sub
-
-    Public Sub AddCurveAfter()
-        Throw New NotImplementedException("Issue 6: AddCurveAfter")
-    End Sub
 
     ' Issue 7: curve and object tools
     Public Sub FreeRotate()

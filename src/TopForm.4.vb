@@ -583,6 +583,24 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    Private Sub AddLineAfter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddLineAfterMenu.Click
+        AddLineAfter()
+    End Sub
+
+    Sub AddLineAfter()
+        Try
+            DeselectToolBoxes()
+            AddLineAfterMenu.Checked = True
+            IsOverHighlightedActive = True
+            MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = System.Guid.Empty
+            MyNewCurrentDocument.MyCanvasControl.CurrentMode = "InsertLineAfter"
+            MyTopForm.InstructionStatusBar.Text = My.Resources.InsertLineAfterStep1
+            MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As System.Exception
+        End Try
+    End Sub
+
     Private Sub AddCurveBefore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddCurveBeforeMenu.Click
         AddCurveBefore()
     End Sub

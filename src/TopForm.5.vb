@@ -36,6 +36,24 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    Private Sub AddCurveAfter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddCurveAfterMenu.Click
+        AddCurveAfter()
+    End Sub
+
+    Public Sub AddCurveAfter()
+        Try
+            DeselectToolBoxes()
+            AddCurveAfterMenu.Checked = True
+            IsOverHighlightedActive = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "InsertCurveAfter"
+            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.InsertCurveAfterStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Sub DeleteLineBefore_Click(ByVal sender As System.Object, _
                                        ByVal e As System.EventArgs) Handles DeleteLineOrCurveBeforeMenu.Click
         DeleteLine()

@@ -431,6 +431,44 @@ Partial Public Class TopForm
         End Try
     End Sub
 
+    Private Sub AlignPointToGridMenu_Click(sender As Object, e As EventArgs) Handles AlignPointToGridMenu.Click
+        Try
+            DeselectToolBoxes()
+            AlignPointToGridMenu.Checked = True
+            IsOverHighlightedActive = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
+            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignPointToGrid"
+            MyTopForm.InstructionStatusBar.Text = My.Resources.AlignPointToGridStep1
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Add End Points To Curve: a click on a selected curve adds an end point where it is clicked,
+    ''' or at the percentage of its length typed in AddEndPointsTextBox.
+    ''' </summary>
+    Private Sub PickAPointOnCurveMenu_Click(sender As Object, e As EventArgs) Handles PickAPointOnCurveMenu.Click, PickAPercentagePointOnCurveMenuItem.Click
+        Try
+            DeselectToolBoxes()
+            AddEnpointToCurveMenu.Checked = True
+            CType(sender, ToolStripMenuItem).Checked = True
+            IsOverHighlightedActive = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
+            If sender Is PickAPointOnCurveMenu Then
+                StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "PickAPointOnCurve"
+                MyTopForm.InstructionStatusBar.Text = My.Resources.PickAPointOnCurveStep1
+            Else
+                StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "PickAPercentagePointOnCurve"
+                MyTopForm.InstructionStatusBar.Text = My.Resources.PickAPercentagePointOnCurveStep1
+            End If
+            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Sub StichPointsButton_Click_1(sender As Object, e As EventArgs) Handles StichPointsMenu.Click
         Try
             ' The menu's Checked state is the show/hide flag. PaintMe below makes the change

@@ -91,9 +91,21 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property AlignPointHorizontallyStep2() As String
+            Get
+                Return ResourceManager.GetString("AlignPointHorizontallyStep2", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property AlignPointInXStep1() As String
             Get
                 Return ResourceManager.GetString("AlignPointInXStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property AlignPointInXStep2() As String
+            Get
+                Return ResourceManager.GetString("AlignPointInXStep2", Culture)
             End Get
         End Property
 
@@ -103,15 +115,39 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property AlignPointInXYStep2() As String
+            Get
+                Return ResourceManager.GetString("AlignPointInXYStep2", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property AlignPointInYStep1() As String
             Get
                 Return ResourceManager.GetString("AlignPointInYStep1", Culture)
             End Get
         End Property
 
+        Friend ReadOnly Property AlignPointInYStep2() As String
+            Get
+                Return ResourceManager.GetString("AlignPointInYStep2", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property AlignPointToGridStep1() As String
+            Get
+                Return ResourceManager.GetString("AlignPointToGridStep1", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property AlignPointVerticallyStep1() As String
             Get
                 Return ResourceManager.GetString("AlignPointVerticallyStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property AlignPointVerticallyStep2() As String
+            Get
+                Return ResourceManager.GetString("AlignPointVerticallyStep2", Culture)
             End Get
         End Property
 
@@ -169,9 +205,21 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property InsertCurveAfterStep1() As String
+            Get
+                Return ResourceManager.GetString("InsertCurveAfterStep1", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property InsertCurveBeforeStep1() As String
             Get
                 Return ResourceManager.GetString("InsertCurveBeforeStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property InsertLineAfterStep1() As String
+            Get
+                Return ResourceManager.GetString("InsertLineAfterStep1", Culture)
             End Get
         End Property
 
@@ -247,9 +295,21 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property MirrorPointInXStep2() As String
+            Get
+                Return ResourceManager.GetString("MirrorPointInXStep2", Culture)
+            End Get
+        End Property
+
         Friend ReadOnly Property MirrorPointInYStep1() As String
             Get
                 Return ResourceManager.GetString("MirrorPointInYStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MirrorPointInYStep2() As String
+            Get
+                Return ResourceManager.GetString("MirrorPointInYStep2", Culture)
             End Get
         End Property
 
@@ -298,6 +358,18 @@ Namespace My.Resources
         Friend ReadOnly Property PasteStitchesAtClick() As String
             Get
                 Return ResourceManager.GetString("PasteStitchesAtClick", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property PickAPercentagePointOnCurveStep1() As String
+            Get
+                Return ResourceManager.GetString("PickAPercentagePointOnCurveStep1", Culture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property PickAPointOnCurveStep1() As String
+            Get
+                Return ResourceManager.GetString("PickAPointOnCurveStep1", Culture)
             End Get
         End Property
 
