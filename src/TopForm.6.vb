@@ -596,41 +596,23 @@ Partial Public Class TopForm
     End Sub
 
     Private Sub AddGraphicMenu_Click(sender As Object, e As EventArgs) Handles AddGraphicMenu.Click
-        SetPickingMode(AddGraphicMenu, "AddGraphic", My.Resources.AddGraphicStep1)
+        StartObjectTool(AddGraphicMenu, "AddGraphic", My.Resources.AddGraphicStep1)
     End Sub
 
     Private Sub RemoveGraphicMenu_Click(sender As Object, e As EventArgs) Handles RemoveGraphicMenu.Click
-        SetPickingMode(RemoveGraphicMenu, "RemoveGraphic", My.Resources.RemoveGraphicStep1)
+        StartObjectTool(RemoveGraphicMenu, "RemoveGraphic", My.Resources.RemoveGraphicStep1)
     End Sub
 
     Private Sub AddUnderlayMenu_Click(sender As Object, e As EventArgs) Handles AddUnderlayMenu.Click
-        SetPickingMode(AddUnderlayMenu, "AddUnderlay", My.Resources.AddUnderlayStep1)
+        StartObjectTool(AddUnderlayMenu, "AddUnderlay", My.Resources.AddUnderlayStep1)
     End Sub
 
     Private Sub RemoveUnderlayMenu_Click(sender As Object, e As EventArgs) Handles RemoveUnderlayMenu.Click
-        SetPickingMode(RemoveUnderlayMenu, "RemoveUnderlay", My.Resources.RemoveUnderlayStep1)
+        StartObjectTool(RemoveUnderlayMenu, "RemoveUnderlay", My.Resources.RemoveUnderlayStep1)
     End Sub
 
     Private Sub SwapInsideOutsideSatinLineMenu_Click(sender As Object, e As EventArgs) Handles SwapInsideOutsideSatinLineMenu.Click
-        SetPickingMode(SwapInsideOutsideSatinLineMenu, "ReverseInsideOutside", My.Resources.ReverseInsideOutside)
+        StartObjectTool(SwapInsideOutsideSatinLineMenu, "ReverseInsideOutside", My.Resources.ReverseInsideOutside)
     End Sub
-
-    ''' <summary>
-    ''' The modes that pick objects and their parts, set up the way Add Hole is.
-    ''' </summary>
-    Private Sub SetPickingMode(Menu As ToolStripMenuItem, Mode As String, Instruction As String)
-        Try
-            DeselectToolBoxes()
-            Menu.Checked = True
-            IsOverHighlightedActive = True
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = Mode
-            MyTopForm.InstructionStatusBar.Text = Instruction
-            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
-        Catch ex As Exception
-        End Try
-    End Sub
-
 
 End Class
