@@ -305,7 +305,7 @@ Public Class MyDocument
             If Not DocumentStatus = "Saved" And Not EditingLetter = True Then
                 Select Case MessageBox.Show("Do you want To save the changes To this stich file?", "", MessageBoxButtons.YesNo)
                     Case vbYes
-                        If InStr(Me.Text, "\") > 0 Then
+                        If InStr(Me.Text, IO.Path.DirectorySeparatorChar) > 0 Then
                             StartUp.MyTopForm.Save(Me.Text)
                         Else
                             StartUp.MyTopForm.SaveAs()

@@ -200,7 +200,7 @@ Partial Public Class TopForm
 
     Public Sub SaveCurrentDocument()
         Try
-            If InStr(MyNewCurrentDocument.Text, "\") > 0 Then
+            If InStr(MyNewCurrentDocument.Text, IO.Path.DirectorySeparatorChar) > 0 Then
                 MyTopForm.Save(MyNewCurrentDocument.Text)
             Else
                 MyTopForm.SaveAs()
