@@ -325,7 +325,9 @@ Partial Public Class CanvasControl
                             StichLinePen = New Pen(Color.Red, 2)
                             If Not IsNothing(OffScreenGraphics) Then OffScreenGraphics.DrawPath(StichLinePen, Graphic.StichEndPath)
                         End If
-                        If EditingSectionOrders Then
+                        ' Only the selected fill has section paths; an object with no sections
+                        ' would fail the indexing below and lose its handles and thumbnail.
+                        If EditingSectionOrders And Graphic.Selected Then
                             Dim GrafPath As GraphicsPath
 
 
