@@ -465,7 +465,10 @@ Partial Public Class CanvasControl
                         GraphicInstance.StichesNeedUpdate = True
                     Next
                 Next
+                ' As after a recorded change, the thumbnails and the grid show the restored objects.
+                UpdateGrid = True
                 RedrawJustObjects()
+                UpdatePropertyGrid()
             End If
         Catch ex As Exception
 
@@ -495,7 +498,9 @@ Partial Public Class CanvasControl
                         GraphicInstance.StichesNeedUpdate = True
                     Next
                 Next
+                UpdateGrid = True
                 RedrawJustObjects()
+                UpdatePropertyGrid()
             End If
         Catch ex As Exception
 

@@ -30,6 +30,33 @@ Public Class QA1Tests
         Return Canvas.MyGraphicObjects.Last
     End Function
 
+    ' The grid row Name of the selected object.
+    Private Shared Function Row(Document As MyDocument, Name As String) As GridItem
+        Dim Item = Document.PropertyGrid1.SelectedGridItem
+        While Item.Parent IsNot Nothing : Item = Item.Parent : End While
+        Return (From Category In Item.GridItems.Cast(Of GridItem)() From r In Category.GridItems.Cast(Of GridItem)() Where r.Label = Name Select r).Single()
+    End Function
+
+    <Fact>
+    Public Sub UndoAndRedoShowTheRestoredObjectInTheGridAndThumbnails()
+        Dim Document = NewDocument()
+        Dim Canvas = Document.MyCanvasControl
+        Draw(Canvas, New PointF(0, 0), New PointF(300, 100))
+        Canvas.SelectItems(0)
+        Canvas.UpdateUndoBuffer()
+        Dim Thumbnail = Function() CType(Document.GraphicObjectThumbnailGrid.Rows(0).Cells(3).Value, Bitmap).Height
+        Dim SingleHeight = Thumbnail()
+        Dim Type = Row(Document, "Type")
+        Type.PropertyDescriptor.SetValue(Document.PropertyGrid1.SelectedObject, "Satin")
+        GetType(PropertyGrid).GetMethod("OnPropertyValueChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Document.PropertyGrid1, {New PropertyValueChangedEventArgs(Type, "Single")})
+        Assert.NotEqual(SingleHeight, Thumbnail())
+        StartUp.MyTopForm.UndoMenu.PerformClick()
+        Assert.Equal("Single", Row(Document, "Type").Value)
+        Assert.Equal(SingleHeight, Thumbnail())
+        StartUp.MyTopForm.RedoMenu.PerformClick()
+        Assert.Equal("Satin", Row(Document, "Type").Value)
+    End Sub
+
     <Fact>
     Public Sub EditingAFillsSectionOrderKeepsTheOtherObjectsThumbnails()
         Dim Document = NewDocument()
