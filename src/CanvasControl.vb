@@ -312,6 +312,14 @@ Partial Public Class CanvasControl
                     'aligns the selected point with the point in the y direction
                     MyTopForm.AlignPointY()
                 End If
+            Case Keys.U
+                If IsShiftKeyPressed Then
+                    'aligns selected curves along the x and y axes
+                    MyTopForm.AlignCurvesXYGraphic()
+                Else
+                    'aligns the selected point with the point in the x and y directions
+                    MyTopForm.ALignPointXYGraphic()
+                End If
             ' Each arrow press nudges by 10 in its direction, and the Shift branch uses the same
             ' step. Y grows downward in screen coordinates, so Down is +10 and Up is -10.
             Case Keys.Down

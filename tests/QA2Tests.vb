@@ -68,4 +68,13 @@ Public Class QA2Tests
         Assert.Equal(Edited, Thumbnail())
     End Sub
 
+    <Fact>
+    Public Sub UAlignsPointsAndShiftUAlignsCurvesInXAndY()
+        DrawTwoLines()
+        Key(Keys.U)
+        Assert.Equal("AlignPointInXY", Canvas.CurrentMode)
+        Key(Keys.ShiftKey, Keys.Shift Or Keys.U)
+        Assert.Equal("AlignCurveInXY", Canvas.CurrentMode)
+    End Sub
+
 End Class
