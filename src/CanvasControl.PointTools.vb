@@ -348,11 +348,12 @@ Partial Public Class CanvasControl
     End Sub
 
     ''' <summary>
-    ''' Reverse Point Order on the canvas: a click on a handle of the object.
+    ''' Reverse Point Order on the canvas: a click on the object, or on a handle of it.
     ''' </summary>
     Private Sub ReverseAtClick()
         Dim Curve, ChildCurve, Handle As Integer, IsChild As Boolean
-        If PickHandle(Curve, ChildCurve, Handle, IsChild) Then ReversePointOrder(Curve)
+        If Not PickHandle(Curve, ChildCurve, Handle, IsChild) Then Curve = PickCurve()
+        If Curve >= 0 Then ReversePointOrder(Curve)
     End Sub
 
     ''' <summary>
@@ -410,11 +411,12 @@ Partial Public Class CanvasControl
     End Function
 
     ''' <summary>
-    ''' Join Curves on the canvas: a handle of the first object, then one of the second.
+    ''' Join Curves on the canvas: a click on the first object (or a handle of it), then on the second.
     ''' </summary>
     Private Sub JoinAtClick()
         Dim Curve, ChildCurve, Handle As Integer, IsChild As Boolean
-        If Not PickHandle(Curve, ChildCurve, Handle, IsChild) Then Exit Sub
+        If Not PickHandle(Curve, ChildCurve, Handle, IsChild) Then Curve = PickCurve()
+        If Curve < 0 Then Exit Sub
         If MultiStepIndex = 0 Then
             MultiStepParentCurve1 = Curve
             MultiStepIndex = 1

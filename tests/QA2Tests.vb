@@ -77,4 +77,17 @@ Public Class QA2Tests
         Assert.Equal("AlignCurveInXY", Canvas.CurrentMode)
     End Sub
 
+    <Fact>
+    Public Sub ReverseAndJoinTakeAClickOnTheObject()
+        DrawTwoLines()
+        Dim First As PointF = Canvas.MyGraphicObjects(0).PathPoints(0)
+        Key(Keys.O)
+        Click(200, 100)
+        Assert.Equal(First, Canvas.MyGraphicObjects(0).PathPoints.Last)
+        Key(Keys.J)
+        Click(200, 100, 450, 300)
+        Assert.Equal(1, Canvas.MyGraphicObjects.Count)
+        Assert.Equal(5, Canvas.MyGraphicObjects(0).PathPoints.Count)
+    End Sub
+
 End Class
