@@ -312,6 +312,14 @@ Partial Public Class CanvasControl
                     'aligns the selected point with the point in the y direction
                     MyTopForm.AlignPointY()
                 End If
+            Case Keys.U
+                If IsShiftKeyPressed Then
+                    'aligns selected curves along the x and y axes
+                    MyTopForm.AlignCurvesXYGraphic()
+                Else
+                    'aligns the selected point with the point in the x and y directions
+                    MyTopForm.ALignPointXYGraphic()
+                End If
             ' Each arrow press nudges by 10 in its direction, and the Shift branch uses the same
             ' step. Y grows downward in screen coordinates, so Down is +10 and Up is -10.
             Case Keys.Down
@@ -456,6 +464,8 @@ Partial Public Class CanvasControl
                 ' The index moves only after the restore and initialization finish, so if either
                 ' throws, the index still matches the list that is shown.
                 UndoRedoIndex -= 1
+                ' The restored objects need their thumbnails redrawn too.
+                UpdateGrid = True
                 For G = 0 To MyGraphicObjects.Count - 1
                     MyGraphicObjects.Item(G).PathNeedsUpdate = True
                     MyGraphicObjects.Item(G).StichesNeedUpdate = True
@@ -490,6 +500,7 @@ Partial Public Class CanvasControl
                 Next
                 ' As in undo, the index moves only after the restored list is in place.
                 UndoRedoIndex += 1
+                UpdateGrid = True
                 For G = 0 To MyGraphicObjects.Count - 1
                     MyGraphicObjects.Item(G).PathNeedsUpdate = True
                     MyGraphicObjects.Item(G).StichesNeedUpdate = True
