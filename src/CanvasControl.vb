@@ -464,8 +464,6 @@ Partial Public Class CanvasControl
                 ' The index moves only after the restore and initialization finish, so if either
                 ' throws, the index still matches the list that is shown.
                 UndoRedoIndex -= 1
-                ' The restored objects need their thumbnails redrawn too.
-                UpdateGrid = True
                 For G = 0 To MyGraphicObjects.Count - 1
                     MyGraphicObjects.Item(G).PathNeedsUpdate = True
                     MyGraphicObjects.Item(G).StichesNeedUpdate = True
@@ -500,7 +498,6 @@ Partial Public Class CanvasControl
                 Next
                 ' As in undo, the index moves only after the restored list is in place.
                 UndoRedoIndex += 1
-                UpdateGrid = True
                 For G = 0 To MyGraphicObjects.Count - 1
                     MyGraphicObjects.Item(G).PathNeedsUpdate = True
                     MyGraphicObjects.Item(G).StichesNeedUpdate = True
