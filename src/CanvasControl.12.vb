@@ -86,6 +86,10 @@ Partial Public Class CanvasControl
     Private Sub MyDocument_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         PaintMe()
     End Sub
+    Private Sub MyDocument_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
+        ' The raw delta is passed on, typically plus or minus 120 per wheel notch.
+        StartUp.MyTopForm.UpdateMouseWheel(e.Delta)
+    End Sub
     Private Sub CanvasControl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Enter
         ' Tracks keyboard focus, not mouse hover.
         IsInCanvasControl = True

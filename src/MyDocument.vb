@@ -10,6 +10,12 @@ Public Class MyDocument
     Private Sub Document_GotFocus(sender As Object, e As EventArgs) Handles Me.GotFocus
         StartUp.MyNewCurrentDocument = Me
     End Sub
+    Private Sub MyDocument_MouseWheel(sender As Object, e As MouseEventArgs) Handles Me.MouseWheel
+        StartUp.MyTopForm.UpdateMouseWheel(e.Delta)
+    End Sub
+    Private Sub PropertyGrid1_MouseWheel(sender As Object, e As MouseEventArgs) Handles PropertyGrid1.MouseWheel
+        StartUp.MyTopForm.UpdateMouseWheel(e.Delta)
+    End Sub
     Private Sub PropertyGrid1_PropertyValueChanged(s As Object, e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles PropertyGrid1.PropertyValueChanged
         Try
             Dim MyBrotherColorNumeber As Int32

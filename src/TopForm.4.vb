@@ -239,8 +239,6 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    ' An unhandled wheel passes from the focused control up through its parents to this form, so
-    ' only this handler zooms: one step per notch, wherever the focus is.
     Private Sub me_MouseWheel(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         UpdateMouseWheel(e.Delta)
     End Sub

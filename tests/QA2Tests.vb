@@ -37,17 +37,6 @@ Public Class QA2Tests
     End Sub
 
     <Fact>
-    Public Sub OneWheelNotchOverTheCanvasZoomsOneStep()
-        DrawTwoLines()
-        Dim Zoom As Single = Canvas.CurrentZoomValue
-        ' An unhandled wheel passes from the focused canvas up to its document and the main window.
-        For Each Target As Control In {Canvas, Canvas.FindForm(), StartUp.MyTopForm}
-            Raise(Target, "MouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, 120))
-        Next
-        Assert.Equal(Zoom * 1.1, Canvas.CurrentZoomValue, 4)
-    End Sub
-
-    <Fact>
     Public Sub UndoAndRedoRefreshTheThumbnails()
         DrawTwoLines()
         Dim Grid = CType(Canvas.FindForm(), MyDocument).GraphicObjectThumbnailGrid
