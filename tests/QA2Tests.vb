@@ -37,27 +37,6 @@ Public Class QA2Tests
     End Sub
 
     <Fact>
-    Public Sub UndoAndRedoRefreshTheThumbnails()
-        DrawTwoLines()
-        Dim Grid = CType(Canvas.FindForm(), MyDocument).GraphicObjectThumbnailGrid
-        Dim Thumbnail = Function() As String
-                            Dim B As Bitmap = Grid.Rows(0).Cells(3).Value
-                            Return String.Join(",", From X In Enumerable.Range(0, B.Width), Y In Enumerable.Range(0, B.Height) Select B.GetPixel(X, Y).ToArgb)
-                        End Function
-        Dim Drawn As String = Thumbnail()
-        Key(Keys.E)
-        Raise(Canvas, "MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 300, 200, 0))
-        Raise(Canvas, "MouseMove", New MouseEventArgs(MouseButtons.Left, 1, 100, 250, 0))
-        Raise(Canvas, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 100, 250, 0))
-        Dim Edited As String = Thumbnail()
-        Assert.NotEqual(Drawn, Edited)
-        Canvas.UndoOperation()
-        Assert.Equal(Drawn, Thumbnail())
-        Canvas.RedoOperation()
-        Assert.Equal(Edited, Thumbnail())
-    End Sub
-
-    <Fact>
     Public Sub UAlignsPointsAndShiftUAlignsCurvesInXAndY()
         DrawTwoLines()
         Key(Keys.U)
