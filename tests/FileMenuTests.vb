@@ -236,4 +236,29 @@ Public Class FileMenuTests
         Assert.Equal("AsDrawnSingle", Doc.MyCanvasControl.MyGraphicObjects.Single.TypeOfStichLine)
     End Sub
 
+    <Fact>
+    Public Sub SaveWritesASavedDocumentToItsFileWithoutAskingForAName()
+        Dim Doc = NewDocument()
+        Dim FileName = Path.Combine(TempFolder, Guid.NewGuid.ToString("N") & ".stich")
+        StartUp.MyTopForm.Save(FileName)
+        Dim G As New GraphicOject
+        G.InitializeComponents()
+        Doc.MyCanvasControl.MyGraphicObjects.Add(G)
+        ' Any dialog (Save As asking for a name) is counted and closed.
+        Dim Asked As Integer, Tick As New Timer With {.Interval = 200}
+        AddHandler Tick.Tick, Sub()
+                                  For Each Dialog In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal).ToList
+                                      Asked += 1
+                                      Dialog.Close()
+                                  Next
+                              End Sub
+        Tick.Start()
+        StartUp.MyTopForm.SaveToolStripMenuItem.PerformClick()
+        Tick.Stop()
+        Assert.Equal(0, Asked)
+        Using FS As New FileStream(FileName, FileMode.Open)
+            Assert.Single(CType(New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(FS), List(Of GraphicOject)))
+        End Using
+    End Sub
+
 End Class

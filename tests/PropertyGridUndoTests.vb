@@ -1,5 +1,5 @@
-' QA of the property grid and the dialogs it opens, run together as a user reaches them.
-Public Class QA1Tests
+' The property grid and the dialogs it opens, together with undo and the thumbnails.
+Public Class PropertyGridUndoTests
 
     ' Runs Act on the dialog of type T once the program shows it modally.
     Private Shared Sub WhenOpen(Of T As Form)(Act As Action(Of T))

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
-' Canvas tools as a user reaches them: the wheel, the shortcuts, the picks and undo.
-Public Class QA2Tests
+' Canvas tools as a user reaches them: the shortcuts and the picks on an object.
+Public Class CanvasShortcutTests
 
     Private Canvas As CanvasControl
 
