@@ -1,19 +1,5 @@
 Public Class CanvasDrawingTests
 
-    ' A line drawn as the Line tool leaves it: made by CreateNewGraphObject, ended with Enter.
-    Private Function AddLine(Canvas As CanvasControl, TypeOfStichLine As String, ParamArray Points() As PointF) As GraphicOject
-        Canvas.CreateNewGraphObject()
-        Canvas.MyCurrentGraphObject.TypeOfStichLine = TypeOfStichLine
-        For Each P In Points
-            Canvas.MyCurrentGraphObject.PathPoints.Add(P)
-            Canvas.MyCurrentGraphObject.PointTypes.Add("EndPoint")
-            Canvas.MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
-        Next
-        Canvas.CurrentMode = "Creating"
-        StartUp.MyTopForm.DoneDrawingAddGraphicToList()
-        Return Canvas.MyGraphicObjects.Last
-    End Function
-
     Private Function ToScreen(Canvas As CanvasControl, P As PointF) As PointF
         Return New PointF(Canvas.CanvasStartX + P.X * Canvas.CurrentZoomValue, Canvas.CanvasStartY + P.Y * Canvas.CurrentZoomValue)
     End Function
@@ -21,7 +7,7 @@ Public Class CanvasDrawingTests
     <Fact>
     Public Sub RedrawOfAStitchedLineDrawsItsStitchesPathAndHandles()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = AddLine(Canvas, "Single", New PointF(0, 0), New PointF(300, 0), New PointF(300, 200))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0), New PointF(300, 200))
         Assert.InRange(G.StichLinePoints.Count, 15, 25)
         Assert.True(G.StichPath.PointCount > 0)
         Assert.Equal(ToScreen(Canvas, New PointF(300, 200)), G.MainPath.PathPoints.Last)
@@ -72,8 +58,8 @@ Public Class CanvasDrawingTests
     Public Sub ThumbnailRowsListTheObjectsAndFollowSelectAndHide()
         Dim Document = NewDocument()
         Dim Canvas = Document.MyCanvasControl
-        AddLine(Canvas, "Single", New PointF(0, 0), New PointF(200, 0))
-        AddLine(Canvas, "AsDrawnSingle", New PointF(0, 50), New PointF(100, 150), New PointF(200, 50))
+        Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(200, 0))
+        Draw(Canvas, "AsDrawnSingle", False, New PointF(0, 50), New PointF(100, 150), New PointF(200, 50))
         Dim Rows = Document.GraphicObjectThumbnailGrid.Rows
         Assert.Equal(2, Rows.Count)
         Assert.Equal(2.0F, Rows(1).Cells(2).Value)
@@ -89,7 +75,7 @@ Public Class CanvasDrawingTests
     <Fact>
     Public Sub LayerItemsToggleAndPanToCenterRecentres()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = AddLine(Canvas, "Single", New PointF(0, 0), New PointF(200, 0))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(200, 0))
         For Each Item In {StartUp.MyTopForm.StitchStartStopMenu, StartUp.MyTopForm.HandleIDsMenu, StartUp.MyTopForm.JumpStichesMenu, StartUp.MyTopForm.StitchDistanceGuideMarkerMenu, StartUp.MyTopForm.RulerMenu}
             Dim Before = Item.Checked
             Item.PerformClick()

@@ -1,53 +1,4 @@
-Imports System.Reflection
-
 Public Class CanvasInputTests
-
-    ' Raises one of the canvas's own events (OnMouseDown, OnMouseMove, OnMouseUp, OnKeyDown).
-    Private Sub Raise(Canvas As CanvasControl, EventName As String, Args As EventArgs)
-        GetType(Control).GetMethod("On" & EventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Canvas, {Args})
-    End Sub
-
-    Private Sub Mouse(Canvas As CanvasControl, EventName As String, Button As MouseButtons, X As Integer, Y As Integer)
-        Raise(Canvas, EventName, New MouseEventArgs(Button, 1, X, Y, 0))
-    End Sub
-
-    ' A left click at control point (X, Y): the mouse moves there, goes down and comes up.
-    Private Sub Click(Canvas As CanvasControl, X As Integer, Y As Integer)
-        Mouse(Canvas, "MouseMove", MouseButtons.None, X, Y)
-        Mouse(Canvas, "MouseDown", MouseButtons.Left, X, Y)
-        Mouse(Canvas, "MouseUp", MouseButtons.Left, X, Y)
-    End Sub
-
-    Private Sub Drag(Canvas As CanvasControl, Button As MouseButtons, X As Integer, Y As Integer, ToX As Integer, ToY As Integer)
-        Mouse(Canvas, "MouseDown", Button, X, Y)
-        Mouse(Canvas, "MouseMove", Button, (X + ToX) \ 2, (Y + ToY) \ 2)
-        Mouse(Canvas, "MouseMove", Button, ToX, ToY)
-        Mouse(Canvas, "MouseUp", Button, ToX, ToY)
-    End Sub
-
-    Private Sub Key(Canvas As CanvasControl, KeyData As Keys)
-        Raise(Canvas, "KeyDown", New KeyEventArgs(KeyData))
-    End Sub
-
-    ' The points match to a hundredth of a design unit.
-    Private Sub AssertPoints(Expected As PointF(), Actual As IEnumerable(Of PointF))
-        Assert.Equal(Expected.Length, Actual.Count)
-        For i = 0 To Expected.Length - 1
-            Assert.Equal(Expected(i).X, Actual(i).X, 2)
-            Assert.Equal(Expected(i).Y, Actual(i).Y, 2)
-        Next
-    End Sub
-
-    ' The design point under control point (X, Y).
-    Private Function Design(Canvas As CanvasControl, X As Integer, Y As Integer) As PointF
-        Return New PointF((X - Canvas.CanvasStartX) / Canvas.CurrentZoomValue, (Y - Canvas.CanvasStartY) / Canvas.CurrentZoomValue)
-    End Function
-
-    Private Function NewCanvas() As CanvasControl
-        Dim Canvas = NewDocument().MyCanvasControl
-        StartUp.MyTopForm.SnapToHoopMenu.Checked = False
-        Return Canvas
-    End Function
 
     ' A three-point line drawn with the Line tool (L) and ended with Enter.
     Private Function DrawLine(Canvas As CanvasControl) As GraphicOject
@@ -106,9 +57,7 @@ Public Class CanvasInputTests
     <Fact>
     Public Sub EndingACurvedColumnTrimsTheRailsWithTheParent()
         Dim Canvas = NewCanvas()
-        Key(Canvas, Keys.ShiftKey)
-        Key(Canvas, Keys.Shift Or Keys.C)
-        Raise(Canvas, "KeyUp", New KeyEventArgs(Keys.C))
+        Key(Canvas, Keys.ShiftKey, Keys.Shift Or Keys.C)
         Click(Canvas, 100, 100)
         Click(Canvas, 100, 140)
         Click(Canvas, 200, 100)
@@ -141,7 +90,7 @@ Public Class CanvasInputTests
         DrawLine(Canvas)
         Click(Canvas, 200, 100)
         Key(Canvas, Keys.M)
-        Drag(Canvas, MouseButtons.Left, 200, 100, 240, 180)
+        Drag(Canvas, MouseButtons.Left, 200, 100, 220, 140, 240, 180)
         Dim Moved = Canvas.MyGraphicObjects.Last
         AssertPoints({Design(Canvas, 340, 280)}, {Moved.PathPoints.Last})
         Canvas.UndoOperation()
@@ -152,7 +101,7 @@ Public Class CanvasInputTests
     Public Sub RightDragPansTheCanvasAndHoldsBackTheMenu()
         Dim Canvas = NewCanvas()
         Dim StartX = Canvas.CanvasStartX
-        Drag(Canvas, MouseButtons.Right, 100, 100, 160, 90)
+        Drag(Canvas, MouseButtons.Right, 100, 100, 130, 95, 160, 90)
         Assert.Equal(StartX + 60, Canvas.CanvasStartX)
         Assert.False(Canvas.PanActivated Or Canvas.RightMousePanJustOccured)
     End Sub

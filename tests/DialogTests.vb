@@ -2,24 +2,6 @@
 ' opens them.
 Public Class DialogIssue9Tests
 
-    ' Runs Act on the dialog of type T once the program shows it (ShowDialog holds the test until
-    ' the dialog closes).
-    Private Shared Sub WhenOpen(Of T As Form)(Act As Action(Of T))
-        Dim Poll As New Timer With {.Interval = 20}
-        AddHandler Poll.Tick, Sub()
-                                  Dim Dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                                  If Dialog Is Nothing Then Exit Sub
-                                  Poll.Dispose()
-                                  Try
-                                      Act(Dialog)
-                                  Catch ex As Exception
-                                      ' Closed, so a failing step fails the asserts instead of hanging the test.
-                                      Dialog.Close()
-                                  End Try
-                              End Sub
-        Poll.Start()
-    End Sub
-
     ' A selected object in a new document, as the property grid sees it.
     Private Shared Function SelectedObject(Canvas As CanvasControl) As GraphicOject
         Dim Graphic As New GraphicOject

@@ -1,6 +1,3 @@
-Imports System.ComponentModel
-Imports System.Reflection
-
 ' The Engineering menu (issue 12): building and editing lettering fonts (.ewlet) in EngineeringMode.
 Public Class EngineeringFontTests
     Implements IDisposable
@@ -45,24 +42,13 @@ Public Class EngineeringFontTests
         Return Canvas.MyGraphicObjects.Last
     End Function
 
-    ' The selected object's property grid row of that name set to Value, as the grid commits it.
-    Private Sub Change(Name As String, Value As Object)
-        Dim Grid = StartUp.MyNewCurrentDocument.PropertyGrid1
-        Dim Item = Grid.SelectedGridItem
-        While Item.Parent IsNot Nothing : Item = Item.Parent : End While
-        Item = (From Category In Item.GridItems.Cast(Of GridItem)() From r In Category.GridItems.Cast(Of GridItem)() Where r.Label = Name Select r).Single()
-        Dim Old = Item.Value
-        Item.PropertyDescriptor.SetValue(Grid.SelectedObject, Value)
-        GetType(PropertyGrid).GetMethod("OnPropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {New PropertyValueChangedEventArgs(Item, Old)})
-    End Sub
-
     <Fact>
     Public Sub AFontOfTwoLettersIsBuiltEditedSavedAndLaysOutAB()
         Dim FontDocument = StartUp.MyNewCurrentDocument
         Dim A = AddLetter({0, 0, 40, -100, 80, 0})
-        Change("LetterID", "A")
+        Change(Row("LetterID"), "A")
         Dim B = AddLetter({0, 0, 0, -100, 50, -100})
-        Change("LetterID", "B")
+        Change(Row("LetterID"), "B")
         Assert.Equal(2, Canvas.MyGraphicObjects.Count)
         Assert.Equal("EmbroideryFont", B.TypeOfStichLine)
         Assert.Equal("A", A.LetterID)
@@ -88,9 +74,9 @@ Public Class EngineeringFontTests
 
         Dim LetteringDocument = NewDocument()
         Dim Lettering = AddStroke(0, 0, 1000, 0)
-        Change("Type", "Lettering")
-        Change("LetteringFilename", FontFile)
-        Change("LetteringText", "AB")
+        Change(Row("Type"), "Lettering")
+        Change(Row("LetteringFilename"), FontFile)
+        Change(Row("LetteringText"), "AB")
         ' The change's undo step redraws the object, which lays the text along its line: A's
         ' three and two stitches, then B's three moved to start at X 80.
         Assert.Equal(8, Lettering.StichLinePoints.Count)

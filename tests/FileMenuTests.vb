@@ -221,8 +221,7 @@ Public Class FileMenuTests
 
         Dim Pattern = AddStitchObject(Doc, 1, New PointF(0, 0), New PointF(300, 0))
         Pattern.Selected = True
-        GetType(PropertyGrid).GetMethod("OnPropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(
-            Doc.PropertyGrid1, {New PropertyValueChangedEventArgs(New ChangedRow("PatternFilename", FileName), "")})
+        Raise(Doc.PropertyGrid1, "PropertyValueChanged", New PropertyValueChangedEventArgs(New ChangedRow("PatternFilename", FileName), ""))
         Assert.Equal(Stitches, Pattern.StichObjectPoints)
     End Sub
 

@@ -1,41 +1,6 @@
-Imports System.Reflection
-
 ' Issue 7: the curve and object tools, driven through the canvas's mouse and key events and the
 ' menus, and the Move By Dimension, Circular and Linear Pattern dialogs.
 Public Class ObjectToolsIssue7Tests
-
-    Private Sub Mouse(Canvas As CanvasControl, EventName As String, Button As MouseButtons, X As Integer, Y As Integer)
-        GetType(Control).GetMethod("On" & EventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Canvas, {New MouseEventArgs(Button, 1, X, Y, 0)})
-    End Sub
-
-    Private Sub Click(Canvas As CanvasControl, X As Integer, Y As Integer, Optional Button As MouseButtons = MouseButtons.Left)
-        Mouse(Canvas, "MouseMove", MouseButtons.None, X, Y)
-        Mouse(Canvas, "MouseDown", Button, X, Y)
-        Mouse(Canvas, "MouseUp", Button, X, Y)
-    End Sub
-
-    Private Sub Key(Canvas As CanvasControl, KeyData As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Canvas, {New KeyEventArgs(KeyData)})
-    End Sub
-
-    ' The design point under control point (X, Y).
-    Private Function D(Canvas As CanvasControl, X As Single, Y As Single) As PointF
-        Return New PointF((X - Canvas.CanvasStartX) / Canvas.CurrentZoomValue, (Y - Canvas.CanvasStartY) / Canvas.CurrentZoomValue)
-    End Function
-
-    Private Sub AssertPoints(Expected As IEnumerable(Of PointF), Actual As IEnumerable(Of PointF))
-        Assert.Equal(Expected.Count, Actual.Count)
-        For i = 0 To Expected.Count - 1
-            Assert.Equal(Expected(i).X, Actual(i).X, 1)
-            Assert.Equal(Expected(i).Y, Actual(i).Y, 1)
-        Next
-    End Sub
-
-    Private Function NewCanvas() As CanvasControl
-        Dim Canvas = NewDocument().MyCanvasControl
-        StartUp.MyTopForm.SnapToHoopMenu.Checked = False
-        Return Canvas
-    End Function
 
     ' Adds a selected line through the design points under the given control points, kept as an
     ' undo state, and returns a copy of its points.
@@ -44,7 +9,7 @@ Public Class ObjectToolsIssue7Tests
         Line.InitializeComponents()
         Line.SetToDefaults()
         For i = 0 To XY.Length - 1 Step 2
-            Line.PathPoints.Add(D(Canvas, XY(i), XY(i + 1)))
+            Line.PathPoints.Add(Design(Canvas, XY(i), XY(i + 1)))
             Line.PointTypes.Add("EndPoint")
             Line.NodeSnaps.Add(New NodeSnapsClass)
         Next
@@ -57,7 +22,7 @@ Public Class ObjectToolsIssue7Tests
     ' After one undo the object at Index has its points back.
     Private Sub AssertOneUndo(Canvas As CanvasControl, Index As Integer, Before As List(Of PointF))
         Canvas.UndoOperation()
-        AssertPoints(Before, Canvas.MyGraphicObjects(Index).PathPoints)
+        AssertPoints(Before, Canvas.MyGraphicObjects(Index).PathPoints, 1)
     End Sub
 
     <Fact>
@@ -69,16 +34,16 @@ Public Class ObjectToolsIssue7Tests
         Click(Canvas, 100, 100)
         Assert.Equal(QuadaFen.My.Resources.Resources.AlignCurveInXStep2, StartUp.MyTopForm.InstructionStatusBar.Text)
         Click(Canvas, 300, 250)
-        AssertPoints({D(Canvas, 300, 100), D(Canvas, 400, 100)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 300, 100), Design(Canvas, 400, 100)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         AssertOneUndo(Canvas, 0, A)
 
         StartUp.MyTopForm.AlignCurveToGridMenu.PerformClick()
         Canvas.RedrawJustObjects()
         Click(Canvas, 100, 100)
         Click(Canvas, 163, 171)
-        Dim Grid = D(Canvas, 163, 171)
+        Dim Grid = Design(Canvas, 163, 171)
         Grid = New PointF(Math.Round(Grid.X / 10) * 10, Math.Round(Grid.Y / 10) * 10)
-        AssertPoints({Grid}, {Canvas.MyGraphicObjects(0).PathPoints(0)})
+        AssertPoints({Grid}, {Canvas.MyGraphicObjects(0).PathPoints(0)}, 1)
     End Sub
 
     <Fact>
@@ -92,8 +57,10 @@ Public Class ObjectToolsIssue7Tests
         For Each X In {100, 130, 300}
             Click(Canvas, X, If(X = 130, 120, 100))
         Next
-        Click(Canvas, 500, 500, MouseButtons.Right)
-        AssertPoints({D(Canvas, 200, 120), D(Canvas, 200, 170)}, Canvas.MyGraphicObjects(1).PathPoints)
+        Mouse(Canvas, "MouseMove", MouseButtons.None, 500, 500)
+        Mouse(Canvas, "MouseDown", MouseButtons.Right, 500, 500)
+        Mouse(Canvas, "MouseUp", MouseButtons.Right, 500, 500)
+        AssertPoints({Design(Canvas, 200, 120), Design(Canvas, 200, 170)}, Canvas.MyGraphicObjects(1).PathPoints, 1)
         AssertOneUndo(Canvas, 1, Middle)
     End Sub
 
@@ -104,7 +71,7 @@ Public Class ObjectToolsIssue7Tests
         StartUp.MyTopForm.MirrorCurveInXMenu.PerformClick()
         Click(Canvas, 100, 100)
         Click(Canvas, 300, 200)
-        AssertPoints({D(Canvas, 500, 100), D(Canvas, 300, 100), D(Canvas, 300, 200)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 500, 100), Design(Canvas, 300, 100), Design(Canvas, 300, 200)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         AssertOneUndo(Canvas, 0, Line)
     End Sub
 
@@ -116,7 +83,7 @@ Public Class ObjectToolsIssue7Tests
         Click(Canvas, 0, 0)
         Click(Canvas, 100, 100)
         ' The line through them is the diagonal x = y on the screen.
-        AssertPoints({D(Canvas, 300, 100), D(Canvas, 300, 250)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 300, 100), Design(Canvas, 300, 250)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         AssertOneUndo(Canvas, 0, Line)
     End Sub
 
@@ -129,7 +96,7 @@ Public Class ObjectToolsIssue7Tests
         StartUp.MyTopForm.Rotate90Menu.PerformClick()
         Click(Canvas, 300, 300)
         ' -90 in the matrix's sense: a quarter turn anticlockwise on the screen.
-        AssertPoints({D(Canvas, 200, 300), D(Canvas, 200, 200)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 200, 300), Design(Canvas, 200, 200)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         Assert.Equal(30, Canvas.MyGraphicObjects(0).Angle)
         AssertOneUndo(Canvas, 0, Line)
     End Sub
@@ -143,7 +110,7 @@ Public Class ObjectToolsIssue7Tests
         Click(Canvas, 400, 300)
         Mouse(Canvas, "MouseMove", MouseButtons.None, 380, 380)
         Click(Canvas, 300, 400)
-        AssertPoints({D(Canvas, 300, 400), D(Canvas, 300, 500)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 300, 400), Design(Canvas, 300, 500)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         Assert.Equal(QuadaFen.My.Resources.Resources.FreeRotateStep1, StartUp.MyTopForm.InstructionStatusBar.Text)
         AssertOneUndo(Canvas, 0, Line)
     End Sub
@@ -155,12 +122,12 @@ Public Class ObjectToolsIssue7Tests
         StartUp.MyTopForm.ScaleThisAmountTextBox.Text = "2"
         StartUp.MyTopForm.AboutCenterClickHereWhenDoneMenu.PerformClick()
         Click(Canvas, 600, 600)
-        AssertPoints({D(Canvas, 150, 175), D(Canvas, 350, 275)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 150, 175), Design(Canvas, 350, 275)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         AssertOneUndo(Canvas, 0, Line)
 
         StartUp.MyTopForm.AboutOriginClickHereWhenReadyMenu.PerformClick()
         Click(Canvas, 600, 600)
-        AssertPoints(Line.Select(Function(P) New PointF(2 * P.X, 2 * P.Y)), Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints(Line.Select(Function(P) New PointF(2 * P.X, 2 * P.Y)), Canvas.MyGraphicObjects(0).PathPoints, 1)
     End Sub
 
     <Fact>
@@ -172,7 +139,7 @@ Public Class ObjectToolsIssue7Tests
         Click(Canvas, 400, 300)
         Mouse(Canvas, "MouseMove", MouseButtons.None, 450, 300)
         Click(Canvas, 300, 500)
-        AssertPoints({D(Canvas, 300, 300), D(Canvas, 400, 340)}, Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints({Design(Canvas, 300, 300), Design(Canvas, 400, 340)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
         AssertOneUndo(Canvas, 0, Line)
     End Sub
 
@@ -185,7 +152,7 @@ Public Class ObjectToolsIssue7Tests
         Assert.Equal(QuadaFen.My.Resources.Resources.OffsetCurveStep2, StartUp.MyTopForm.InstructionStatusBar.Text)
         Click(Canvas, 200, 80)
         Assert.Equal(2, Canvas.MyGraphicObjects.Count)
-        AssertPoints({D(Canvas, 100, 80), D(Canvas, 320, 80), D(Canvas, 320, 250)}, Canvas.MyGraphicObjects(1).PathPoints)
+        AssertPoints({Design(Canvas, 100, 80), Design(Canvas, 320, 80), Design(Canvas, 320, 250)}, Canvas.MyGraphicObjects(1).PathPoints, 1)
         Canvas.UndoOperation()
         Assert.Equal(1, Canvas.MyGraphicObjects.Count)
     End Sub
@@ -196,13 +163,13 @@ Public Class ObjectToolsIssue7Tests
         Dim Line = AddLine(Canvas, 100, 100, 300, 200)
         StartUp.MyTopForm.MoveByDimensionMenu.PerformClick()
         Dim Dialog = Application.OpenForms.OfType(Of MoveByDimensionForm).Single
-        Dim Centre = D(Canvas, 200, 150)
+        Dim Centre = Design(Canvas, 200, 150)
         Assert.Equal(Format(Centre.X, "0"), Dialog.GraphicXTextBox.Text)
         Dialog.NewXTextBox.Text = Val(Dialog.GraphicXTextBox.Text) + 50
         Dialog.NewYTextBox.Text = Val(Dialog.GraphicYTextBox.Text) + 20
         Dialog.PreviewButton.PerformClick()
         Dialog.OKButton.PerformClick()
-        AssertPoints(Line.Select(Function(P) New PointF(P.X + 50, P.Y - 20)), Canvas.MyGraphicObjects(0).PathPoints)
+        AssertPoints(Line.Select(Function(P) New PointF(P.X + 50, P.Y - 20)), Canvas.MyGraphicObjects(0).PathPoints, 1)
         AssertOneUndo(Canvas, 0, Line)
     End Sub
 
@@ -220,7 +187,7 @@ Public Class ObjectToolsIssue7Tests
         Dialog.OKButton.PerformClick()
         Assert.Equal(4, Canvas.MyGraphicObjects.Count)
         ' A quarter turn anticlockwise on the screen about the design origin: (x, y) to (y, -x).
-        AssertPoints(Line.Select(Function(P) New PointF(P.Y, -P.X)), Canvas.MyGraphicObjects(1).PathPoints)
+        AssertPoints(Line.Select(Function(P) New PointF(P.Y, -P.X)), Canvas.MyGraphicObjects(1).PathPoints, 1)
         Canvas.UndoOperation()
         Assert.Equal(1, Canvas.MyGraphicObjects.Count)
     End Sub
@@ -236,7 +203,7 @@ Public Class ObjectToolsIssue7Tests
         Dialog.YTextBox.Text = "50"
         Dialog.OKButton.PerformClick()
         Assert.Equal(3, Canvas.MyGraphicObjects.Count)
-        AssertPoints(Line.Select(Function(P) New PointF(P.X + 200, P.Y - 100)), Canvas.MyGraphicObjects(2).PathPoints)
+        AssertPoints(Line.Select(Function(P) New PointF(P.X + 200, P.Y - 100)), Canvas.MyGraphicObjects(2).PathPoints, 1)
         Assert.Equal(3, StartUp.AppSettings.LinearPattern.Number)
         Canvas.UndoOperation()
         Assert.Equal(1, Canvas.MyGraphicObjects.Count)

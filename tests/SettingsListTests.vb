@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Drawing.Design
-Imports System.Reflection
 
 ' Issue 3: the property grid of a document, driven through its rows as the grid commits them.
 Public Class SettingsListTests
@@ -19,20 +18,6 @@ Public Class SettingsListTests
         Canvas.SelectItems(0)
         Return g
     End Function
-
-    Private Function Row(Name As String) As GridItem
-        Dim Item = StartUp.MyNewCurrentDocument.PropertyGrid1.SelectedGridItem
-        While Item.Parent IsNot Nothing : Item = Item.Parent : End While
-        Return (From Category In Item.GridItems.Cast(Of GridItem)() From r In Category.GridItems.Cast(Of GridItem)() Where r.Label = Name Select r).Single()
-    End Function
-
-    ' Sets the row's value and raises PropertyValueChanged, as the grid does when a value is entered.
-    Private Sub Change(Item As GridItem, Value As Object)
-        Dim Grid = StartUp.MyNewCurrentDocument.PropertyGrid1
-        Dim Old = Item.Value
-        Item.PropertyDescriptor.SetValue(Grid.SelectedObject, Value)
-        GetType(PropertyGrid).GetMethod("OnPropertyValueChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {New PropertyValueChangedEventArgs(Item, Old)})
-    End Sub
 
     ' Answers the next modal window (dialog or message box) with Result.
     Private Sub AnswerNextDialog(Result As DialogResult)

@@ -1,31 +1,10 @@
-Imports System.Reflection
-
 Public Class StitchGenerationTests
-
-    ' A path drawn as the Line tool leaves it: made by CreateNewGraphObject, ended with Enter.
-    Private Function Draw(Canvas As CanvasControl, Closed As Boolean, ParamArray Points() As PointF) As GraphicOject
-        Canvas.CreateNewGraphObject()
-        For Each P In Points
-            Canvas.MyCurrentGraphObject.PathPoints.Add(P)
-            Canvas.MyCurrentGraphObject.PointTypes.Add("EndPoint")
-            Canvas.MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
-        Next
-        Canvas.MyCurrentGraphObject.Closed = Closed
-        Canvas.CurrentMode = "Creating"
-        StartUp.MyTopForm.DoneDrawingAddGraphicToList()
-        Return Canvas.MyGraphicObjects.Last
-    End Function
-
-    ' Raises a control's event through its protected On… method, as the control does.
-    Private Sub Raise(Target As Object, Type As Type, Method As String, Args As EventArgs)
-        Type.GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Args})
-    End Sub
 
     ' A left click on the canvas at design point (X, Y), as the mouse gives it.
     Private Sub ClickAt(Canvas As CanvasControl, X As Single, Y As Single)
         Dim Args As New MouseEventArgs(MouseButtons.Left, 1, CInt(Canvas.CanvasStartX + X * Canvas.CurrentZoomValue), CInt(Canvas.CanvasStartY + Y * Canvas.CurrentZoomValue), 0)
-        For Each Name In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
-            Raise(Canvas, GetType(Control), Name, Args)
+        For Each Name In {"MouseMove", "MouseDown", "MouseUp"}
+            Raise(Canvas, Name, Args)
         Next
     End Sub
 
@@ -36,13 +15,7 @@ Public Class StitchGenerationTests
             Other.Selected = False
         Next
         Canvas.SelectItems(Canvas.MyGraphicObjects.IndexOf(G))
-        Dim Grid = StartUp.MyNewCurrentDocument.PropertyGrid1
-        Dim Item = Grid.SelectedGridItem
-        While Item.Parent IsNot Nothing : Item = Item.Parent : End While
-        Item = (From Category In Item.GridItems.Cast(Of GridItem)() From r In Category.GridItems.Cast(Of GridItem)() Where r.Label = Name Select r).Single()
-        Dim Old = Item.Value
-        Item.PropertyDescriptor.SetValue(Grid.SelectedObject, Value)
-        Raise(Grid, GetType(PropertyGrid), "OnPropertyValueChanged", New PropertyValueChangedEventArgs(Item, Old))
+        Change(Row(Name), Value)
     End Sub
 
     Private Function Rounded(Points As IEnumerable(Of PointF)) As List(Of PointF)
@@ -70,7 +43,7 @@ Public Class StitchGenerationTests
     <InlineData("Jump", 2)>
     Public Sub EachLineTypeMakesItsStitches(Type As String, Count As Integer)
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, False, New PointF(0, 0), New PointF(300, 0))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
         If Type = "Jump" Then SetProperty(G, "LockAtStart", True)
         SetProperty(G, "Type", Type)
         Dim S = Rounded(G.StichLinePoints)
@@ -112,8 +85,8 @@ Public Class StitchGenerationTests
     <Fact>
     Public Sub LockStitchesAndAnUnderlayAreSewnWhenSetAndTheUnderlayCanBeRemoved()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, False, New PointF(0, 0), New PointF(300, 0))
-        Draw(Canvas, False, New PointF(0, 50), New PointF(300, 50))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
+        Draw(Canvas, "Single", False, New PointF(0, 50), New PointF(300, 50))
         SetProperty(G, "LockAtStart", True)
         SetProperty(G, "LockAtEnd", True)
         StartUp.MyTopForm.AddUnderlayMenu.PerformClick()
@@ -169,7 +142,7 @@ Public Class StitchGenerationTests
 
         ' A closed square: the inside rail 10 in from it, the outside rail 30 out, stitched in pairs
         ' inside then outside, back to where they began.
-        Dim C = Draw(Canvas, True, New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200))
+        Dim C = Draw(Canvas, "Single", True, New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200))
         SetProperty(C, "Type", "Satin")
         SetProperty(C, "SatinWidthInside", 10.0F)
         SetProperty(C, "SatinWidthOutside", 30.0F)
@@ -188,7 +161,7 @@ Public Class StitchGenerationTests
     <Fact>
     Public Sub SwapInsideOutsideSatinLinesSwapsTheRailsAndWidths()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, False, New PointF(0, 0), New PointF(300, 0))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
         SetProperty(G, "Type", "Satin")
         SetProperty(G, "SatinWidthInside", 10.0F)
         SetProperty(G, "SatinWidthOutside", 30.0F)
@@ -203,9 +176,9 @@ Public Class StitchGenerationTests
     <Fact>
     Public Sub FillSewsColumnsOverItsRegionLessItsHoleAndWithItsAddedGraphic()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, True, New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200))
-        Draw(Canvas, True, New PointF(80, 80), New PointF(120, 80), New PointF(120, 120), New PointF(80, 120))
-        Draw(Canvas, True, New PointF(200, 50), New PointF(260, 50), New PointF(260, 100), New PointF(200, 100))
+        Dim G = Draw(Canvas, "Single", True, New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200))
+        Draw(Canvas, "Single", True, New PointF(80, 80), New PointF(120, 80), New PointF(120, 120), New PointF(80, 120))
+        Draw(Canvas, "Single", True, New PointF(200, 50), New PointF(260, 50), New PointF(260, 100), New PointF(200, 100))
         SetProperty(G, "Type", "Fill")
         SetProperty(G, "AddStitchesToLines", False)
         Dim Columns = G.StichLinePoints.Select(Function(P) P.X).Distinct().OrderBy(Function(X) X).ToList()
@@ -241,8 +214,8 @@ Public Class StitchGenerationTests
     <Fact>
     Public Sub FillSectionsAreReorderedReversedAndCombinedInSectionSorting()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, True, New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200))
-        Draw(Canvas, True, New PointF(80, 80), New PointF(120, 80), New PointF(120, 120), New PointF(80, 120))
+        Dim G = Draw(Canvas, "Single", True, New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200))
+        Draw(Canvas, "Single", True, New PointF(80, 80), New PointF(120, 80), New PointF(120, 120), New PointF(80, 120))
         SetProperty(G, "Type", "Fill")
         StartUp.MyTopForm.AddHoleToolStripMenu.PerformClick()
         ClickAt(Canvas, 100, 0)
@@ -254,7 +227,7 @@ Public Class StitchGenerationTests
             Sorting.Show()
             Assert.Equal(0, G.CurrentTopOfGridItem)
             Dim Grid = Sorting.SectionsDataGridView
-            Raise(Grid, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(4, 0))
+            Raise(Grid, "CellClick", New DataGridViewCellEventArgs(4, 0))
             Sorting.DownButton.PerformClick()
             Assert.Equal({1, 0}, {CInt(Grid(1, 0).Value), CInt(Grid(1, 1).Value)})
             Assert.Equal({"Forward", "Reverse"}, {Grid(4, 0).Value, Grid(4, 1).Value})
@@ -266,8 +239,8 @@ Public Class StitchGenerationTests
         Using Sorting As New SectionSorting
             Sorting.Show()
             Sorting.CombineSectionsButton.PerformClick()
-            Raise(Sorting.SectionsDataGridView, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(1, 1))
-            Raise(Sorting.SectionsDataGridView, GetType(DataGridView), "OnCellClick", New DataGridViewCellEventArgs(1, 0))
+            Raise(Sorting.SectionsDataGridView, "CellClick", New DataGridViewCellEventArgs(1, 1))
+            Raise(Sorting.SectionsDataGridView, "CellClick", New DataGridViewCellEventArgs(1, 0))
         End Using
         Assert.Equal("0:1", G.CombineSections)
         Assert.Equal(1, G.SectionOrdering.Count)
@@ -277,7 +250,7 @@ Public Class StitchGenerationTests
     <Fact>
     Public Sub FillPatternTilesItsGridPointsAndTakesPointsEditedByHand()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, True, New PointF(60, 60), New PointF(90, 60), New PointF(90, 90), New PointF(60, 90))
+        Dim G = Draw(Canvas, "Single", True, New PointF(60, 60), New PointF(90, 60), New PointF(90, 90), New PointF(60, 90))
         SetProperty(G, "Type", "FillPattern")
         SetProperty(G, "Offset", 50)
         ' Odd columns move 50 down, kept within the grid's last row.
@@ -321,7 +294,7 @@ Public Class StitchGenerationTests
                 Letter("A", New PointF(0, 0), New PointF(20, -60), New PointF(40, 0)), Letter(" ", New PointF(0, 0), New PointF(30, 0))})
         End Using
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim G = Draw(Canvas, False, New PointF(0, 0), New PointF(500, 0))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(500, 0))
         SetProperty(G, "Type", "Lettering")
         SetProperty(G, "LetteringFilename", FontFile)
         SetProperty(G, "LetteringText", "A A")
@@ -338,7 +311,7 @@ Public Class StitchGenerationTests
         For Each Angle In {45, 67.6, 135}
             V.Add(New PointF(CSng(V.Last.X + 100 * Math.Cos(Angle * Math.PI / 180)), CSng(V.Last.Y + 100 * Math.Sin(Angle * Math.PI / 180))))
         Next
-        Dim G = Draw(Canvas, False, V.ToArray())
+        Dim G = Draw(Canvas, "Single", False, V.ToArray())
         SetProperty(G, "Type", "Cutwork")
         Assert.Equal(2, G.ChildGraphic.Count)
         Assert.Equal(G.ChildGraphic(0).StichLinePoints, G.ChildGraphic(1).StichLinePoints)
@@ -354,10 +327,10 @@ Public Class StitchGenerationTests
     <Fact>
     Public Sub StitchPatternRepeatsPastedStitchesAlongThePath()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim Pattern = Draw(Canvas, False, New PointF(0, 0), New PointF(10, -10), New PointF(20, 0))
+        Dim Pattern = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(10, -10), New PointF(20, 0))
         SetProperty(Pattern, "Type", "AsDrawnSingle")
         StartUp.MyTopForm.CopyStichesMenu.PerformClick()
-        Dim G = Draw(Canvas, False, New PointF(0, 100), New PointF(200, 100))
+        Dim G = Draw(Canvas, "Single", False, New PointF(0, 100), New PointF(200, 100))
         SetProperty(G, "Type", "StitchPattern")
         StartUp.MyTopForm.PasteStichesToStichObjectMenu.PerformClick()
         Dim S = Rounded(G.StichLinePoints)

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class StitchSimulatorTests
     Implements IDisposable
 
@@ -16,32 +14,18 @@ Public Class StitchSimulatorTests
         StartUp.MyTopForm.StichPointsMenu.Checked = ShowPoints
     End Sub
 
-    ' A line drawn as the Line tool leaves it: made by CreateNewGraphObject, ended with Enter.
-    Private Function AddLine(Canvas As CanvasControl, ParamArray Points() As PointF) As GraphicOject
-        Canvas.CreateNewGraphObject()
-        Canvas.MyCurrentGraphObject.TypeOfStichLine = "Single"
-        For Each P In Points
-            Canvas.MyCurrentGraphObject.PathPoints.Add(P)
-            Canvas.MyCurrentGraphObject.PointTypes.Add("EndPoint")
-            Canvas.MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
-        Next
-        Canvas.CurrentMode = "Creating"
-        StartUp.MyTopForm.DoneDrawingAddGraphicToList()
-        Return Canvas.MyGraphicObjects.Last
-    End Function
-
     ' Ticks of the movie's timer, as the message loop raises them.
     Private Sub Tick(Canvas As CanvasControl, Times As Integer)
         For i = 1 To Times
-            GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Canvas.MovieTimer, {EventArgs.Empty})
+            Raise(Canvas.MovieTimer, "Tick", EventArgs.Empty)
         Next
     End Sub
 
     <Fact>
     Public Sub TicksSewTheStitchesInOrderAndTheRunEndsWithTheWholeDesign()
         Dim Canvas = NewDocument().MyCanvasControl
-        Dim A = AddLine(Canvas, New PointF(0, 0), New PointF(300, 0))
-        Dim B = AddLine(Canvas, New PointF(0, 100), New PointF(300, 100))
+        Dim A = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
+        Dim B = Draw(Canvas, "Single", False, New PointF(0, 100), New PointF(300, 100))
         Dim Total = A.StichLinePoints.Count + B.StichLinePoints.Count
         StartUp.MyTopForm.ToolStripButton1.PerformClick()
         Assert.True(Canvas.PlayingMovieNow)
@@ -64,7 +48,7 @@ Public Class StitchSimulatorTests
     Public Sub SecondClickAnotherToolAnEditOrClosingStopsTheMovie()
         Dim Document = NewDocument()
         Dim Canvas = Document.MyCanvasControl
-        Dim A = AddLine(Canvas, New PointF(0, 0), New PointF(300, 0))
+        Dim A = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
         StartUp.MyTopForm.ToolStripButton1.PerformClick()
         Tick(Canvas, 2)
         StartUp.MyTopForm.ToolStripButton1.PerformClick()
