@@ -100,7 +100,7 @@ Partial Public Class CanvasControl
 
     ''' <summary>
     ''' The column status text: the rail by CurrentColumnPoint and the point type by
-    ''' CurrentBiezerPoint0, as the column's Delete Last Point chooses it.
+    ''' CurrentBiezerPoint0, shown after each column click and after Delete Last Point.
     ''' </summary>
     Public Sub UpdateColumnStatusText()
         If IsOdd(CurrentColumnPoint) Then
@@ -1051,25 +1051,9 @@ Partial Public Class CanvasControl
                 End Try
                 'Update instruction message bar
 
-                If IsOdd(CurrentColumnPoint) = True Then
-                    'Point is on outside
-                    Select Case Me.CurrentBiezerPoint0
-                        ' An odd CurrentColumnPoint selects the outside messages. This handler
-                        ' does not change CurrentColumnPoint, so the side is the one it held
-                        ' before the delete.
-                        Case 0, 3
-                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.OutsideCurveColumnEndPoint
-                        Case 1, 2
-                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.OutsideCurveColumnControlPoint
-                    End Select
-                Else
-                    Select Case Me.CurrentBiezerPoint0
-                        Case 0, 3
-                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.InsideCurveColumnEndPoint
-                        Case 1, 2
-                            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.Resources.InsideCurveColumnControlPoint
-                    End Select
-                End If
+                ' This handler does not change CurrentColumnPoint, so the side is the one it held
+                ' before the delete.
+                UpdateColumnStatusText()
             Case 8
                 'Stop drawing
                 StartUp.MyTopForm.DoneDrawingAddGraphicToList()
