@@ -589,17 +589,7 @@ Partial Public Class TopForm
     End Sub
 
     Sub AddLineAfter()
-        Try
-            DeselectToolBoxes()
-            AddLineAfterMenu.Checked = True
-            IsOverHighlightedActive = True
-            MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
-            MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = System.Guid.Empty
-            MyNewCurrentDocument.MyCanvasControl.CurrentMode = "InsertLineAfter"
-            MyTopForm.InstructionStatusBar.Text = My.Resources.InsertLineAfterStep1
-            MyNewCurrentDocument.MyCanvasControl.PaintMe()
-        Catch ex As System.Exception
-        End Try
+        StartObjectTool(AddLineAfterMenu, "InsertLineAfter", My.Resources.InsertLineAfterStep1)
     End Sub
 
     Private Sub AddCurveBefore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddCurveBeforeMenu.Click

@@ -41,17 +41,7 @@ Partial Public Class TopForm
     End Sub
 
     Public Sub AddCurveAfter()
-        Try
-            DeselectToolBoxes()
-            AddCurveAfterMenu.Checked = True
-            IsOverHighlightedActive = True
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Guid.Empty
-            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "InsertCurveAfter"
-            StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.InsertCurveAfterStep1
-            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
-        Catch ex As Exception
-        End Try
+        StartObjectTool(AddCurveAfterMenu, "InsertCurveAfter", My.Resources.InsertCurveAfterStep1)
     End Sub
 
     Private Sub DeleteLineBefore_Click(ByVal sender As System.Object, _

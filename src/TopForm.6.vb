@@ -432,17 +432,7 @@ Partial Public Class TopForm
     End Sub
 
     Private Sub AlignPointToGridMenu_Click(sender As Object, e As EventArgs) Handles AlignPointToGridMenu.Click
-        Try
-            DeselectToolBoxes()
-            AlignPointToGridMenu.Checked = True
-            IsOverHighlightedActive = True
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "AlignPointToGrid"
-            MyTopForm.InstructionStatusBar.Text = My.Resources.AlignPointToGridStep1
-            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
-        Catch ex As Exception
-        End Try
+        StartObjectTool(AlignPointToGridMenu, "AlignPointToGrid", My.Resources.AlignPointToGridStep1)
     End Sub
 
     ''' <summary>
@@ -450,23 +440,13 @@ Partial Public Class TopForm
     ''' or at the percentage of its length typed in AddEndPointsTextBox.
     ''' </summary>
     Private Sub PickAPointOnCurveMenu_Click(sender As Object, e As EventArgs) Handles PickAPointOnCurveMenu.Click, PickAPercentagePointOnCurveMenuItem.Click
-        Try
-            DeselectToolBoxes()
-            AddEnpointToCurveMenu.Checked = True
-            CType(sender, ToolStripMenuItem).Checked = True
-            IsOverHighlightedActive = True
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
-            StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            If sender Is PickAPointOnCurveMenu Then
-                StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "PickAPointOnCurve"
-                MyTopForm.InstructionStatusBar.Text = My.Resources.PickAPointOnCurveStep1
-            Else
-                StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "PickAPercentagePointOnCurve"
-                MyTopForm.InstructionStatusBar.Text = My.Resources.PickAPercentagePointOnCurveStep1
-            End If
-            StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
-        Catch ex As Exception
-        End Try
+        If sender Is PickAPointOnCurveMenu Then
+            StartObjectTool(sender, "PickAPointOnCurve", My.Resources.PickAPointOnCurveStep1)
+        Else
+            StartObjectTool(sender, "PickAPercentagePointOnCurve", My.Resources.PickAPercentagePointOnCurveStep1)
+        End If
+        ' The parent menu is checked as well, as for Space Curves Equally.
+        AddEnpointToCurveMenu.Checked = True
     End Sub
 
     Private Sub StichPointsButton_Click_1(sender As Object, e As EventArgs) Handles StichPointsMenu.Click
