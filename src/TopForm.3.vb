@@ -264,7 +264,7 @@ Partial Public Class TopForm
             MyCutCopyPasteGraphic.Clear()
             For I As Integer = MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1 To 0 Step -1
                 If MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Item(I).Selected = True Then
-                    MyCutCopyPasteGraphic.Add(MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Item(I))
+                    MyCutCopyPasteGraphic.Insert(0, MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Item(I))
                     MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.RemoveAt(I)
                     PasteOffset = 0
                 End If

@@ -126,6 +126,18 @@ Public Class CanvasInputTests
     End Sub
 
     <Fact>
+    Public Sub CutAndPasteKeepTheStitchOrder()
+        Dim Canvas = NewCanvas()
+        For Each Y In {20, 220, 420}
+            Draw(Canvas, "Single", False, New PointF(0, Y), New PointF(100, Y))
+        Next
+        StartUp.MyTopForm.SelectAllMenuItem.PerformClick()
+        StartUp.MyTopForm.CutMenu.PerformClick()
+        StartUp.MyTopForm.PasteMenu.PerformClick()
+        Assert.Equal({40.0F, 240.0F, 440.0F}, Canvas.MyGraphicObjects.Select(Function(G) G.PathPoints(0).Y))
+    End Sub
+
+    <Fact>
     Public Sub AHandleMissLeavesTheHitTestOutputsAlone()
         Dim Canvas = NewCanvas()
         DrawLine(Canvas)
