@@ -154,14 +154,15 @@ Module StartUp
     End Sub
 
     Public Sub GetDefaultsData(ByVal FileName As String)
-
+        Dim objFileStream As FileStream = Nothing
         Try
             Dim objBinaryFormatter As BinaryFormatter = New BinaryFormatter
-            Dim objFileStream As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+            objFileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
             AppSettings = DirectCast(objBinaryFormatter.Deserialize(objFileStream), ApplicationSettings)
             objFileStream.Close()
 
         Catch ex As Exception
+            If objFileStream IsNot Nothing Then objFileStream.Close()
             GetDefaultsDataFromApplicationDirectory()
         End Try
         MyTopForm.ScaleThisAmountTextBox.Text = AppSettings.Defaults.ObjectScale

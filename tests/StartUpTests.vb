@@ -27,6 +27,22 @@ Public Class StartUpTests
     End Sub
 
     <Fact>
+    Public Sub AnUnreadableSettingsFileIsReplacedOnClosing()
+        StartProgram()
+        Dim SettingsFile = Path.Combine(StartUp.CommonApplicationDataFolderLocation, StartUp.DefaultsFileName)
+        Dim Garbage(299) As Byte
+        Call New Random(1).NextBytes(Garbage)
+        File.WriteAllBytes(SettingsFile, Garbage)
+        StartUp.GetDefaultsData(SettingsFile)
+        ' Closing shows a message when the file is still open, so the test first opens it as closing does.
+        File.Open(SettingsFile, FileMode.Create, FileAccess.Write).Close()
+        StartUp.EndProgram()
+        Using FS As New FileStream(SettingsFile, FileMode.Open)
+            Assert.IsType(Of ApplicationSettings)(New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(FS))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WithNoKeyStoredTheLicenceIsRefusedAndTheKeyCanBeEntered()
         Dim Mode = Security.CheckLicense("", "")
         Assert.Equal(CInt(LicenseModes.PurchasedUnlicenced), Mode)
