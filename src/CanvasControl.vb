@@ -120,6 +120,12 @@ Partial Public Class CanvasControl
         End Try
     End Sub
 
+    ' Mono scales only the location of a user control in a form that scales to its font, so
+    ' the size is scaled here too, as .NET does, for the anchors to keep the designer's margins.
+    Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
+        MyBase.ScaleControl(factor, specified Or BoundsSpecified.Size)
+    End Sub
+
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 

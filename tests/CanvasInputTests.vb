@@ -35,6 +35,17 @@ Public Class CanvasInputTests
     End Sub
 
     <Fact>
+    Public Sub TheCanvasReachesTheEdgesOfItsPanelWhereverTheSplitterIs()
+        Dim Canvas = NewCanvas()
+        Dim Split = StartUp.MyNewCurrentDocument.SplitContainer1
+        For Each Distance In {Split.SplitterDistance - 300, Split.SplitterDistance}
+            Split.SplitterDistance = Distance
+            Assert.InRange(Split.Panel1.ClientSize.Width - Canvas.Right, 0, 8)
+            Assert.InRange(Split.Panel1.ClientSize.Height - Canvas.Bottom, 0, 8)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ALineColumnAlternatesRailsAndGetsSatinStitches()
         Dim Canvas = NewCanvas()
         StartUp.MyTopForm.LineColumnMenu.PerformClick()
