@@ -25,8 +25,11 @@ Public Class TextForm
 
             m = New Matrix
             ' An identity matrix means Flatten only replaces curves with line segments. The
-            ' resolution is the flatness tolerance, so smaller values give more points.
+            ' resolution is the flatness tolerance, so smaller values give more points. Mono's
+            ' Flatten drops the close flag of a figure that ends in a curve, and CloseAllFigures
+            ' puts it back.
             gp.Flatten(m, Val(ResolutionTextBox.Text))
+            gp.CloseAllFigures()
 
             ' One Guid is shared by every object from this text, so all letters share one group.
             Dim myGuid As Guid = Guid.NewGuid()
@@ -93,8 +96,8 @@ Public Class TextForm
                 StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.Add(s)
                 StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Add("EndPoint")
                 StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
-                ' 129 and 161 mark the last point of a closed figure. The object is added to the
-                ' design only here, so a figure without either flag is never added.
+                ' 129 and 161 mark the last point of a closed figure, which every figure is after
+                ' CloseAllFigures. The object is added to the design only here.
                 If gp.PathTypes(i) = "129" Or gp.PathTypes(i) = "161" Then
                     If StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.First = StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.Last Then
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject)

@@ -102,6 +102,21 @@ Public Class DialogIssue9Tests
     End Sub
 
     <Fact>
+    Public Sub InsertTextOfSOSMakesFourClosedObjectsForEachStitchChoice()
+        For Each Choice In {"Satin", "Fill", "AsDrawnQuad"}
+            Dim Canvas = NewCanvas()
+            WhenOpen(Of TextForm)(Sub(Dialog)
+                                      Dialog.TextBox.Text = "SOS"
+                                      CType(Dialog.Controls.Find(Choice & "RadioButton", True)(0), RadioButton).Checked = True
+                                      Dialog.OKButton.PerformClick()
+                                  End Sub)
+            StartUp.MyTopForm.TextMenu.PerformClick()
+            Assert.Equal(Enumerable.Repeat(Choice, 4), Canvas.MyGraphicObjects.Select(Function(G) G.TypeOfStichLine))
+            Assert.All(Canvas.MyGraphicObjects, Sub(G) Assert.Equal(G.PathPoints.First, G.PathPoints.Last))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SetHoopStoresThePresetAndTheTypedGrid()
         NewDocument()
         Try
