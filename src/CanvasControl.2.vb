@@ -22,6 +22,7 @@ Partial Public Class CanvasControl
         Dim EndPoint0 As PointF = Nothing
         Dim NewPoint As PointF = Nothing
         Dim SetControls As Boolean = False
+        Dim Smooth As Boolean = False
         For I = 0 To Paths.Count - 1
             Select Case Paths(I).Name
                 Case "path"
@@ -33,6 +34,8 @@ Partial Public Class CanvasControl
                     StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Creating"
                     For K = 0 To NodeArray.Count - 1
                         Dim Node As String = NodeArray(K)
+                        ' Every command letter says whether the segments after it are S or s ones.
+                        If Node <> "" And Not IsNumeric(Node) Then Smooth = (Node = "S" Or Node = "s")
                         Select Case Node
                             Case "M"
                                 CurveIs = False
@@ -90,6 +93,21 @@ Partial Public Class CanvasControl
                                 ' Changing K inside the For loop is honoured, so the loop resumes
                                 ' after the Y token.
                                 K = K + 1
+                                ' An S or s segment's first control point is the previous second
+                                ' control point reflected about the current point, or the current
+                                ' point itself after a segment that is not cubic. Its pairs are
+                                ' then the second control point and the endpoint.
+                                If Smooth And CurrentBiezerPoint0 = 1 Then
+                                    Dim Reflected As PointF = EndPoint0
+                                    If MyCurrentGraphObject.PointTypes.Count > 1 AndAlso MyCurrentGraphObject.PointTypes(MyCurrentGraphObject.PointTypes.Count - 2) = "ControlPoint" Then
+                                        Dim Previous As PointF = MyCurrentGraphObject.PathPoints(MyCurrentGraphObject.PathPoints.Count - 2)
+                                        Reflected = New PointF(2 * EndPoint0.X - Previous.X, 2 * EndPoint0.Y - Previous.Y)
+                                    End If
+                                    MyCurrentGraphObject.PathPoints.Add(Reflected)
+                                    MyCurrentGraphObject.PointTypes.Add("ControlPoint")
+                                    MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
+                                    CurrentBiezerPoint0 = 2
+                                End If
                                 'Set Points
                                 If EndPoint0IsSet Then
                                     MyCurrentGraphObject.PathPoints.Add(NewPoint)
@@ -108,7 +126,8 @@ Partial Public Class CanvasControl
                                     ' A cubic segment is three pairs. Counter values 1 and 2 mark
                                     ' control points, and 3 wraps to 0 for the endpoint. "C 1 1 2
                                     ' 2 3 3 4 4 5 5 6 6" gives Control, Control, End, Control,
-                                    ' Control, End. S and s run through the same three-pair cycle.
+                                    ' Control, End. S and s run through the same cycle from its
+                                    ' second control point, after their reflected first one.
                                     If CurrentBiezerPoint0 > 2 Then
                                         CurrentBiezerPoint0 = 0
                                     End If

@@ -140,6 +140,23 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub ImportSVGMakesSAndSSegmentsWithReflectedControlPoints()
+        Dim Doc = NewDocument()
+        Dim FileName = NewFile(".svg", "<svg><path d=""M300 300 C 320 250 380 250 400 300 S 480 350 500 300 S 580 250 600 300""/>" &
+                               "<path d=""M 600,100 c 20,-40 80,-40 100,0 s 80,40 100,0 80,-40 100,0""/></svg>")
+        AnswerDialogs(Sub() StartUp.MyTopForm.ImportSVGFileToolStripMenuItem.PerformClick(), FileName)
+
+        Dim Objects = Doc.MyCanvasControl.MyGraphicObjects
+        For Each G In Objects
+            Assert.Equal({"EndPoint", "ControlPoint", "ControlPoint", "EndPoint", "ControlPoint", "ControlPoint", "EndPoint", "ControlPoint", "ControlPoint", "EndPoint"}, G.PointTypes)
+        Next
+        AssertPoints({New PointF(300, 300), New PointF(320, 250), New PointF(380, 250), New PointF(400, 300), New PointF(420, 350),
+                      New PointF(480, 350), New PointF(500, 300), New PointF(520, 250), New PointF(580, 250), New PointF(600, 300)}, Objects(0).PathPoints)
+        AssertPoints({New PointF(600, 100), New PointF(620, 60), New PointF(680, 60), New PointF(700, 100), New PointF(720, 140),
+                      New PointF(780, 140), New PointF(800, 100), New PointF(820, 60), New PointF(880, 60), New PointF(900, 100)}, Objects(1).PathPoints)
+    End Sub
+
+    <Fact>
     Public Sub ImportSVGOfAMalformedFileIsReportedAndAddsNothing()
         Dim Doc = NewDocument()
         Dim FileName = NewFile(".svg", "<svg><path d=""M10,10 L100,10""/><path/></svg>")
