@@ -39,6 +39,8 @@ Partial Public Class CanvasControl
                 Graphic.ChildGraphic.Clear()
                 Graphic.MainPathFlattened.Flatten(CentreMatrix, 0.005)
                 AllPoints = CopyBySerialization(Graphic.MainPathFlattened.PathData.Points).ToList()
+                ' A closed figure is walked back to its first point unless it already ends there.
+                If Graphic.Closed AndAlso AllPoints.LastOrDefault <> AllPoints.FirstOrDefault Then AllPoints.Add(AllPoints(0))
                 Select Case Graphic.NumberOfCutters
                     Case "2 Cutwork Needles"
                         Graphic.ChildGraphic.Add(New GraphicOject)
@@ -658,6 +660,7 @@ Partial Public Class CanvasControl
         End Select
 
         AllPoints = CopyBySerialization(Graphic.MainPathFlattened.PathData.Points).ToList()
+        If Graphic.Closed AndAlso AllPoints.LastOrDefault <> AllPoints.FirstOrDefault Then AllPoints.Add(AllPoints(0))
 
         ' An empty flattened path produces nothing and leaves the previous stitch lists in place.
         If AllPoints.Count > 0 Then

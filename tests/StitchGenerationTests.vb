@@ -82,6 +82,24 @@ Public Class StitchGenerationTests
         Assert.Equal(300.0F, S.Max(Function(P) P.X))
     End Sub
 
+    ' A closed square is sewn, and cut, as the same square drawn back to its first point: its
+    ' closing side too, at the stitch length of the others.
+    <Theory>
+    <InlineData("Single")>
+    <InlineData("Double")>
+    <InlineData("Chain")>
+    <InlineData("Cutwork")>
+    Public Sub AClosedShapeIsSewnAlongItsClosingSide(Type As String)
+        Dim Canvas = NewDocument().MyCanvasControl
+        Dim Square = {New PointF(0, 0), New PointF(200, 0), New PointF(200, 200), New PointF(0, 200)}
+        Dim Closed = Draw(Canvas, "Single", True, Square)
+        Dim Open = Draw(Canvas, "Single", False, Square.Concat({Square(0)}).ToArray())
+        SetProperty(Closed, "Type", Type)
+        SetProperty(Open, "Type", Type)
+        Dim Stitches = Function(G As GraphicOject) If(Type = "Cutwork", G.ChildGraphic(0), G).StichLinePoints
+        Assert.Equal(Stitches(Open), Stitches(Closed))
+    End Sub
+
     <Fact>
     Public Sub LockStitchesAndAnUnderlayAreSewnWhenSetAndTheUnderlayCanBeRemoved()
         Dim Canvas = NewDocument().MyCanvasControl
