@@ -10,9 +10,11 @@ Partial Public Class CanvasControl
 
     ''' <summary>
     ''' Spaces the picked points of MultiPointIndexes evenly and carries each point's curve, or its
-    ''' whole group, along with it. The axis comes from CurrentMode.
+    ''' whole group, along with it. The axis comes from CurrentMode. Fewer than three picks change
+    ''' nothing.
     ''' </summary>
     Public Sub SpaceCurvesEqually()
+        If MultiPointIndexes.Count < 3 Then Exit Sub
         ' The two lists start with the same values. After EvenlySpacePoints, each curve is moved
         ' by its New entry minus its Old entry, so an entry that stays unchanged moves nothing.
         Dim OldMultiPointsBeginPoints As New List(Of PointF)
@@ -101,7 +103,7 @@ Partial Public Class CanvasControl
                 MultiStepGroupGUID = Guid.Empty
                 MultiPointIndexes.Clear()
         End Select
-        ' An undo entry is recorded on every call, even when no point moved.
+        ' An undo entry is recorded on every spacing, even when no point moved.
         UpdateUndoBuffer()
 
     End Sub

@@ -65,6 +65,17 @@ Public Class ObjectToolsIssue7Tests
     End Sub
 
     <Fact>
+    Public Sub SpaceCurvesEquallyWithOnePickLeavesTheCurveOnTheRightClick()
+        Dim Canvas = NewCanvas()
+        Dim Line = AddLine(Canvas, 100, 100, 100, 150)
+        StartUp.MyTopForm.SpaceCurveEquallyVerticalMenu.PerformClick()
+        Click(Canvas, 100, 100)
+        Mouse(Canvas, "MouseDown", MouseButtons.Right, 500, 500)
+        Mouse(Canvas, "MouseUp", MouseButtons.Right, 500, 500)
+        AssertPoints(Line, Canvas.MyGraphicObjects(0).PathPoints)
+    End Sub
+
+    <Fact>
     Public Sub MirrorCurveInXMirrorsAboutThePickedHandle()
         Dim Canvas = NewCanvas()
         Dim Line = AddLine(Canvas, 100, 100, 300, 100, 300, 200)
