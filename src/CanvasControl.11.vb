@@ -650,7 +650,7 @@ Partial Public Class CanvasControl
     ''' Applies the snaps to CurrentMousePoint: with Ctrl held to the end points of the objects,
     ''' with Shift held while drawing to the axis of the last click. Then it works out the design
     ''' point again, and its nearest grid point (AppSettings.Grid.SnapDistance apart, through the
-    ''' design origin).
+    ''' design origin; with no distance, the design point itself).
     ''' </summary>
     Private Sub SnapMousePoint()
         If IsControlKeyPressed Then SnapToPointsUsingGraphicsPaths()
@@ -659,6 +659,7 @@ Partial Public Class CanvasControl
         Dim SnapDistance As Single = StartUp.AppSettings.Grid.SnapDistance
         CurrentSnapToGridTransformedMousePoint = New PointF(CSng(Math.Round(CurrentTransformedMousePoint.X / SnapDistance) * SnapDistance),
                                                             CSng(Math.Round(CurrentTransformedMousePoint.Y / SnapDistance) * SnapDistance))
+        If SnapDistance = 0 Then CurrentSnapToGridTransformedMousePoint = CurrentTransformedMousePoint
     End Sub
 
     ''' <summary>
