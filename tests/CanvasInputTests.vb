@@ -38,12 +38,12 @@ Public Class CanvasInputTests
     Public Sub SnapToHoopPutsTheClicksOnTheGridAndWithSnapDistance0AtTheClicks()
         Dim Canvas = NewCanvas()
         StartUp.MyTopForm.SnapToHoopMenu.Checked = True
-        Dim Sd = StartUp.AppSettings.Grid.SnapDistance
+        Dim OldSnapDistance = StartUp.AppSettings.Grid.SnapDistance
         StartUp.AppSettings.Grid.SnapDistance = 0
         Dim AtClicks = DrawLine(Canvas)
         StartUp.AppSettings.Grid.SnapDistance = 10
         Dim OnGrid = DrawLine(Canvas)
-        StartUp.AppSettings.Grid.SnapDistance = Sd
+        StartUp.AppSettings.Grid.SnapDistance = OldSnapDistance
         AssertPoints({Design(Canvas, 100, 100), Design(Canvas, 300, 100), Design(Canvas, 300, 200)}, AtClicks.PathPoints)
         Dim Snap = Function(X As Integer, Y As Integer) New PointF(Math.Round(Design(Canvas, X, Y).X / 10) * 10, Math.Round(Design(Canvas, X, Y).Y / 10) * 10)
         AssertPoints({Snap(100, 100), Snap(300, 100), Snap(300, 200)}, OnGrid.PathPoints)
