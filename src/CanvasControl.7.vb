@@ -37,9 +37,13 @@ Partial Public Class CanvasControl
                 ' The bitmap is 20% larger than the bounds, and the translation below leaves a 10%
                 ' margin on each side. For example, bounds of 100 x 50 at (30, 40) give a 120 x 60
                 ' bitmap and a shift of (-20, -35), so the path spans 10..110 by 5..55. With no
-                ' child stitches the bounds are empty and the bitmap size is zero. This branch is
-                ' outside the Try.
-                ThumbNailBitMap = New Bitmap(CInt(tRect.Width * 1.2), CInt(tRect.Height * 1.2))
+                ' child stitches, or all of them on one straight line, a side is zero and no bitmap
+                ' can be made: the letter keeps a blank thumbnail, as a straight line does.
+                Try
+                    ThumbNailBitMap = New Bitmap(CInt(tRect.Width * 1.2), CInt(tRect.Height * 1.2))
+                Catch ex As Exception
+                    Exit Sub
+                End Try
                 Dim ImageBuffer2 As Graphics = Graphics.FromImage(ThumbNailBitMap)
                 ImageBuffer2.SmoothingMode = SmoothingMode.None
                 ImageBuffer2.Clear(Me.BackColor)

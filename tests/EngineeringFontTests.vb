@@ -86,6 +86,19 @@ Public Class EngineeringFontTests
         Assert.Equal(-100, Lettering.StichLinePoints(7).Y, 3)
     End Sub
 
+    ' A letter such as "-" or "I", whose stitches lie on one straight line, has a thumbnail too.
+    <Fact>
+    Public Sub AddFontOfStrokesOnOneLineRefreshesTheThumbnails()
+        For Each X In {0, 50, 100, 150, 200}
+            Draw(Canvas, "Single", False, New PointF(X, 0), New PointF(X + 40, 0))
+        Next
+        Canvas.SelectItems(0)
+        Canvas.SelectItems(1)
+        StartUp.MyTopForm.AddFontToolStripMenuItem.PerformClick()
+        Assert.Equal(4, Canvas.MyGraphicObjects.Count)
+        Assert.Equal(4, StartUp.MyNewCurrentDocument.GraphicObjectThumbnailGrid.Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub CleanLettersDropsAStrokeThatCopiesAnEarlierOneInEveryLetter()
         Dim Letter = AddLetter({0, 0, 40, -100}, {0, 0, 40, -100}, {40, -100, 80, 0})
