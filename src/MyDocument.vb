@@ -255,7 +255,10 @@ Public Class MyDocument
             End If
             Me.MyCanvasControl.UpdateUndoBuffer()
         Catch ex As Exception
-
+            ' The row that could not be applied is reported, and what it changed is recorded as one
+            ' step that Undo takes back.
+            MsgBox(ex.Message)
+            Me.MyCanvasControl.UpdateUndoBuffer()
         End Try
 
     End Sub

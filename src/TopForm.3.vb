@@ -251,6 +251,7 @@ Partial Public Class TopForm
             MyNewCurrentDocument.DocumentStatus = "Saved"
             Save = True
         Catch ex As Exception
+            MessageBox.Show("Exception:" & ex.ToString, "Save error:")
         End Try
     End Function
 

@@ -84,6 +84,7 @@ Partial Public Class TopForm
                 StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Image"
             End If
         Catch ex As Exception
+            MessageBox.Show("Exception:" & ex.ToString, "Load error:")
         End Try
     End Sub
 

@@ -117,6 +117,29 @@ Public Class DialogIssue9Tests
     End Sub
 
     <Fact>
+    Public Sub InsertTextWithNoTextSaysWhyNothingWasAdded()
+        Dim Canvas = NewCanvas()
+        ' Each message box is closed and then disposed, as it is owned by the dialog that stays open.
+        Dim Messages As New List(Of Form), Tick As New Timer With {.Interval = 200}
+        AddHandler Tick.Tick, Sub()
+                                  For Each Message In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal And Not TypeOf F Is TextForm).ToList
+                                      Messages.Add(Message)
+                                      Message.Close()
+                                  Next
+                              End Sub
+        WhenOpen(Of TextForm)(Sub(Dialog)
+                                  Dialog.TextBox.Text = ""
+                                  Tick.Start()
+                                  Dialog.OKButton.PerformClick()
+                              End Sub)
+        StartUp.MyTopForm.TextMenu.PerformClick()
+        Tick.Stop()
+        Messages.ForEach(Sub(Message) Message.Dispose())
+        Assert.Empty(Canvas.MyGraphicObjects)
+        Assert.Single(Messages)
+    End Sub
+
+    <Fact>
     Public Sub SetHoopStoresThePresetAndTheTypedGrid()
         NewDocument()
         Try

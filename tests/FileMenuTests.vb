@@ -186,6 +186,23 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub SaveAndExportThatCannotWriteTheirFileSaySo()
+        Dim Doc = NewDocument()
+        AddStitchObject(Doc, 1, New PointF(0, 0), New PointF(30, 0))
+        Doc.DocumentStatus = "Changed"
+        Dim NoFolder = Path.Combine(TempFolder, "missing", "design")
+        Dim Saved As Boolean = True
+        Dim Messages = AnswerDialogs(Sub()
+                                         Saved = StartUp.MyTopForm.Save(NoFolder & ".stich")
+                                         StartUp.MyTopForm.ExportDSTFile(Doc.MyCanvasControl.MyGraphicObjects, NoFolder & ".dst")
+                                     End Sub)
+        Assert.False(Saved)
+        Assert.Equal("Changed", Doc.DocumentStatus)
+        Assert.Equal(2, Messages.Count)
+        Assert.All(Messages, Sub(M) Assert.Contains("DirectoryNotFound", M))
+    End Sub
+
+    <Fact>
     Public Sub InstallCopiesPatternAndLetteringFilesIntoTheSharedFolders()
         StartProgram()
         Dim Source = Path.Combine(TempFolder, "install")
@@ -240,6 +257,19 @@ Public Class FileMenuTests
         Pattern.Selected = True
         Raise(Doc.PropertyGrid1, "PropertyValueChanged", New PropertyValueChangedEventArgs(New ChangedRow("PatternFilename", FileName), ""))
         Assert.Equal(Stitches, Pattern.StichObjectPoints)
+    End Sub
+
+    <Fact>
+    Public Sub APatternFilenameRowThatCannotBeReadSaysSoAndUndoTakesItBack()
+        Dim Doc = NewDocument()
+        Dim Pattern = AddStitchObject(Doc, 1, New PointF(0, 0), New PointF(300, 0))
+        Pattern.Selected = True
+        Doc.MyCanvasControl.UpdateUndoBuffer()
+        Dim Missing = Path.Combine(TempFolder, "missing.stipat")
+        Dim Messages = AnswerDialogs(Sub() Raise(Doc.PropertyGrid1, "PropertyValueChanged", New PropertyValueChangedEventArgs(New ChangedRow("PatternFilename", Missing), "")))
+        Assert.Single(Messages)
+        Doc.MyCanvasControl.UndoOperation()
+        Assert.Equal("", Doc.MyCanvasControl.MyGraphicObjects.Single.StitchPatternFilename)
     End Sub
 
     <Fact>
