@@ -437,3 +437,29 @@ End Class
     Public MultiStepGroupID As Guid
 
 End Class
+
+''' <summary>
+''' Reads back only the types the program writes into its files (designs, fill and stitch
+''' patterns, lettering and settings): its own classes, and the lists, points, colours, images
+''' and fonts they hold. A file naming any other type is refused before that type is made.
+''' </summary>
+Public Class DesignFileBinder
+    Inherits Runtime.Serialization.SerializationBinder
+
+    Public Overrides Function BindToType(assemblyName As String, typeName As String) As Type
+        Dim FoundType As Type = Type.GetType(typeName & ", " & assemblyName)
+        If FoundType Is Nothing OrElse Not IsWritten(FoundType) Then
+            Throw New Runtime.Serialization.SerializationException("The file holds a type that QuadaFen does not save: " & typeName)
+        End If
+        Return FoundType
+    End Function
+
+    Private Shared Function IsWritten(FoundType As Type) As Boolean
+        If FoundType.IsArray Then Return IsWritten(FoundType.GetElementType())
+        If FoundType.IsGenericType Then
+            Return FoundType.GetGenericTypeDefinition() Is GetType(List(Of )) AndAlso FoundType.GetGenericArguments().All(AddressOf IsWritten)
+        End If
+        Return FoundType.Assembly Is GetType(DesignFileBinder).Assembly OrElse FoundType.IsPrimitive OrElse
+            {GetType(String), GetType(Guid), GetType(PointF), GetType(Color), GetType(Bitmap), GetType(Font), GetType(FontStyle), GetType(GraphicsUnit)}.Contains(FoundType)
+    End Function
+End Class

@@ -124,10 +124,11 @@ Public Class MyDocument
                             g.GradientFilename = e.ChangedItem.Value
                         Case "PatternFilename"
                             g.StitchPatternFilename = e.ChangedItem.Value
-                            Dim FileStreamObject As New FileStream(g.StitchPatternFilename, FileMode.Open, FileAccess.Read)
-                            Dim deserializer As New BinaryFormatter
-                            g.StichObjectPoints = deserializer.Deserialize(FileStreamObject)
-                            FileStreamObject.Close()
+                            Using FileStreamObject As New FileStream(g.StitchPatternFilename, FileMode.Open, FileAccess.Read)
+                                Dim deserializer As New BinaryFormatter
+                                deserializer.Binder = New DesignFileBinder
+                                g.StichObjectPoints = deserializer.Deserialize(FileStreamObject)
+                            End Using
                         Case "PatternIncX"
                             g.PatternIncX = e.ChangedItem.Value
                         Case "PatternIncY"
@@ -181,11 +182,14 @@ Public Class MyDocument
                             g.LetterID = e.ChangedItem.Value
                         Case "LetteringFilename"
                             g.LetteringFilename = e.ChangedItem.Value
-                            Dim FileStreamObject As New FileStream(g.LetteringFilename, FileMode.Open, FileAccess.Read)
-                            Dim deserializer As New BinaryFormatter
                             Dim DeserializedGraphic1 As New List(Of GraphicOject)
+                            Using FileStreamObject As New FileStream(g.LetteringFilename, FileMode.Open, FileAccess.Read)
+                                Dim deserializer As New BinaryFormatter
+                                deserializer.Binder = New DesignFileBinder
+                                DeserializedGraphic1 = deserializer.Deserialize(FileStreamObject)
+                            End Using
+                            ' The letters are cleared only once the file is read, so a bad file keeps them.
                             g.ChildGraphic.Clear()
-                            DeserializedGraphic1 = deserializer.Deserialize(FileStreamObject)
                             For Each NewGraphicObj As GraphicOject In DeserializedGraphic1
                                 If NewGraphicObj.LetterID = " " Then
                                     If NewGraphicObj.CanScaleLetters Then
@@ -204,7 +208,6 @@ Public Class MyDocument
                             For Each NewGraphicObj As GraphicOject In DeserializedGraphic1
                                 g.ChildGraphic.Add(MyCanvasControl.CopyBySerialization(NewGraphicObj))
                             Next
-                            FileStreamObject.Close()
                         Case "LetteringText"
                             Dim OldText As String = g.LetteringText
                             Dim CopyOfTextSpacing As New List(Of Int32)

@@ -86,24 +86,24 @@ Module StartUp
 
         Try
             Dim objBinaryFormatter As BinaryFormatter = New BinaryFormatter
-            Dim objFileStream As FileStream = New FileStream(FileName, FileMode.Create, FileAccess.Write)
-            AppSettings.Defaults.ObjectScale = Val(MyTopForm.ScaleThisAmountTextBox.Text)
-            AppSettings.Defaults.RotationAngle = Val(MyTopForm.RotateAngleTextBox.Text)
-            AppSettings.Defaults.ShowStitchLine = MyTopForm.StichLinesMenu.Checked
-            AppSettings.Defaults.ShowStitchLinePoints = MyTopForm.StichPointsMenu.Checked
-            AppSettings.Defaults.ShowPathPoints = MyTopForm.PathPointsMenu.Checked
-            AppSettings.Defaults.ShowAllCurveHandles = MyTopForm.ShowAllHandlesMenu.Checked
-            AppSettings.Defaults.ShowConstructionLines = MyTopForm.ConstructionLinesMenu.Checked
-            AppSettings.Defaults.ShowGridLines = MyTopForm.GridLinesMenu.Checked
-            AppSettings.Defaults.ShowStitchStartStop = MyTopForm.StitchStartStopMenu.Checked
-            AppSettings.Defaults.ShowHandleIDs = MyTopForm.HandleIDsMenu.Checked
-            AppSettings.Defaults.ShowJumpLines = MyTopForm.JumpStichesMenu.Checked
-            AppSettings.Defaults.AddEndPointsPercentage = MyTopForm.AddEndPointsTextBox.Text
-            AppSettings.Defaults.ShowStitchGuideMarker = MyTopForm.StitchDistanceGuideMarkerMenu.Checked
-            AppSettings.Defaults.SnapOn = MyTopForm.SnapToHoopMenu.Checked
-            AppSettings.Defaults.Ruler = MyTopForm.RulerMenu.Checked
-            objBinaryFormatter.Serialize(objFileStream, AppSettings)
-            objFileStream.Close()
+            Using objFileStream As FileStream = New FileStream(FileName, FileMode.Create, FileAccess.Write)
+                AppSettings.Defaults.ObjectScale = Val(MyTopForm.ScaleThisAmountTextBox.Text)
+                AppSettings.Defaults.RotationAngle = Val(MyTopForm.RotateAngleTextBox.Text)
+                AppSettings.Defaults.ShowStitchLine = MyTopForm.StichLinesMenu.Checked
+                AppSettings.Defaults.ShowStitchLinePoints = MyTopForm.StichPointsMenu.Checked
+                AppSettings.Defaults.ShowPathPoints = MyTopForm.PathPointsMenu.Checked
+                AppSettings.Defaults.ShowAllCurveHandles = MyTopForm.ShowAllHandlesMenu.Checked
+                AppSettings.Defaults.ShowConstructionLines = MyTopForm.ConstructionLinesMenu.Checked
+                AppSettings.Defaults.ShowGridLines = MyTopForm.GridLinesMenu.Checked
+                AppSettings.Defaults.ShowStitchStartStop = MyTopForm.StitchStartStopMenu.Checked
+                AppSettings.Defaults.ShowHandleIDs = MyTopForm.HandleIDsMenu.Checked
+                AppSettings.Defaults.ShowJumpLines = MyTopForm.JumpStichesMenu.Checked
+                AppSettings.Defaults.AddEndPointsPercentage = MyTopForm.AddEndPointsTextBox.Text
+                AppSettings.Defaults.ShowStitchGuideMarker = MyTopForm.StitchDistanceGuideMarkerMenu.Checked
+                AppSettings.Defaults.SnapOn = MyTopForm.SnapToHoopMenu.Checked
+                AppSettings.Defaults.Ruler = MyTopForm.RulerMenu.Checked
+                objBinaryFormatter.Serialize(objFileStream, AppSettings)
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -157,6 +157,7 @@ Module StartUp
         Dim objFileStream As FileStream = Nothing
         Try
             Dim objBinaryFormatter As BinaryFormatter = New BinaryFormatter
+            objBinaryFormatter.Binder = New DesignFileBinder
             objFileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
             AppSettings = DirectCast(objBinaryFormatter.Deserialize(objFileStream), ApplicationSettings)
             objFileStream.Close()
@@ -205,9 +206,10 @@ Module StartUp
 
         Try
             Dim objBinaryFormatter As BinaryFormatter = New BinaryFormatter
-            Dim objFileStream As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
-            AppSettings = DirectCast(objBinaryFormatter.Deserialize(objFileStream), ApplicationSettings)
-            objFileStream.Close()
+            objBinaryFormatter.Binder = New DesignFileBinder
+            Using objFileStream As FileStream = New FileStream(FileName, FileMode.Open, FileAccess.Read)
+                AppSettings = DirectCast(objBinaryFormatter.Deserialize(objFileStream), ApplicationSettings)
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -45,25 +45,26 @@ Partial Public Class TopForm
 
                     CreateNewDocument()
                     If InStr(OpenFileDialog.FileName, ".stipat") <> 0 Then
-                        Dim FS As New IO.FileStream(OpenFileDialog.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-                        Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                        MyNewCurrentDocument.MyCanvasControl.CreateNewGraphObject()
-                        MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject)
-                        MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints = BF.Deserialize(FS)
+                        Using FS As New IO.FileStream(OpenFileDialog.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                            Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                            BF.Binder = New DesignFileBinder
+                            MyNewCurrentDocument.MyCanvasControl.CreateNewGraphObject()
+                            MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject)
+                            MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints = BF.Deserialize(FS)
+                        End Using
 
                         For I As Integer = 0 To MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints.Count - 1
                             MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PointTypes.Add("EndPoint")
                             MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.NodeSnaps.Add(New NodeSnapsClass)
                         Next
                         MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.TypeOfStichLine = "AsDrawnSingle"
-
-                        FS.Close()
                     Else
 
-                        Dim FS As New IO.FileStream(OpenFileDialog.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-                        Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-                        MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects = BF.Deserialize(FS)
-                        FS.Close()
+                        Using FS As New IO.FileStream(OpenFileDialog.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                            Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                            BF.Binder = New DesignFileBinder
+                            MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects = BF.Deserialize(FS)
+                        End Using
 
                         For Each MyCurrentGraphicObject In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
                             If IsNothing(MyCurrentGraphicObject.SectionOrdering) Then
@@ -155,10 +156,11 @@ Partial Public Class TopForm
         Open = False
         Try
             Dim MyGraphicObjects As List(Of GraphicOject)
-            Dim FS As New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            MyGraphicObjects = BF.Deserialize(FS)
-            FS.Close()
+            Using FS As New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                BF.Binder = New DesignFileBinder
+                MyGraphicObjects = BF.Deserialize(FS)
+            End Using
 
             Dim MyCurrentGraphicObject As GraphicOject
             MyCurrentGraphicObject = MyGraphicObjects(0)
@@ -181,10 +183,11 @@ Partial Public Class TopForm
         Open = False
         Try
             Dim MyGraphicObjects As List(Of GraphicOject)
-            Dim FS As New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            MyGraphicObjects = BF.Deserialize(FS)
-            FS.Close()
+            Using FS As New IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
+                Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                BF.Binder = New DesignFileBinder
+                MyGraphicObjects = BF.Deserialize(FS)
+            End Using
 
             FillGradient = MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(MyGraphicObjects(0))
             FillGradient.InitializeComponents()
@@ -244,9 +247,9 @@ Partial Public Class TopForm
         Save = False
         Try
             Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
-            Dim FS As New IO.FileStream(FileName, IO.FileMode.Create, IO.FileAccess.Write)
-            BF.Serialize(FS, MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects)
-            FS.Close()
+            Using FS As New IO.FileStream(FileName, IO.FileMode.Create, IO.FileAccess.Write)
+                BF.Serialize(FS, MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects)
+            End Using
             MyNewCurrentDocument.Text = FileName
             MyNewCurrentDocument.DocumentStatus = "Saved"
             Save = True

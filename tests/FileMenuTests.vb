@@ -202,6 +202,36 @@ Public Class FileMenuTests
         Assert.All(Messages, Sub(M) Assert.Contains("DirectoryNotFound", M))
     End Sub
 
+    ' A serializable type that QuadaFen never saves; each copy that a read makes counts itself.
+    <Serializable> Public Class ForeignType
+        Public Shared Made As Integer
+        <Runtime.Serialization.OnDeserialized> Private Sub Count(Context As Runtime.Serialization.StreamingContext)
+            Made += 1
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AFileHoldingATypeQuadaFenDoesNotSaveIsRefusedBeforeTheTypeIsMade()
+        Dim Doc = NewDocument()
+        AddStitchObject(Doc, 1, New PointF(0, 0), New PointF(300, 0)).Selected = True
+        Dim FileName = NewFile(".stich")
+        Using FS As New FileStream(FileName, FileMode.Create)
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(FS, New List(Of ForeignType) From {New ForeignType})
+        End Using
+        ForeignType.Made = 0
+        ' Opened as a design and read as a fill pattern, picked as a stitch pattern and as lettering,
+        ' and read as the settings.
+        AnswerDialogs(Sub()
+                          StartUp.MyTopForm.OpenMenuItem.PerformClick()
+                          StartUp.MyTopForm.Open(FileName, New Boolean(0, 0) {})
+                          For Each Name In {"PatternFilename", "LetteringFilename"}
+                              Raise(Doc.PropertyGrid1, "PropertyValueChanged", New PropertyValueChangedEventArgs(New ChangedRow(Name, FileName), ""))
+                          Next
+                          StartUp.GetDefaultsData(FileName)
+                      End Sub, FileName)
+        Assert.Equal(0, ForeignType.Made)
+    End Sub
+
     <Fact>
     Public Sub InstallCopiesPatternAndLetteringFilesIntoTheSharedFolders()
         StartProgram()
