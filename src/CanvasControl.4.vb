@@ -356,13 +356,13 @@ Partial Public Class CanvasControl
                                 YPos2 = MyGraphicObjects(MultiStepParentCurve2).PathPoints(MultiStepHandle2).Y
                             End If
 
-                            ' In the group branch every member with the GUID is mirrored, and
-                            ' ConstructionLine is not checked there.
+                            ' In the group branch every member with the GUID is mirrored, except
+                            ' its construction lines, which stay locked as in MoveOjects.
                             If MultiStepGroupGUID <> Guid.Empty Then
                                 For i As Integer = 0 To MyGraphicObjects.Count - 1
                                     Dim GroupGraphicObject As GraphicOject
                                     GroupGraphicObject = MyGraphicObjects(i)
-                                    If GroupGraphicObject.GroupGUID = MultiStepGroupGUID Then
+                                    If GroupGraphicObject.GroupGUID = MultiStepGroupGUID And GroupGraphicObject.ConstructionLine = False Then
 
                                         For p As Integer = 0 To GroupGraphicObject.PathPoints.Count - 1
                                             XPos1 = GroupGraphicObject.PathPoints(p).X

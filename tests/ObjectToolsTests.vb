@@ -87,6 +87,22 @@ Public Class ObjectToolsIssue7Tests
     End Sub
 
     <Fact>
+    Public Sub MirrorCurveInXLeavesTheGroupsConstructionLineInPlace()
+        Dim Canvas = NewCanvas()
+        AddLine(Canvas, 100, 100, 300, 100, 300, 200)
+        Dim Construction = AddLine(Canvas, 100, 300, 200, 300)
+        Dim Group = Guid.NewGuid
+        Canvas.MyGraphicObjects(0).GroupGUID = Group
+        Canvas.MyGraphicObjects(1).GroupGUID = Group
+        Canvas.MyGraphicObjects(1).ConstructionLine = True
+        StartUp.MyTopForm.MirrorCurveInXMenu.PerformClick()
+        Click(Canvas, 100, 100)
+        Click(Canvas, 300, 200)
+        AssertPoints({Design(Canvas, 500, 100), Design(Canvas, 300, 100), Design(Canvas, 300, 200)}, Canvas.MyGraphicObjects(0).PathPoints, 1)
+        AssertPoints(Construction, Canvas.MyGraphicObjects(1).PathPoints, 1)
+    End Sub
+
+    <Fact>
     Public Sub MirrorAboutTwoPointsReflectsTheSelectionInTheirLine()
         Dim Canvas = NewCanvas()
         Dim Line = AddLine(Canvas, 100, 300, 250, 300)
