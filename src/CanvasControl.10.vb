@@ -161,9 +161,8 @@ Partial Public Class CanvasControl
         Try
 
             NewStitchLine.Add(New PointF(Graphic.StichLinePoints.Item(0).X, Graphic.StichLinePoints.Item(0).Y))
-            ' The first point does not take StitchLineInfo(0). It gets the same default properties
-            ' as an inserted point.
-            NewStitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
+            ' The first point keeps its own properties, as every later original point does.
+            NewStitchLineInfo.Add(New StitchPointProperties(Graphic.StitchLineInfo(0).SectionID, Graphic.StitchLineInfo(0).StitchType, Graphic.StitchLineInfo(0).IsMiddle, Graphic.StitchLineInfo(0).IsStart, Graphic.StitchLineInfo(0).IsEnd))
 
             FirstX = CInt(Graphic.StichLinePoints(0).X)
             FirstY = CInt(Graphic.StichLinePoints(0).Y)

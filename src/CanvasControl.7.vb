@@ -63,9 +63,8 @@ Partial Public Class CanvasControl
         Dim EndPointSize = 18 / CurrentZoomValue
         Dim myfamily As FontFamily = My.Forms.TopForm.ZoomTextBox.Font.FontFamily
         Dim mystyle As FontStyle = My.Forms.TopForm.ZoomTextBox.Font.Style
-        ' The label size is also divided by the zoom, but the zoom is read from
-        ' StartUp.MyNewCurrentDocument.MyCanvasControl rather than from this control.
-        Dim mySize As Single = 18 / (StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentZoomValue)
+        ' The label size is also divided by this control's zoom.
+        Dim mySize As Single = 18 / (CurrentZoomValue)
 
         Try
             If Graphic.PathPoints.Count <= 0 Then Exit Sub
@@ -250,13 +249,11 @@ Partial Public Class CanvasControl
                             End If
                             Try
                                 ' Searches back from index ID - 2, so an object with ID n is
-                                ' expected at MyGraphicObjects(n - 1). Image and Cutwork objects
-                                ' are skipped. If the previous object has no stitches, its Count -
-                                ' 1 index fails, the empty Catch ends the search, and the jump
-                                ' starts at the origin instead.
+                                ' expected at MyGraphicObjects(n - 1). Image and Cutwork objects,
+                                ' and objects with no stitches, are skipped.
                                 For k = Graphic.ID - 2 To 0 Step -1
                                     Dim PreviousOject As GraphicOject = MyGraphicObjects(k)
-                                    If (Not PreviousOject.ShowImage) And PreviousOject.TypeOfStichLine <> "Cutwork" Then
+                                    If (Not PreviousOject.ShowImage) And PreviousOject.TypeOfStichLine <> "Cutwork" And PreviousOject.StichLinePoints.Count > 0 Then
                                         Sublist2.Insert(0, PreviousOject.StichLinePoints(PreviousOject.StichLinePoints.Count - 1))
                                         IsCurrentLineOverAnother = True
                                         Exit For

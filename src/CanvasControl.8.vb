@@ -773,7 +773,9 @@ EndSearching:
                                         CurrentChildsChildsChild.InitializeComponents()
                                     Next
                                 Next
-                                TempSpacing = 0
+                                ' A missing TextSpacing entry leaves only the scaled start offset,
+                                ' as in the width measurement above.
+                                TempSpacing = CInt(Child.TextStartOffset * Graphic.LetteringScale)
                                 Try
                                     ' The spacing includes the letter's start offset, is scaled,
                                     ' and is rounded by CInt, which takes halves to even.

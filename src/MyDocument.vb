@@ -216,7 +216,7 @@ Public Class MyDocument
                             g.TextSpacing.Clear()
                             g.LetterIsNotStitched.Clear()
                             Dim NewSpacing As Int32
-                            Dim LastFoundIndex As Int32
+                            Dim LastFoundIndex As Int32 = 0
                             For MyI = 0 To g.LetteringText.Length - 1
                                 NewSpacing = g.TextSpacingValue
                                 For MyJ = LastFoundIndex To CopyOfTextSpacing.Count - 1

@@ -48,7 +48,7 @@ Partial Public Class TopForm
                             Next
                         Next
                     Catch ex As System.Exception
-                        Exit Try
+                        Exit Sub
                     End Try
                     MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints = Misc.TranslatePoints(MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints.ToArray.Clone, PasteOffsetX, PasteOffsetY)
                     MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.JumpAnchorPoints = Misc.TranslatePoints(MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.JumpAnchorPoints.ToArray.Clone, PasteOffsetX, PasteOffsetY)
