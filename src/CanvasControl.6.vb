@@ -52,6 +52,8 @@ Partial Public Class CanvasControl
             CreationPen.EndCap = Drawing2D.LineCap.DiamondAnchor
 
             OffScreenGraphics.DrawPath(CreationPen, changegraphicpath)
+            changegraphicpath.Dispose()
+            offscreenmatrix.Dispose()
         Catch ex As Exception
 
         End Try

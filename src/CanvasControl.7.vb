@@ -51,6 +51,7 @@ Partial Public Class CanvasControl
                 myGraphicsPath.Transform(myMatrix)
                 StichLinePen = New Pen(Graphic.Color, 1)
                 ImageBuffer2.DrawPath(StichLinePen, myGraphicsPath)
+                ImageBuffer2.Dispose()
                 Exit Sub
             End If
             Exit Sub
@@ -420,6 +421,7 @@ Partial Public Class CanvasControl
 
                             StichLinePen = New Pen(Graphic.Color, 1)
                             ImageBuffer2.DrawPath(StichLinePen, tempGraphicsPath)
+                            ImageBuffer2.Dispose()
                         End If
                     End If
                 Catch ex As Exception
@@ -459,6 +461,7 @@ Partial Public Class CanvasControl
                     ImageBuffer2.Clear(Me.BackColor)
                     ImageBuffer2.DrawImage(Graphic.Image, CanvasStartX + Graphic.PathPoints(0).X * CurrentZoomValue,
                                          CanvasStartY + Graphic.PathPoints(0).Y * CurrentZoomValue, Wd * Graphic.ImageScale, Ht * Graphic.ImageScale)
+                    ImageBuffer2.Dispose()
                 End If
                 TimesRedrawingGraphics &= "Drw Image" & GetTickCount - AdjustedStartTime & ":"
             Else

@@ -22,6 +22,7 @@ Public Class TextForm
             ' (20, 100).
             m.Scale(Val(ScaleTextBox.Text), Val(ScaleTextBox.Text))
             gp.Transform(m)
+            m.Dispose()
 
             m = New Matrix
             ' An identity matrix means Flatten only replaces curves with line segments. The
@@ -29,6 +30,7 @@ Public Class TextForm
             ' Flatten drops the close flag of a figure that ends in a curve, and CloseAllFigures
             ' puts it back.
             gp.Flatten(m, Val(ResolutionTextBox.Text))
+            m.Dispose()
             gp.CloseAllFigures()
 
             ' One Guid is shared by every object from this text, so all letters share one group.
@@ -118,6 +120,7 @@ Public Class TextForm
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        gp.Dispose()
         ' Letters made before an error stay, and are recorded as one step with the others.
         StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
 

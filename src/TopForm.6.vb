@@ -79,6 +79,7 @@ Partial Public Class TopForm
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.Opacity = 1
                     Catch ex As Exception
                     End Try
+                    NewImage.Dispose()
                 End If
                 MyTopForm.InstructionStatusBar.Text = My.Resources.ImageStep1
                 StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Image"
