@@ -118,7 +118,7 @@ Public Class TextForm
                 End If
             Next
         Catch ex As Exception
-            MsgBox(ex.Message)
+            MessageBox.Show("Exception:" & ex.ToString, "Insert text error:")
         End Try
         gp.Dispose()
         ' Letters made before an error stay, and are recorded as one step with the others.
