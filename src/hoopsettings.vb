@@ -74,12 +74,12 @@ Public Class HoopSettings
         End Select
 
         ' This reverses the scaling in UpdateVariables: 1778 shown in inches is 7.
-        HeightTextBox.Text = AppSettings.Grid.Height / unitMultiplier
-        WidthTextBox.Text = AppSettings.Grid.Width / unitMultiplier
-        MajorDivisionTextBox.Text = AppSettings.Grid.MajorDivision / unitMultiplier
-        MinorDivisionTextBox.Text = AppSettings.Grid.MinorDivision / unitMultiplier
-        SnapDistanceTextBox.Text = AppSettings.Grid.SnapDistance / unitMultiplier
-        StitchDistanceGuideMarkerTextBox.Text = AppSettings.Defaults.StitchDistanceGuideMarker / unitMultiplier
+        HeightTextBox.Text = (AppSettings.Grid.Height / unitMultiplier).ToString(Globalization.CultureInfo.InvariantCulture)
+        WidthTextBox.Text = (AppSettings.Grid.Width / unitMultiplier).ToString(Globalization.CultureInfo.InvariantCulture)
+        MajorDivisionTextBox.Text = (AppSettings.Grid.MajorDivision / unitMultiplier).ToString(Globalization.CultureInfo.InvariantCulture)
+        MinorDivisionTextBox.Text = (AppSettings.Grid.MinorDivision / unitMultiplier).ToString(Globalization.CultureInfo.InvariantCulture)
+        SnapDistanceTextBox.Text = (AppSettings.Grid.SnapDistance / unitMultiplier).ToString(Globalization.CultureInfo.InvariantCulture)
+        StitchDistanceGuideMarkerTextBox.Text = (AppSettings.Defaults.StitchDistanceGuideMarker / unitMultiplier).ToString(Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     ''' <summary>

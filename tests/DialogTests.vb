@@ -136,4 +136,23 @@ Public Class DialogIssue9Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SetHoopKeepsTheInchPresetsFractionsUnderACommaCulture()
+        NewDocument()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            StartUp.MyTopForm.SetHoopMenu.PerformClick()
+            Dim Hoop = Application.OpenForms.OfType(Of HoopSettings)().Single()
+            Hoop.Hoop5X7Button.PerformClick()
+            Hoop.Close()
+
+            Assert.Equal(63.5F, StartUp.AppSettings.Grid.MajorDivision)
+            Assert.Equal(15.875F, StartUp.AppSettings.Grid.SnapDistance)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+            StartUp.AppSettings.Grid = New GridSettings
+        End Try
+    End Sub
+
 End Class
