@@ -261,6 +261,7 @@ Public Class CircularPatternForm
         Catch ex As Exception
 
         End Try
+        UpdateVariables()
     End Sub
     Private Sub AngleBetweenTextBox_TextChanged(sender As Object, e As EventArgs) Handles AngleBetweenTextBox.KeyUp
         Try
@@ -268,6 +269,7 @@ Public Class CircularPatternForm
         Catch ex As Exception
 
         End Try
+        UpdateVariables()
     End Sub
     Private Sub NumberTextBox_TextChanged(sender As Object, e As EventArgs) Handles NumberTextBox.KeyUp
         Try
@@ -276,6 +278,7 @@ Public Class CircularPatternForm
         Catch ex As Exception
 
         End Try
+        UpdateVariables()
     End Sub
 
     Private Sub RadiusTextBox_KeyUp(sender As Object, e As KeyEventArgs) Handles RadiusTextBox.KeyUp

@@ -204,6 +204,23 @@ Public Class ObjectToolsIssue7Tests
     End Sub
 
     <Fact>
+    Public Sub CircularPatternKeepsTheTypedCountWhenTheModeChanges()
+        Dim Canvas = NewCanvas()
+        AddLine(Canvas, 300, 200, 400, 250)
+        StartUp.AppSettings.CircularPattern.ArcOrCenter = 0
+        StartUp.AppSettings.CircularPattern.Number = 6
+        StartUp.AppSettings.CircularPattern.TotalAngle = 360
+        StartUp.AppSettings.CircularPattern.AngleBetween = 60
+        StartUp.MyTopForm.CreateCircularPatternFromSelectedObjectMenu.PerformClick()
+        Dim Dialog = Application.OpenForms.OfType(Of CircularPatternForm).Single
+        Dialog.NumberTextBox.Text = "4"
+        Key(Dialog.NumberTextBox, Keys.D4)
+        Dialog.CenterRadioButton.PerformClick()
+        Dialog.OKButton.PerformClick()
+        Assert.Equal(4, Canvas.MyGraphicObjects.Count)
+    End Sub
+
+    <Fact>
     Public Sub LinearPatternRepeatsTheSelectionInSteps()
         Dim Canvas = NewCanvas()
         Dim Line = AddLine(Canvas, 300, 200, 400, 250)
