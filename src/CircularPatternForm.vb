@@ -47,6 +47,9 @@ Public Class CircularPatternForm
             ' MyMaxRec must be filled before UpdateDialog, which takes the graphic centre from it.
             StartUp.MyNewCurrentDocument.MyCanvasControl.GetCopyPasteGraphicMaxRectangle(MyMaxRec)
             UpdateDialog()
+            ' The unused mode's boxes follow the used ones, e.g. the radius and start angle of a
+            ' centre picked on the canvas.
+            UpdateVariables()
 
             ' Saved here because Preview changes these menus, and FormClosed puts them back.
             StichLinesButtonState = StartUp.MyTopForm.StichLinesMenu.Checked
@@ -127,6 +130,8 @@ Public Class CircularPatternForm
             ' (100, 50) and centre (60, 50) give radius 40 and start angle 0.
             RadiusTextBox.Text = Format(((Val(GraphicXTextBox.Text) - Val(XTextBox.Text)) ^ 2 + (Val(GraphicYTextBox.Text) - Val(YTextBox.Text)) ^ 2) ^ 0.5, "0")
             StartAngleTextBox.Text = Format((Math.Atan2(Val(GraphicYTextBox.Text) - Val(YTextBox.Text), Val(GraphicXTextBox.Text) - Val(XTextBox.Text)) / (2 * Math.PI)) * 360, "0")
+            StartUp.AppSettings.CircularPattern.Radius = Val(RadiusTextBox.Text)
+            StartUp.AppSettings.CircularPattern.StartAngle = Val(StartAngleTextBox.Text)
 
         End If
 

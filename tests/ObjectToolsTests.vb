@@ -221,6 +221,28 @@ Public Class ObjectToolsIssue7Tests
     End Sub
 
     <Fact>
+    Public Sub CircularPatternInArcModeKeepsThePickedCentre()
+        Dim Canvas = NewCanvas()
+        Dim Line = AddLine(Canvas, 300, 200, 400, 200)
+        StartUp.AppSettings.CircularPattern.ArcOrCenter = 1
+        StartUp.AppSettings.CircularPattern.Number = 4
+        StartUp.AppSettings.CircularPattern.TotalAngle = 360
+        StartUp.AppSettings.CircularPattern.AngleBetween = 90
+        StartUp.MyTopForm.CreateCircularPatternFromSelectedObjectMenu.PerformClick()
+        Application.OpenForms.OfType(Of CircularPatternForm).Single.ChooseCenterButton.PerformClick()
+        Click(Canvas, 250, 200)
+        Dim Dialog = Application.OpenForms.OfType(Of CircularPatternForm).Single
+        Dialog.ArcRadioButton.PerformClick()
+        Dialog.OKButton.PerformClick()
+        ' A quarter turn about the picked centre, within the dialog's whole-unit rounding.
+        Dim C = Design(Canvas, 250, 200)
+        For i = 0 To 1
+            Assert.Equal(C.X + Line(i).Y - C.Y, Canvas.MyGraphicObjects(1).PathPoints(i).X, 2.0)
+            Assert.Equal(C.Y - Line(i).X + C.X, Canvas.MyGraphicObjects(1).PathPoints(i).Y, 2.0)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub LinearPatternRepeatsTheSelectionInSteps()
         Dim Canvas = NewCanvas()
         Dim Line = AddLine(Canvas, 300, 200, 400, 250)
