@@ -68,10 +68,10 @@ Public Class CircularPatternForm
         ' The Y boxes show the canvas Y with its sign flipped. PatternOjects negates it back when
         ' it builds the rotation centre.
         GraphicYTextBox.Text = Format(-((MyMaxRec.Top + MyMaxRec.Bottom) / 2), "0")
-        RadiusTextBox.Text = StartUp.AppSettings.CircularPattern.Radius
-        StartAngleTextBox.Text = StartUp.AppSettings.CircularPattern.StartAngle
-        XTextBox.Text = StartUp.AppSettings.CircularPattern.X
-        YTextBox.Text = StartUp.AppSettings.CircularPattern.Y
+        RadiusTextBox.Text = StartUp.AppSettings.CircularPattern.Radius.ToString(Globalization.CultureInfo.InvariantCulture)
+        StartAngleTextBox.Text = StartUp.AppSettings.CircularPattern.StartAngle.ToString(Globalization.CultureInfo.InvariantCulture)
+        XTextBox.Text = StartUp.AppSettings.CircularPattern.X.ToString(Globalization.CultureInfo.InvariantCulture)
+        YTextBox.Text = StartUp.AppSettings.CircularPattern.Y.ToString(Globalization.CultureInfo.InvariantCulture)
         NumberTextBox.Text = StartUp.AppSettings.CircularPattern.Number
         TotalAngleTextBox.Text = StartUp.AppSettings.CircularPattern.TotalAngle
         AngleBetweenTextBox.Text = StartUp.AppSettings.CircularPattern.AngleBetween
@@ -117,8 +117,8 @@ Public Class CircularPatternForm
             StartUp.AppSettings.CircularPattern.X = Format(Val(GraphicXTextBox.Text) - Math.Cos((StartUp.AppSettings.CircularPattern.StartAngle / 360) * 2 * Math.PI) * StartUp.AppSettings.CircularPattern.Radius, "0")
             StartUp.AppSettings.CircularPattern.Y = Format(Val(GraphicYTextBox.Text) - Math.Sin((StartUp.AppSettings.CircularPattern.StartAngle / 360) * 2 * Math.PI) * StartUp.AppSettings.CircularPattern.Radius, "0")
 
-            XTextBox.Text = StartUp.AppSettings.CircularPattern.X
-            YTextBox.Text = StartUp.AppSettings.CircularPattern.Y
+            XTextBox.Text = StartUp.AppSettings.CircularPattern.X.ToString(Globalization.CultureInfo.InvariantCulture)
+            YTextBox.Text = StartUp.AppSettings.CircularPattern.Y.ToString(Globalization.CultureInfo.InvariantCulture)
 
         Else
             CenterRadioButton.Checked = True

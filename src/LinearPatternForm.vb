@@ -31,8 +31,8 @@ Public Class LinearPatternForm
             StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "LinearPatternMode"
             StartUp.MyTopForm.InstructionStatusBar.Text = My.Resources.LinearPatternMode
             NumberTextBox.Text = StartUp.AppSettings.LinearPattern.Number
-            XTextBox.Text = StartUp.AppSettings.LinearPattern.X
-            YTextBox.Text = StartUp.AppSettings.LinearPattern.Y
+            XTextBox.Text = StartUp.AppSettings.LinearPattern.X.ToString(Globalization.CultureInfo.InvariantCulture)
+            YTextBox.Text = StartUp.AppSettings.LinearPattern.Y.ToString(Globalization.CultureInfo.InvariantCulture)
             StichLinesButtonState = StartUp.MyTopForm.StichLinesMenu.Checked
             StichPointsButtonState = StartUp.MyTopForm.StichPointsMenu.Checked
             PathPointsButtonState = StartUp.MyTopForm.PathPointsMenu.Checked

@@ -155,46 +155,46 @@ Public Class MoveByDimensionForm
     End Sub
 
     Private Sub NudgeRightButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeRightButton.Click
-        NewXTextBox.Text = Val(NewXTextBox.Text) + Val(XNudgeTextBox.Text)
+        NewXTextBox.Text = (Val(NewXTextBox.Text) + Val(XNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeRightDownButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeRightDownButton.Click
-        NewXTextBox.Text = Val(NewXTextBox.Text) + Val(XNudgeTextBox.Text)
-        NewYTextBox.Text = Val(NewYTextBox.Text) - Val(YNudgeTextBox.Text)
+        NewXTextBox.Text = (Val(NewXTextBox.Text) + Val(XNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
+        NewYTextBox.Text = (Val(NewYTextBox.Text) - Val(YNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeDownButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeDownButton.Click
-        NewYTextBox.Text = Val(NewYTextBox.Text) - Val(YNudgeTextBox.Text)
+        NewYTextBox.Text = (Val(NewYTextBox.Text) - Val(YNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeLeftDownButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeLeftDownButton.Click
-        NewXTextBox.Text = Val(NewXTextBox.Text) - Val(XNudgeTextBox.Text)
-        NewYTextBox.Text = Val(NewYTextBox.Text) - Val(YNudgeTextBox.Text)
+        NewXTextBox.Text = (Val(NewXTextBox.Text) - Val(XNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
+        NewYTextBox.Text = (Val(NewYTextBox.Text) - Val(YNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeLeftButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeLeftButton.Click
-        NewXTextBox.Text = Val(NewXTextBox.Text) - Val(XNudgeTextBox.Text)
+        NewXTextBox.Text = (Val(NewXTextBox.Text) - Val(XNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeLeftUpButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeLeftUpButton.Click
-        NewXTextBox.Text = Val(NewXTextBox.Text) - Val(XNudgeTextBox.Text)
-        NewYTextBox.Text = Val(NewYTextBox.Text) + Val(YNudgeTextBox.Text)
+        NewXTextBox.Text = (Val(NewXTextBox.Text) - Val(XNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
+        NewYTextBox.Text = (Val(NewYTextBox.Text) + Val(YNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeUpButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeUpButton.Click
-        NewYTextBox.Text = Val(NewYTextBox.Text) + Val(YNudgeTextBox.Text)
+        NewYTextBox.Text = (Val(NewYTextBox.Text) + Val(YNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 
     Private Sub NudgeRightUpButton_Click(sender As System.Object, e As System.EventArgs) Handles NudgeRightUpButton.Click
-        NewXTextBox.Text = Val(NewXTextBox.Text) + Val(XNudgeTextBox.Text)
-        NewYTextBox.Text = Val(NewYTextBox.Text) + Val(YNudgeTextBox.Text)
+        NewXTextBox.Text = (Val(NewXTextBox.Text) + Val(XNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
+        NewYTextBox.Text = (Val(NewYTextBox.Text) + Val(YNudgeTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         MoveOjects()
     End Sub
 

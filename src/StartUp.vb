@@ -166,8 +166,8 @@ Module StartUp
             If objFileStream IsNot Nothing Then objFileStream.Close()
             GetDefaultsDataFromApplicationDirectory()
         End Try
-        MyTopForm.ScaleThisAmountTextBox.Text = AppSettings.Defaults.ObjectScale
-        MyTopForm.RotateAngleTextBox.Text = AppSettings.Defaults.RotationAngle
+        MyTopForm.ScaleThisAmountTextBox.Text = AppSettings.Defaults.ObjectScale.ToString(Globalization.CultureInfo.InvariantCulture)
+        MyTopForm.RotateAngleTextBox.Text = AppSettings.Defaults.RotationAngle.ToString(Globalization.CultureInfo.InvariantCulture)
         MyTopForm.StichLinesMenu.Checked = AppSettings.Defaults.ShowStitchLine
         MyTopForm.StichPointsMenu.Checked = AppSettings.Defaults.ShowStitchLinePoints
         MyTopForm.PathPointsMenu.Checked = AppSettings.Defaults.ShowPathPoints

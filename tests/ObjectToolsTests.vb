@@ -201,6 +201,37 @@ Public Class ObjectToolsIssue7Tests
     End Sub
 
     <Fact>
+    Public Sub UnderACommaCultureThePatternMoveAndScaleBoxesKeepTheirFractions()
+        Dim Canvas = NewCanvas()
+        Dim Line = AddLine(Canvas, 100, 100, 300, 200)
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            StartUp.AppSettings.MoveByDimension.NudgeX = "0.5"
+            StartUp.MyTopForm.MoveByDimensionMenu.PerformClick()
+            Dim Move = Application.OpenForms.OfType(Of MoveByDimensionForm).Single
+            Move.NudgeRightButton.PerformClick()
+            Move.OKButton.PerformClick()
+            AssertPoints(Line.Select(Function(P) New PointF(P.X + 0.5F, P.Y)), Canvas.MyGraphicObjects(0).PathPoints)
+            StartUp.AppSettings.LinearPattern.X = 12.5F
+            StartUp.MyTopForm.CreateLinearPatternFromSelectedObject.PerformClick()
+            Application.OpenForms.OfType(Of LinearPatternForm).Single.Close()
+            Assert.Equal(12.5F, StartUp.AppSettings.LinearPattern.X)
+            StartUp.AppSettings.CircularPattern.ArcOrCenter = 0
+            StartUp.AppSettings.CircularPattern.Radius = 12.5F
+            StartUp.MyTopForm.CreateCircularPatternFromSelectedObjectMenu.PerformClick()
+            Application.OpenForms.OfType(Of CircularPatternForm).Single.Close()
+            Assert.Equal(12.5F, StartUp.AppSettings.CircularPattern.Radius)
+            StartUp.AppSettings.Defaults.ObjectScale = 1.5F
+            StartUp.GetDefaultsData(Path.Combine(TempFolder, "none.hsd"))
+            Assert.Equal(1.5, Val(StartUp.MyTopForm.ScaleThisAmountTextBox.Text))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+            StartUp.AppSettings = New ApplicationSettings
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CircularPatternRepeatsTheSelectionAroundTheCentre()
         Dim Canvas = NewCanvas()
         Dim Line = AddLine(Canvas, 300, 200, 400, 250)
