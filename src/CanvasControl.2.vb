@@ -110,6 +110,9 @@ Partial Public Class CanvasControl
                                 End If
                                 'Set Points
                                 If EndPoint0IsSet Then
+                                    ' Only an m that starts the object is absolute. A later m is an
+                                    ' offset from EndPoint0, as its l pairs are.
+                                    If CurveIs And MyCurrentGraphObject.PathPoints.Count > 0 Then NewPoint = New PointF(NewPoint.X + EndPoint0.X, NewPoint.Y + EndPoint0.Y)
                                     MyCurrentGraphObject.PathPoints.Add(NewPoint)
                                     EndPoint0IsSet = False
                                 Else

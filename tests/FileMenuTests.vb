@@ -157,6 +157,17 @@ Public Class FileMenuTests
     End Sub
 
     <Fact>
+    Public Sub ImportSVGStartsALaterRelativeMoveFromTheCurrentPoint()
+        Dim Doc = NewDocument()
+        Dim FileName = NewFile(".svg", "<svg><path d=""m 10,10 20,0 m 5,5 0,20""/><path d=""m 100,100 10,0""/></svg>")
+        AnswerDialogs(Sub() StartUp.MyTopForm.ImportSVGFileToolStripMenuItem.PerformClick(), FileName)
+
+        Dim Objects = Doc.MyCanvasControl.MyGraphicObjects
+        Assert.Equal({New PointF(10, 10), New PointF(30, 10), New PointF(35, 15), New PointF(35, 35)}, Objects(0).PathPoints)
+        Assert.Equal({New PointF(100, 100), New PointF(110, 100)}, Objects(1).PathPoints)
+    End Sub
+
+    <Fact>
     Public Sub ImportSVGOfAMalformedFileIsReportedAndAddsNothing()
         Dim Doc = NewDocument()
         Dim FileName = NewFile(".svg", "<svg><path d=""M10,10 L100,10""/><path/></svg>")
