@@ -713,6 +713,9 @@ Partial Public Class CanvasControl
                 Else
                     TotalLengthCounter = CType((MyOWidth / Graphic.SatinSpacing), Integer)
                 End If
+                ' A figure shorter than half the spacing still gets one pair, so the increments
+                ' below stay finite.
+                If TotalLengthCounter < 1 Then TotalLengthCounter = 1
 
 
                 'loop back assing points

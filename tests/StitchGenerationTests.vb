@@ -176,6 +176,16 @@ Public Class StitchGenerationTests
         Assert.Equal({New PointF(10, 15), New PointF(-30, -30)}, Rounded(C.StichLinePoints.Take(2)))
     End Sub
 
+    ' A satin of two clicks in one place: its rails have no length, and it is sewn with a pair or
+    ' two, not without end.
+    <Fact>
+    Public Sub SatinOfASinglePlaceEndsWithAFewStitches()
+        Dim Canvas = NewDocument().MyCanvasControl
+        Dim G = Draw(Canvas, "Single", False, New PointF(50, 50), New PointF(50, 50))
+        SetProperty(G, "Type", "Satin")
+        Assert.InRange(G.StichLinePoints.Count, 2, 4)
+    End Sub
+
     <Fact>
     Public Sub SwapInsideOutsideSatinLinesSwapsTheRailsAndWidths()
         Dim Canvas = NewDocument().MyCanvasControl
