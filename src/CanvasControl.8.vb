@@ -380,6 +380,8 @@ Partial Public Class CanvasControl
                             End If
                         End If
                     Next
+                    ' A run still open at the column's last point ends there.
+                    If Belongs Then ColumnList(i).ColumnEndPointIndex.Add(ColumnList(i).Points.Count - 1)
                     ColumnList(i).TotalSections = Section
                 Next
                 DiffTimes = DiffTimes & "Is Vis " & GetTickCount() - CurrentTime & ":"
