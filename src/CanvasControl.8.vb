@@ -211,8 +211,8 @@ Partial Public Class CanvasControl
 
             Case "Fill"
                 ' Added parts are unioned before holes are applied, so a hole also cuts through
-                ' added parts. Xor removes a hole's overlap with the region, but any part of a
-                ' hole outside the region is added.
+                ' added parts. Exclude removes a hole's overlap with the region, and any part of a
+                ' hole outside the region stays unfilled.
                 Dim ComboGraphicsPath As Region = New Region(Graphic.MainPathFlattened)
                 Dim PathExtent(4) As PointF
                 Dim PathExtentRotated(4) As PointF
@@ -240,7 +240,7 @@ Partial Public Class CanvasControl
                         Child = Graphic.ChildGraphic(c)
                         If Child.IsHole Then
                             Dim cut As New Region(Child.MainPathFlattened)
-                            ComboGraphicsPath.Xor(cut)
+                            ComboGraphicsPath.Exclude(cut)
                         End If
                     Next
                 End If
