@@ -171,7 +171,7 @@ Partial Public Class CanvasControl
             ' below. Otherwise that split would cut "2e-3" into "2e" and "-3".
             If InStr(ParsedArray(I), "e") <> 0 Then
                 Dim ParsedValue As Single = Val(ParsedArray(I))
-                ParsedArray(I) = ParsedValue
+                ParsedArray(I) = Str(ParsedValue)
             End If
         Next
         ' Each token is rejoined with a trailing space, so the result always ends in a space and
