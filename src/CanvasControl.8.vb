@@ -162,6 +162,7 @@ Partial Public Class CanvasControl
                 ' stored points and only tiles them again.
                 If Graphic.FillState = "Auto" Then
                     Graphic.StichObjectPoints.Clear()
+                    oldY = -Graphic.ProgHeight - 10
                     For i = 0 To Graphic.ProgWidth - 1
                         If Not Graphic.ProgOffset = 0 Then
                             If Graphic.ProgRandom Then
