@@ -110,6 +110,9 @@ Partial Public Class CanvasControl
                                 End If
                                 'Set Points
                                 If EndPoint0IsSet Then
+                                    ' Only an m that starts the object is absolute. A later m is an
+                                    ' offset from EndPoint0, as its l pairs are.
+                                    If CurveIs And MyCurrentGraphObject.PathPoints.Count > 0 Then NewPoint = New PointF(NewPoint.X + EndPoint0.X, NewPoint.Y + EndPoint0.Y)
                                     MyCurrentGraphObject.PathPoints.Add(NewPoint)
                                     EndPoint0IsSet = False
                                 Else
@@ -168,7 +171,7 @@ Partial Public Class CanvasControl
             ' below. Otherwise that split would cut "2e-3" into "2e" and "-3".
             If InStr(ParsedArray(I), "e") <> 0 Then
                 Dim ParsedValue As Single = Val(ParsedArray(I))
-                ParsedArray(I) = ParsedValue
+                ParsedArray(I) = Str(ParsedValue)
             End If
         Next
         ' Each token is rejoined with a trailing space, so the result always ends in a space and

@@ -162,6 +162,7 @@ Partial Public Class CanvasControl
                 ' stored points and only tiles them again.
                 If Graphic.FillState = "Auto" Then
                     Graphic.StichObjectPoints.Clear()
+                    oldY = -Graphic.ProgHeight - 10
                     For i = 0 To Graphic.ProgWidth - 1
                         If Not Graphic.ProgOffset = 0 Then
                             If Graphic.ProgRandom Then
@@ -211,8 +212,8 @@ Partial Public Class CanvasControl
 
             Case "Fill"
                 ' Added parts are unioned before holes are applied, so a hole also cuts through
-                ' added parts. Xor removes a hole's overlap with the region, but any part of a
-                ' hole outside the region is added.
+                ' added parts. Exclude removes a hole's overlap with the region, and any part of a
+                ' hole outside the region stays unfilled.
                 Dim ComboGraphicsPath As Region = New Region(Graphic.MainPathFlattened)
                 Dim PathExtent(4) As PointF
                 Dim PathExtentRotated(4) As PointF
@@ -240,7 +241,7 @@ Partial Public Class CanvasControl
                         Child = Graphic.ChildGraphic(c)
                         If Child.IsHole Then
                             Dim cut As New Region(Child.MainPathFlattened)
-                            ComboGraphicsPath.Xor(cut)
+                            ComboGraphicsPath.Exclude(cut)
                         End If
                     Next
                 End If
@@ -380,6 +381,8 @@ Partial Public Class CanvasControl
                             End If
                         End If
                     Next
+                    ' A run still open at the column's last point ends there.
+                    If Belongs Then ColumnList(i).ColumnEndPointIndex.Add(ColumnList(i).Points.Count - 1)
                     ColumnList(i).TotalSections = Section
                 Next
                 DiffTimes = DiffTimes & "Is Vis " & GetTickCount() - CurrentTime & ":"
