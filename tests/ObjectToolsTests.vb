@@ -227,7 +227,10 @@ Public Class ObjectToolsIssue7Tests
             Assert.Equal(1.5, Val(StartUp.MyTopForm.ScaleThisAmountTextBox.Text))
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = Culture
-            StartUp.AppSettings = New ApplicationSettings
+            StartUp.AppSettings.LinearPattern = New LinearPatternSettings
+            StartUp.AppSettings.CircularPattern = New CircularPatternSettings
+            StartUp.AppSettings.MoveByDimension = New MoveByDimensionSettings
+            StartUp.AppSettings.Defaults.ObjectScale = 1
         End Try
     End Sub
 
