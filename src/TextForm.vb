@@ -117,14 +117,14 @@ Public Class TextForm
                     End If
                 End If
             Next
+
+            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
+
+            StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject = Nothing
         Catch ex As Exception
             MessageBox.Show("Exception:" & ex.ToString, "Insert text error:")
         End Try
         gp.Dispose()
-        ' Letters made before an error stay, and are recorded as one step with the others.
-        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
-
-        StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject = Nothing
         StartUp.MyNewCurrentDocument.MyCanvasControl.CurrentMode = "Selecting"
         StartUp.MyTopForm.DeselectToolBoxes()
         StartUp.MyTopForm.SelectMenu.Checked = True

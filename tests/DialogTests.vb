@@ -136,6 +136,7 @@ Public Class DialogIssue9Tests
         Tick.Stop()
         Messages.ForEach(Sub(Message) Message.Dispose())
         Assert.Empty(Canvas.MyGraphicObjects)
+        Assert.Equal("Saved", StartUp.MyNewCurrentDocument.DocumentStatus)
         Assert.Single(Messages)
     End Sub
 
