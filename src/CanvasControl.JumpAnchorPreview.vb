@@ -6,7 +6,7 @@ Partial Public Class CanvasControl
     ''' <summary>
     ''' The parameters hide the fields of the same names, so the ids passed in are the ones used.
     ''' </summary>
-    Public Sub DrawStartPathBeingCreated(Graphic As GraphicOject, OffScreenGraphics As Graphics, FromGraphicId As Integer, ToGraphicID As Integer)
+    Public Sub DrawJumpAnchorPreview(Graphic As GraphicOject, OffScreenGraphics As Graphics, FromGraphicId As Integer, ToGraphicID As Integer)
 
         If PlayingMovieNow Then Exit Sub
 

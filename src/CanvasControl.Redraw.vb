@@ -19,7 +19,7 @@ Partial Public Class CanvasControl
     ''' <summary>
     ''' Draws the hoop grid, every object, the object being drawn (Graphic, may be Nothing) with its
     ''' rubber band, the ruler and the guide marker onto StartUp.OffScreenBitmap, then copies it onto
-    ''' the control. When UpdateGrid is set, or its rows no longer match the objects, the document's
+    ''' the control. When UpdateThumbnailGrid is set, or its rows no longer match the objects, the document's
     ''' thumbnail grid is refilled, one row per object in list order; otherwise only its checks follow.
     ''' </summary>
     Public Sub RedrawAll(Graphic As GraphicOject)
@@ -33,7 +33,7 @@ Partial Public Class CanvasControl
             ScreenMatrix.Scale(CurrentZoomValue, CurrentZoomValue)
             Dim Thumbnails As New List(Of Bitmap)
             Dim Document As MyDocument = TryCast(FindForm(), MyDocument)
-            If Not IsNothing(Document) AndAlso Document.GraphicObjectThumbnailGrid.Rows.Count <> MyGraphicObjects.Count Then UpdateGrid = True
+            If Not IsNothing(Document) AndAlso Document.GraphicObjectThumbnailGrid.Rows.Count <> MyGraphicObjects.Count Then UpdateThumbnailGrid = True
             Dim NumberOfStitches As Integer
             Dim MovieStitchesLeft As Integer = MovieStitch
 
@@ -48,7 +48,7 @@ Partial Public Class CanvasControl
                     If DrawControlPoints And MyGraphicObject.HandlePath.Count < MyGraphicObject.PathPoints.Count Then MyGraphicObject.PathNeedsUpdate = True
                     ' Any bitmap asks RedrawPathAlreadyCreated for a thumbnail and is replaced by it.
                     Dim Thumbnail As Bitmap = Nothing
-                    If UpdateGrid Then Thumbnail = New Bitmap(1, 1)
+                    If UpdateThumbnailGrid Then Thumbnail = New Bitmap(1, 1)
                     ' While the stitch simulator plays, this call only rebuilds, and the object is then
                     ' drawn with just the stitches sewn so far.
                     RedrawPathAlreadyCreated(MyGraphicObject, If(PlayingMovieNow, Nothing, g), DrawControlPoints, Thumbnail)
@@ -68,7 +68,7 @@ Partial Public Class CanvasControl
                 If Not IsNothing(Graphic) Then
                     Try
                         If CurrentMode = "AddingJumpAnchorPoints" Then
-                            DrawStartPathBeingCreated(Graphic, g, FromGraphicId, ToGraphicID)
+                            DrawJumpAnchorPreview(Graphic, g, FromGraphicId, ToGraphicID)
                         Else
                             Graphic.PathNeedsUpdate = True
                             RedrawPathAlreadyCreated(Graphic, g, True, Nothing)
@@ -98,13 +98,13 @@ Partial Public Class CanvasControl
 
             If Not IsNothing(Document) Then
                 With Document.GraphicObjectThumbnailGrid
-                    If UpdateGrid Then
+                    If UpdateThumbnailGrid Then
                         .Rows.Clear()
                         For i = 0 To MyGraphicObjects.Count - 1
                             .Rows.Add(MyGraphicObjects(i).Selected, MyGraphicObjects(i).Hide, MyGraphicObjects(i).ID, Thumbnails(i))
                             .Rows(i).Height = 60
                         Next
-                        UpdateGrid = False
+                        UpdateThumbnailGrid = False
                     Else
                         For i = 0 To MyGraphicObjects.Count - 1
                             .Rows(i).Cells(0).Value = MyGraphicObjects(i).Selected
@@ -125,24 +125,24 @@ Partial Public Class CanvasControl
     Private Sub DrawHoopGrid(g As Graphics, ScreenMatrix As Matrix)
         Dim HalfWidth As Single = AppSettings.Grid.Width / 2
         Dim HalfHeight As Single = AppSettings.Grid.Height / 2
-        GridPatternLine.Reset()
+        GridHoopLine.Reset()
         GridMinorLine.Reset()
         GridMajorLine.Reset()
         GridCenterLine.Reset()
-        GridPatternLine.AddRectangle(New RectangleF(-HalfWidth, -HalfHeight, AppSettings.Grid.Width, AppSettings.Grid.Height))
+        GridHoopLine.AddRectangle(New RectangleF(-HalfWidth, -HalfHeight, AppSettings.Grid.Width, AppSettings.Grid.Height))
         ' Minor lines closer than 3 pixels are left out.
         If AppSettings.Grid.MinorDivision * CurrentZoomValue >= 3 Then AddGridLines(GridMinorLine, AppSettings.Grid.MinorDivision, HalfWidth, HalfHeight)
         AddGridLines(GridMajorLine, AppSettings.Grid.MajorDivision, HalfWidth, HalfHeight)
         GridCenterLine.AddLine(-HalfWidth, 0, HalfWidth, 0)
         GridCenterLine.StartFigure()
         GridCenterLine.AddLine(0, -HalfHeight, 0, HalfHeight)
-        For Each GridPath As GraphicsPath In {GridPatternLine, GridMinorLine, GridMajorLine, GridCenterLine}
+        For Each GridPath As GraphicsPath In {GridHoopLine, GridMinorLine, GridMajorLine, GridCenterLine}
             GridPath.Transform(ScreenMatrix)
         Next
         g.DrawPath(Pens.Gainsboro, GridMinorLine)
         g.DrawPath(Pens.Silver, GridMajorLine)
         g.DrawPath(Pens.Gray, GridCenterLine)
-        g.DrawPath(Pens.Black, GridPatternLine)
+        g.DrawPath(Pens.Black, GridHoopLine)
     End Sub
 
     Private Sub AddGridLines(GridPath As GraphicsPath, Division As Single, HalfWidth As Single, HalfHeight As Single)

@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class CanvasControl
     Inherits System.Windows.Forms.UserControl
 
-    Public Sub OpenXMLFile(ByVal Filename As String)
+    Public Sub ImportSVGFile(ByVal Filename As String)
 
         Dim MyDoc As New Xml.XmlDocument
         ' With no resolver, Load does not fetch DTDs or entities the file refers to.

@@ -31,7 +31,7 @@ Partial Public Class CanvasControl
     Public CreationPen As New Pen(Brushes.Red, 1)
     Public IsOverHandlePen As New Pen(Brushes.Red, 1)
     Public IsOverGraphicPen As New Pen(Brushes.Red, 1)
-    Public GridPatternLine As New System.Drawing.Drawing2D.GraphicsPath
+    Public GridHoopLine As New System.Drawing.Drawing2D.GraphicsPath
     Public GridMinorLine As New System.Drawing.Drawing2D.GraphicsPath
     Public GridMajorLine As New System.Drawing.Drawing2D.GraphicsPath
     Public GridCenterLine As New System.Drawing.Drawing2D.GraphicsPath
@@ -73,7 +73,7 @@ Partial Public Class CanvasControl
     ''' and redo moves it up.
     ''' </summary>
     Public UndoRedoIndex As Integer
-    Public UpdateGrid As Boolean = True
+    Public UpdateThumbnailGrid As Boolean = True
     Public MultiStepGroupGUID As Guid
     Public PointSelected As Boolean = False
     Public CurrentOverTypeHandle As Integer = 0
@@ -361,7 +361,7 @@ Partial Public Class CanvasControl
     ''' Releasing any key clears all four flags, not only the key that set its own. Letting go of A
     ''' while still holding Shift ends the Shift state until Shift is pressed again.
     ''' </summary>
-    Private Sub TopForm_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
+    Private Sub Me_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
 
         IsControlKeyPressed = False
         IsShiftKeyPressed = False
@@ -414,7 +414,7 @@ Partial Public Class CanvasControl
                     GraphicInstance.StichesNeedUpdate = True
                 Next
             Next
-            UpdateGrid = True
+            UpdateThumbnailGrid = True
             RedrawJustObjects()
             UpdatePropertyGrid()
             ' Any recorded change marks the document as changed.
@@ -437,7 +437,7 @@ Partial Public Class CanvasControl
                     ChildGraphicInstance.PathNeedsUpdate = True
                 Next
             Next
-            UpdateGrid = True
+            UpdateThumbnailGrid = True
             ' In "Creating" mode the object being drawn is marked as well and handed to RedrawAll.
             ' MyCurrentGraphObject must be set in that mode.
             If CurrentMode = "Creating" Then
@@ -480,7 +480,7 @@ Partial Public Class CanvasControl
                     Next
                 Next
                 ' As after a recorded change, the thumbnails and the grid show the restored objects.
-                UpdateGrid = True
+                UpdateThumbnailGrid = True
                 RedrawJustObjects()
                 UpdatePropertyGrid()
             End If
@@ -512,7 +512,7 @@ Partial Public Class CanvasControl
                         GraphicInstance.StichesNeedUpdate = True
                     Next
                 Next
-                UpdateGrid = True
+                UpdateThumbnailGrid = True
                 RedrawJustObjects()
                 UpdatePropertyGrid()
             End If

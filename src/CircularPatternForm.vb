@@ -16,7 +16,7 @@ Public Class CircularPatternForm
             StartUp.MyTopForm.StichLinesMenu.Checked = StichLinesButtonState
             StartUp.MyTopForm.StichPointsMenu.Checked = StichPointsButtonState
             StartUp.MyTopForm.PathPointsMenu.Checked = PathPointsButtonState
-            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateGrid = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateThumbnailGrid = True
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
             StartUp.MyTopForm.CircularPatternDialogLeft = Me.Left
             StartUp.MyTopForm.CircularPatternDialogTop = Me.Top
@@ -239,7 +239,7 @@ Public Class CircularPatternForm
             MyGraphicOject.PathNeedsUpdate = True
         Next
 
-        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateGrid = True
+        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateThumbnailGrid = True
         StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
     End Sub
 

@@ -46,7 +46,7 @@ Public Class HoopSettings
         AppSettings.Defaults.StitchDistanceGuideMarker = Val(StitchDistanceGuideMarkerTextBox.Text) * unitMultiplier
 
         Try
-            MyNewCurrentDocument.MyCanvasControl.UpdateGrid = True
+            MyNewCurrentDocument.MyCanvasControl.UpdateThumbnailGrid = True
             MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
         Catch ex As Exception
 

@@ -15,7 +15,7 @@ Public Class LinearPatternForm
             StartUp.MyTopForm.StichLinesMenu.Checked = StichLinesButtonState
             StartUp.MyTopForm.StichPointsMenu.Checked = StichPointsButtonState
             StartUp.MyTopForm.PathPointsMenu.Checked = PathPointsButtonState
-            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateGrid = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateThumbnailGrid = True
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
             StartUp.MyTopForm.PatternDialogLeft = Me.Left
             StartUp.MyTopForm.PatternDialogTop = Me.Top

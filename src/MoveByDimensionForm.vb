@@ -13,7 +13,7 @@ Public Class MoveByDimensionForm
             StartUp.MyTopForm.StichPointsMenu.Checked = StichPointsButtonState
             StartUp.MyTopForm.PathPointsMenu.Checked = PathPointsButtonState
             StartUp.MyTopForm.SelectingItems()
-            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateGrid = True
+            StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateThumbnailGrid = True
             For Each MyObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
                 If (MyObject.Selected = True) And (MyObject.ConstructionLine = False) Then MyObject.PathNeedsUpdate = True
             Next
@@ -145,7 +145,7 @@ Public Class MoveByDimensionForm
         For Each myobject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
             myobject.PathNeedsUpdate = True
         Next
-        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateGrid = True
+        StartUp.MyNewCurrentDocument.MyCanvasControl.UpdateThumbnailGrid = True
         StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
     End Sub
 

@@ -122,7 +122,7 @@ Partial Public Class TopForm
             If MdiChildren.Length = 0 Then CreateNewDocument()
             Dim ObjectCount As Integer = MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count
             Try
-                MyNewCurrentDocument.MyCanvasControl.OpenXMLFile(ofd.FileName)
+                MyNewCurrentDocument.MyCanvasControl.ImportSVGFile(ofd.FileName)
             Catch ex As Exception
                 ' The paths read before the fault are taken out again.
                 MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.RemoveRange(ObjectCount, MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - ObjectCount)
