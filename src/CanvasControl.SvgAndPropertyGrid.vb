@@ -17,11 +17,11 @@ Partial Public Class CanvasControl
         Dim Paths As Xml.XmlNodeList = MyDoc.GetElementsByTagName("path")
         ' These states are declared outside the path loop, so they carry over from one path
         ' element into the next.
-        Dim CurveIs As Boolean = False
-        Dim EndPoint0IsSet As Boolean = False
+        Dim IsRelative As Boolean = False
+        Dim NextIsMoveTo As Boolean = False
         Dim EndPoint0 As PointF = Nothing
         Dim NewPoint As PointF = Nothing
-        Dim SetControls As Boolean = False
+        Dim IsCubic As Boolean = False
         Dim Smooth As Boolean = False
         For I = 0 To Paths.Count - 1
             Select Case Paths(I).Name
@@ -38,44 +38,44 @@ Partial Public Class CanvasControl
                         If Node <> "" And Not IsNumeric(Node) Then Smooth = (Node = "S" Or Node = "s")
                         Select Case Node
                             Case "M"
-                                CurveIs = False
-                                EndPoint0IsSet = True
-                                SetControls = False
+                                IsRelative = False
+                                NextIsMoveTo = True
+                                IsCubic = False
                                 CurrentBiezerPoint0 = 0
                             Case "m"
-                                CurveIs = True
-                                EndPoint0IsSet = True
-                                SetControls = False
+                                IsRelative = True
+                                NextIsMoveTo = True
+                                IsCubic = False
                                 CurrentBiezerPoint0 = 0
                             Case "L"
-                                CurveIs = False
-                                EndPoint0IsSet = False
-                                SetControls = False
+                                IsRelative = False
+                                NextIsMoveTo = False
+                                IsCubic = False
                                 CurrentBiezerPoint0 = 0
                             Case "l"
-                                CurveIs = True
-                                EndPoint0IsSet = False
-                                SetControls = False
+                                IsRelative = True
+                                NextIsMoveTo = False
+                                IsCubic = False
                                 CurrentBiezerPoint0 = 0
                             Case "C"
-                                CurveIs = False
-                                EndPoint0IsSet = False
-                                SetControls = True
+                                IsRelative = False
+                                NextIsMoveTo = False
+                                IsCubic = True
                                 CurrentBiezerPoint0 = 1
                             Case "c"
-                                CurveIs = True
-                                EndPoint0IsSet = False
-                                SetControls = True
+                                IsRelative = True
+                                NextIsMoveTo = False
+                                IsCubic = True
                                 CurrentBiezerPoint0 = 1
                             Case "S"
-                                CurveIs = False
-                                EndPoint0IsSet = False
-                                SetControls = True
+                                IsRelative = False
+                                NextIsMoveTo = False
+                                IsCubic = True
                                 CurrentBiezerPoint0 = 1
                             Case "s"
-                                CurveIs = True
-                                EndPoint0IsSet = False
-                                SetControls = True
+                                IsRelative = True
+                                NextIsMoveTo = False
+                                IsCubic = True
                                 CurrentBiezerPoint0 = 1
                             ' Z only marks the object closed. No point is added and the command
                             ' state is left as it was.
@@ -109,23 +109,23 @@ Partial Public Class CanvasControl
                                     CurrentBiezerPoint0 = 2
                                 End If
                                 'Set Points
-                                If EndPoint0IsSet Then
+                                If NextIsMoveTo Then
                                     ' Only an m that starts the object is absolute. A later m is an
                                     ' offset from EndPoint0, as its l pairs are.
-                                    If CurveIs And MyCurrentGraphObject.PathPoints.Count > 0 Then NewPoint = New PointF(NewPoint.X + EndPoint0.X, NewPoint.Y + EndPoint0.Y)
+                                    If IsRelative And MyCurrentGraphObject.PathPoints.Count > 0 Then NewPoint = New PointF(NewPoint.X + EndPoint0.X, NewPoint.Y + EndPoint0.Y)
                                     MyCurrentGraphObject.PathPoints.Add(NewPoint)
-                                    EndPoint0IsSet = False
+                                    NextIsMoveTo = False
                                 Else
-                                    ' CurveIs is set by the lowercase commands, whose pairs are
+                                    ' IsRelative is set by the lowercase commands, whose pairs are
                                     ' offsets from EndPoint0.
-                                    If CurveIs Then 'if its a m or l
+                                    If IsRelative Then 'if its a m or l
                                         MyCurrentGraphObject.PathPoints.Add(New PointF(NewPoint.X + EndPoint0.X, NewPoint.Y + EndPoint0.Y))
                                     Else 'if it M or L then do normal
                                         MyCurrentGraphObject.PathPoints.Add(NewPoint)
                                     End If
                                 End If
                                 'Set PointTypes
-                                If SetControls Then
+                                If IsCubic Then
                                     ' A cubic segment is three pairs. Counter values 1 and 2 mark
                                     ' control points, and 3 wraps to 0 for the endpoint. "C 1 1 2
                                     ' 2 3 3 4 4 5 5 6 6" gives Control, Control, End, Control,
@@ -140,7 +140,7 @@ Partial Public Class CanvasControl
                                         ' EndPoint0 moves only on endpoints, so in a relative c
                                         ' segment both control points and the endpoint are offsets
                                         ' from the same start point.
-                                        EndPoint0 = New PointF(MyCurrentGraphObject.PathPoints.Last.X, MyCurrentGraphObject.PathPoints.Last.Y)
+                                        EndPoint0 = MyCurrentGraphObject.PathPoints.Last
                                     End If
                                     If CurrentBiezerPoint0 = 1 Or CurrentBiezerPoint0 = 2 Then
                                         MyCurrentGraphObject.PointTypes.Add("ControlPoint")
@@ -152,7 +152,7 @@ Partial Public Class CanvasControl
                                     ' base for later relative pairs.
                                     MyCurrentGraphObject.PointTypes.Add("EndPoint")
                                     MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
-                                    EndPoint0 = New PointF(MyCurrentGraphObject.PathPoints.Last.X, MyCurrentGraphObject.PathPoints.Last.Y)
+                                    EndPoint0 = MyCurrentGraphObject.PathPoints.Last
                                 End If
                         End Select
                     Next
@@ -226,11 +226,11 @@ Partial Public Class CanvasControl
             ' Index 0 is left empty and descriptions fill 1 to 64, so ColorNumber picks its
             ' description directly. A ColorNumber outside 0 to 64 throws, and the grid keeps only
             ' the rows added before it.
-            Dim StringX(64) As String
+            Dim ColorDescriptions(64) As String
             Dim ShowItems As Boolean
             Dim MyGraphic As GraphicOject
             For I = 1 To 64
-                StringX(I) = Misc.ThreadColors(I).Description
+                ColorDescriptions(I) = Misc.ThreadColors(I).Description
             Next
 
             For I = 0 To MyGraphicObjects.Count - 1
@@ -245,8 +245,8 @@ Partial Public Class CanvasControl
                     ' A cutwork object's stitches are held in its child graphics, so their point
                     ' counts are summed.
                     If MyGraphic.TypeOfStichLine = "Cutwork" Then
-                        For Each nGraphic As GraphicOject In MyGraphic.ChildGraphic
-                            NumberOfStitches += nGraphic.StichLinePoints.Count
+                        For Each Child As GraphicOject In MyGraphic.ChildGraphic
+                            NumberOfStitches += Child.StichLinePoints.Count
                         Next
                     Else
                         NumberOfStitches = MyGraphic.StichLinePoints.Count
@@ -268,8 +268,8 @@ Partial Public Class CanvasControl
                         If ShowItems Then
                             ' Item(Count - 1) is the row just added, so these setters must follow
                             ' their own Add directly.
-                            .Item.Item(.Item.Count - 1).Choices = New SettingsList.CustomChoices(StringX, False)
-                            .Item.Item(.Item.Count - 1).Value = StringX(MyGraphic.ColorNumber)
+                            .Item.Item(.Item.Count - 1).Choices = New SettingsList.CustomChoices(ColorDescriptions, False)
+                            .Item.Item(.Item.Count - 1).Value = ColorDescriptions(MyGraphic.ColorNumber)
                         End If
                         .Item.Add("System Color", MyGraphic.Color, True, "Color", "Matching System Color", ShowItems)
                         .Item.Add("Length", MyGraphic.StichLength, False, "Stitches", "Length of Stitch in tenths of a millimeter", ShowItems)
