@@ -653,7 +653,7 @@ Partial Public Class CanvasControl
     ''' design origin; with no distance, the design point itself).
     ''' </summary>
     Private Sub SnapMousePoint()
-        If IsControlKeyPressed Then SnapToPointsUsingGraphicsPaths()
+        If IsControlKeyPressed Then SnapToEndPoints()
         If IsShiftKeyPressed AndAlso (CurrentMode = "Creating" Or CurrentMode = "CreatingColumn") AndAlso MyCurrentGraphObject.PathPoints.Count > 0 Then SnapToPoints()
         CurrentTransformedMousePoint = New PointF((CurrentMousePoint.X - CanvasStartX) / CurrentZoomValue, (CurrentMousePoint.Y - CanvasStartY) / CurrentZoomValue)
         Dim SnapDistance As Single = StartUp.AppSettings.Grid.SnapDistance

@@ -9,7 +9,7 @@ Partial Public Class CanvasControl
     ''' </summary>
     Public Sub RemoveLine()
 
-        Dim Flag As Boolean
+        Dim HandleHit As Boolean
 
         For i = 0 To MyGraphicObjects.Count - 1
             Dim ActiveStitchObject As GraphicOject = MyGraphicObjects.Item(i)
@@ -110,12 +110,12 @@ Partial Public Class CanvasControl
                         End If
                         ' This is set whether or not a point was deleted, so even a click on a
                         ' control point stops the search.
-                        Flag = True
+                        HandleHit = True
                     End If
-                    If Flag Then Exit For
+                    If HandleHit Then Exit For
                 Next
             End If
-            If Flag Then Exit For
+            If HandleHit Then Exit For
         Next
 
     End Sub

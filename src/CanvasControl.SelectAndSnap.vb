@@ -17,10 +17,9 @@ Partial Public Class CanvasControl
     ''' </summary>
     Function EditSectionOrder(ByVal sender As Object, ByVal e As System.EventArgs) As String
         StartUp.MyNewCurrentDocument.MyCanvasControl.EditingSectionOrders = True
-        Dim DialogResponse As DialogResult = SectionSorting.ShowDialog()
         Dim TempString As String
 
-        Select Case DialogResponse
+        Select Case SectionSorting.ShowDialog()
             Case DialogResult.Yes
                 TempString = "Auto"
             Case DialogResult.No
@@ -38,9 +37,8 @@ Partial Public Class CanvasControl
     ''' Same mapping as the section-order dialog, but no editing flag is set for lettering spacing.
     ''' </summary>
     Function EditTextSpacing(ByVal sender As Object, ByVal e As System.EventArgs) As String
-        Dim DialogResponse As DialogResult = LetteringSpacingForm.ShowDialog()
         Dim TempString As String
-        Select Case DialogResponse
+        Select Case LetteringSpacingForm.ShowDialog()
             Case DialogResult.Yes
                 TempString = "Auto"
             Case DialogResult.No
@@ -53,10 +51,9 @@ Partial Public Class CanvasControl
 
     Function EditJumpStitches(ByVal sender As Object, ByVal e As System.EventArgs) As String
         StartUp.MyNewCurrentDocument.MyCanvasControl.EditingJumpStitches = True
-        Dim DialogResponse As DialogResult = EditJumpsForm.ShowDialog()
         Dim TempString As String
 
-        Select Case DialogResponse
+        Select Case EditJumpsForm.ShowDialog()
             Case DialogResult.Yes
                 TempString = "Auto"
             Case DialogResult.No
@@ -75,13 +72,13 @@ Partial Public Class CanvasControl
     ''' its GroupGUID. No Try here, so a failure reaches the caller.
     ''' </summary>
     Function SelectItems() As Boolean
-        Dim x As Boolean = False
+        Dim ObjectHit As Boolean = False
         StartUp.MyNewCurrentDocument.PropertyGrid1.ShowCustomProperties = True
         For Each MyGraphicObject As GraphicOject In MyGraphicObjects
             ' Objects with 5000 or more path points are hit-tested only below zoom 2, which limits
             ' IsOutlineVisible calls on dense paths. Both sides of Or are always evaluated.
             If (MyGraphicObject.PathPoints.Count < 5000 Or CurrentZoomValue < 2) AndAlso MyGraphicObject.MainPath.IsOutlineVisible(CurrentMousePoint, PathSelectionPen) Then
-                x = True
+                ObjectHit = True
                 MyGraphicObject.Selected = True
                 MyGraphicObject.PathNeedsUpdate = True
                 ' Ungrouped objects (GroupGUID equal to Nothing) skip the group pass. The pass
@@ -99,7 +96,7 @@ Partial Public Class CanvasControl
             End If
         Next
         UpdatePropertyGrid()
-        Return x
+        Return ObjectHit
     End Function
 
     ''' <summary>
@@ -161,12 +158,12 @@ Partial Public Class CanvasControl
     End Function
 
     Function UnSelectItems() As Boolean
-        Dim x As Boolean = False
+        Dim ObjectHit As Boolean = False
         Try
             StartUp.MyNewCurrentDocument.PropertyGrid1.ShowCustomProperties = True
             For Each MyGraphicObject As GraphicOject In MyGraphicObjects
                 If (MyGraphicObject.PathPoints.Count < 5000 Or CurrentZoomValue < 2) AndAlso MyGraphicObject.MainPath.IsOutlineVisible(CurrentMousePoint, PathSelectionPen) Then
-                    x = True
+                    ObjectHit = True
                     MyGraphicObject.Selected = False
                     MyGraphicObject.PathNeedsUpdate = True
                     If MyGraphicObject.GroupGUID <> Nothing Then
@@ -185,7 +182,7 @@ Partial Public Class CanvasControl
         Catch ex As Exception
         End Try
 
-        Return x
+        Return ObjectHit
     End Function
 
     Function UnSelectItems(ByVal ItemNumber As Integer) As Boolean
@@ -243,37 +240,36 @@ Partial Public Class CanvasControl
     ''' </summary>
     Sub SnapToPoints()
         Dim PointToAlignTo As New PointF(0, 0)
-        Dim x As New PointF(CurrentMousePoint.X, CurrentMousePoint.Y)
+        Dim SnappedPoint As PointF = CurrentMousePoint
         If Abs(CurrentMousePoint.X - LastClickMousePoint.X) > Abs(CurrentMousePoint.Y - LastClickMousePoint.Y) Then
-            x.Y = LastClickMousePoint.Y
+            SnappedPoint.Y = LastClickMousePoint.Y
             For i As Integer = 0 To MyCurrentGraphObject.PathPoints.Count - 1
                 ' Path points are scaled to screen space. With zoom 2, CanvasStartX 10 and point X
                 ' 20, the screen X is 50, so a mouse X of 53 snaps to 50.
                 PointToAlignTo.X = MyCurrentGraphObject.PathPoints(i).X * CurrentZoomValue + CanvasStartX
                 ' The first point in path order within 5 screen units wins, not the nearest one.
                 If Abs(CurrentMousePoint.X - PointToAlignTo.X) < 5 Then
-                    x.X = PointToAlignTo.X
+                    SnappedPoint.X = PointToAlignTo.X
                     Exit For
                 End If
             Next
         Else
-            x.X = LastClickMousePoint.X
+            SnappedPoint.X = LastClickMousePoint.X
             For i As Integer = 0 To MyCurrentGraphObject.PathPoints.Count - 1
                 PointToAlignTo.Y = MyCurrentGraphObject.PathPoints(i).Y * CurrentZoomValue + CanvasStartY
                 If Abs(CurrentMousePoint.Y - PointToAlignTo.Y) < 5 Then
-                    x.Y = PointToAlignTo.Y
+                    SnappedPoint.Y = PointToAlignTo.Y
                     Exit For
                 End If
             Next
         End If
-        CurrentMousePoint = New PointF(x.X, x.Y)
+        CurrentMousePoint = SnappedPoint
     End Sub
 
 
-    Sub SnapToPointsUsingGraphicsPaths()
-        Dim x As New PointF
+    Sub SnapToEndPoints()
+        Dim SnappedPoint As PointF = CurrentMousePoint
 
-        x = New PointF(CurrentMousePoint.X, CurrentMousePoint.Y)
         ' The flags are reset on every call, so they describe only this mouse position.
         FoundX = False
         FoundY = False
@@ -283,28 +279,27 @@ Partial Public Class CanvasControl
             ' FindMatchesToTheseGraphicPoints compares against.
             MultiStepHandle1 = MyCurrentGraphObject.PathPoints.Count
             If MultiStepHandle1 <> 0 Then
-                FindMatchesToTheseGraphicPoints(MyCurrentGraphObject, -1, x)
+                FindMatchesToTheseGraphicPoints(MyCurrentGraphObject, -1, SnappedPoint)
             End If
         End If
 
 
-        Dim tempgraphicobj As New GraphicOject
         ' There is no early exit, so a match in a later object overwrites an earlier one. The last
         ' matching endpoint wins, not the nearest.
         For j As Integer = 0 To MyGraphicObjects.Count - 1
 
-            FindMatchesToTheseGraphicPoints(MyGraphicObjects(j), j, x)
+            FindMatchesToTheseGraphicPoints(MyGraphicObjects(j), j, SnappedPoint)
 
         Next
 
-        CurrentMousePoint = New PointF(x.X, x.Y)
+        CurrentMousePoint = SnappedPoint
 
     End Sub
 
     ''' <summary>
     ''' Only points typed "EndPoint" snap. PointTypes needs an entry for every index in PathPoints.
     ''' </summary>
-    Sub FindMatchesToTheseGraphicPoints(ByRef MyGraphicObject As GraphicOject, j As Integer, ByRef NewCurrentPoint As PointF)
+    Sub FindMatchesToTheseGraphicPoints(ByRef MyGraphicObject As GraphicOject, CurveIndex As Integer, ByRef NewCurrentPoint As PointF)
         Dim PointToAlignTo As New PointF(0, 0)
         For i As Integer = 0 To MyGraphicObject.PathPoints.Count - 1
             If MyGraphicObject.PointTypes(i) = "EndPoint" Then
@@ -312,7 +307,7 @@ Partial Public Class CanvasControl
                 ' The test uses the original CurrentMousePoint, not NewCurrentPoint. X and Y
                 ' therefore snap independently and may come from different points. The point at
                 ' index MultiStepHandle1 of curve MultiStepParentCurve1 is skipped.
-                If Abs(CurrentMousePoint.X - PointToAlignTo.X) < 5 AndAlso Not (MultiStepHandle1 = i And MultiStepParentCurve1 = j) Then
+                If Abs(CurrentMousePoint.X - PointToAlignTo.X) < 5 AndAlso Not (MultiStepHandle1 = i And MultiStepParentCurve1 = CurveIndex) Then
                     NewCurrentPoint.X = PointToAlignTo.X
                     ' Records the full screen position of the matched point so the snap target can
                     ' be shown. SnapToPointY does the same for the Y axis.
@@ -320,7 +315,7 @@ Partial Public Class CanvasControl
                     FoundX = True
                 End If
                 PointToAlignTo.Y = MyGraphicObject.PathPoints(i).Y * CurrentZoomValue + CanvasStartY
-                If Abs(CurrentMousePoint.Y - PointToAlignTo.Y) < 5 AndAlso Not (MultiStepHandle1 = i And MultiStepParentCurve1 = j) Then
+                If Abs(CurrentMousePoint.Y - PointToAlignTo.Y) < 5 AndAlso Not (MultiStepHandle1 = i And MultiStepParentCurve1 = CurveIndex) Then
                     NewCurrentPoint.Y = PointToAlignTo.Y
                     SnapToPointY = New PointF(MyGraphicObject.PathPoints(i).X * CurrentZoomValue + CanvasStartX, MyGraphicObject.PathPoints(i).Y * CurrentZoomValue + CanvasStartY)
                     FoundY = True
