@@ -390,11 +390,11 @@ Partial Public Class CanvasControl
                         SatinInnerPoint = MyContextStrip.Items.Add("Inside Satin Point")
                         SatinOuterPoint = MyContextStrip.Items.Add("Outside Satin Point")
 
-                        ' Tags 1 to 3 here and 4 to 18 below share HandleRightMouseClick, so each
+                        ' The MouseModes values here and below share HandleRightMouseClick, so each
                         ' number must stay unique across both sets.
-                        PathPoint.Tag = 1
-                        SatinInnerPoint.Tag = 2
-                        SatinOuterPoint.Tag = 3
+                        PathPoint.Tag = MouseModes.PathPoint
+                        SatinInnerPoint.Tag = MouseModes.InsideSatinPoint
+                        SatinOuterPoint.Tag = MouseModes.OutsideSatinPoint
 
                         AddHandler PathPoint.Click, AddressOf Me.HandleRightMouseClick
                         AddHandler SatinInnerPoint.Click, AddressOf Me.HandleRightMouseClick
@@ -469,21 +469,21 @@ Partial Public Class CanvasControl
                             ToggleSnap.Image = StartUp.MyTopForm.SnapOffIconMenu.Image
                         End If
 
-                        UnSelectAll.Tag = 4
-                        SelectAll.Tag = 5
-                        UnSelectCurve.Tag = 6
-                        SelectCurve.Tag = 7
-                        EditPoints.Tag = 8
-                        MoveGraphic.Tag = 9
-                        ScaleUsingTwoPoints.Tag = 10
-                        AlignPointXY.Tag = 11
-                        AlignCurvesXY.Tag = 12
-                        AlignCurveToGrid.Tag = 13
-                        DeleteLineOrCurveBefore.Tag = 14
-                        AddLineBefore.Tag = 15
-                        AddCurveBefore.Tag = 16
-                        FreeRotate.Tag = 17
-                        ToggleSnap.Tag = 18
+                        UnSelectAll.Tag = MouseModes.UnselectAll
+                        SelectAll.Tag = MouseModes.SelectAll
+                        UnSelectCurve.Tag = MouseModes.SetUnSelecting
+                        SelectCurve.Tag = MouseModes.SetSelecting
+                        EditPoints.Tag = MouseModes.ModifyCurve
+                        MoveGraphic.Tag = MouseModes.TranslateObject
+                        ScaleUsingTwoPoints.Tag = MouseModes.ScaleByTwoClick
+                        AlignPointXY.Tag = MouseModes.AlignPoint
+                        AlignCurvesXY.Tag = MouseModes.AlignCurvesXY
+                        AlignCurveToGrid.Tag = MouseModes.AlignCurveToGrid
+                        DeleteLineOrCurveBefore.Tag = MouseModes.DeleteLines
+                        AddLineBefore.Tag = MouseModes.AddLine
+                        AddCurveBefore.Tag = MouseModes.AddCurve
+                        FreeRotate.Tag = MouseModes.FreeRotate
+                        ToggleSnap.Tag = MouseModes.ToggleSnap
 
                         AddHandler UnSelectAll.Click, AddressOf Me.HandleRightMouseClick
                         AddHandler SelectAll.Click, AddressOf Me.HandleRightMouseClick

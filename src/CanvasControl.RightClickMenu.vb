@@ -1,17 +1,17 @@
 ' The right-click menu items carry these values as their Tag.
 Public Enum MouseModes
-    MouseModeNothing = 1
-    EndCurve = 2
-    EndCurve_Line = 3
-    ToggleSelectAll = 4
-    ToggleSelectEnd = 5
+    PathPoint = 1
+    InsideSatinPoint = 2
+    OutsideSatinPoint = 3
+    UnselectAll = 4
+    SelectAll = 5
     SetUnSelecting = 6
     SetSelecting = 7
     ModifyCurve = 8
     TranslateObject = 9
     ScaleByTwoClick = 10
     AlignPoint = 11
-    AlignLine = 12
+    AlignCurvesXY = 12
     AlignCurveToGrid = 13
     DeleteLines = 14
     AddLine = 15
@@ -24,51 +24,51 @@ Partial Public Class CanvasControl
     Inherits System.Windows.Forms.UserControl
 
     Public Sub HandleRightMouseClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim MNI As Object
+        Dim Choice As Object
         ' Tag is read late-bound, so it must hold a MouseModes value; a tag matching no branch
         ' changes nothing but still triggers the redraw below.
-        MNI = sender.Tag
-        If MNI = QuadaFen.MouseModes.MouseModeNothing Then
+        Choice = sender.Tag
+        If Choice = QuadaFen.MouseModes.PathPoint Then
             MultiStepIsChild1 = False
-        ElseIf MNI = QuadaFen.MouseModes.EndCurve Then
+        ElseIf Choice = QuadaFen.MouseModes.InsideSatinPoint Then
             MultiStepIsChild1 = True
-            ' The child curve index is read only while MultiStepIsChild1 is True; MouseModeNothing
+            ' The child curve index is read only while MultiStepIsChild1 is True; PathPoint
             ' clears the flag but keeps the last index.
             MultiStepChildCurve1 = 0
-        ElseIf MNI = QuadaFen.MouseModes.EndCurve_Line Then
+        ElseIf Choice = QuadaFen.MouseModes.OutsideSatinPoint Then
             MultiStepIsChild1 = True
             MultiStepChildCurve1 = 1
-        ElseIf MNI = QuadaFen.MouseModes.ToggleSelectAll Then
+        ElseIf Choice = QuadaFen.MouseModes.UnselectAll Then
             StartUp.MyTopForm.UnselectAll()
             StartUp.MyTopForm.SelectingItems()
-        ElseIf MNI = QuadaFen.MouseModes.ToggleSelectEnd Then
+        ElseIf Choice = QuadaFen.MouseModes.SelectAll Then
             StartUp.MyTopForm.SelectAll()
             StartUp.MyTopForm.SelectingItems()
-        ElseIf MNI = QuadaFen.MouseModes.SetUnSelecting Then
+        ElseIf Choice = QuadaFen.MouseModes.SetUnSelecting Then
             StartUp.MyTopForm.UnSelectingItems()
-        ElseIf MNI = QuadaFen.MouseModes.SetSelecting Then
+        ElseIf Choice = QuadaFen.MouseModes.SetSelecting Then
             StartUp.MyTopForm.SelectingItems()
-        ElseIf MNI = QuadaFen.MouseModes.ModifyCurve Then
+        ElseIf Choice = QuadaFen.MouseModes.ModifyCurve Then
             StartUp.MyTopForm.ModifyPoints()
-        ElseIf MNI = QuadaFen.MouseModes.TranslateObject Then
+        ElseIf Choice = QuadaFen.MouseModes.TranslateObject Then
             StartUp.MyTopForm.MoveGraphic()
-        ElseIf MNI = QuadaFen.MouseModes.ScaleByTwoClick Then
+        ElseIf Choice = QuadaFen.MouseModes.ScaleByTwoClick Then
             StartUp.MyTopForm.ScaleUsingTwoPoints()
-        ElseIf MNI = QuadaFen.MouseModes.AlignPoint Then
+        ElseIf Choice = QuadaFen.MouseModes.AlignPoint Then
             StartUp.MyTopForm.ALignPointXYGraphic()
-        ElseIf MNI = QuadaFen.MouseModes.AlignLine Then
+        ElseIf Choice = QuadaFen.MouseModes.AlignCurvesXY Then
             StartUp.MyTopForm.AlignCurvesXYGraphic()
-        ElseIf MNI = QuadaFen.MouseModes.AlignCurveToGrid Then
+        ElseIf Choice = QuadaFen.MouseModes.AlignCurveToGrid Then
             StartUp.MyTopForm.AlignCurveToGridGraphic()
-        ElseIf MNI = QuadaFen.MouseModes.DeleteLines Then
+        ElseIf Choice = QuadaFen.MouseModes.DeleteLines Then
             StartUp.MyTopForm.DeleteLine()
-        ElseIf MNI = QuadaFen.MouseModes.AddLine Then
+        ElseIf Choice = QuadaFen.MouseModes.AddLine Then
             StartUp.MyTopForm.AddLineBefore()
-        ElseIf MNI = QuadaFen.MouseModes.AddCurve Then
+        ElseIf Choice = QuadaFen.MouseModes.AddCurve Then
             StartUp.MyTopForm.AddCurveBefore()
-        ElseIf MNI = QuadaFen.MouseModes.FreeRotate Then
+        ElseIf Choice = QuadaFen.MouseModes.FreeRotate Then
             StartUp.MyTopForm.FreeRotate()
-        ElseIf MNI = QuadaFen.MouseModes.ToggleSnap Then
+        ElseIf Choice = QuadaFen.MouseModes.ToggleSnap Then
             StartUp.MyTopForm.ToggleSnap()
         End If
         ' Runs after every branch, including unmatched tags, so the canvas always reflects the

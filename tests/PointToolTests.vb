@@ -54,7 +54,7 @@ Public Class PointToolTests
         Drag(Canvas, MouseButtons.Left, 400, 120, 400, 160)
         AssertPoints(D(100, 120, 400, 160), Column.PathPoints)
         AssertPoints(D(100, 140, 400, 180), Column.ChildGraphic(1).PathPoints)
-        Canvas.HandleRightMouseClick(New ToolStripMenuItem With {.Tag = 2}, EventArgs.Empty)
+        Canvas.HandleRightMouseClick(New ToolStripMenuItem With {.Tag = MouseModes.InsideSatinPoint}, EventArgs.Empty)
         Drag(Canvas, MouseButtons.Left, 400, 160, 420, 150)
         AssertPoints(D(100, 100, 420, 150), Column.ChildGraphic(0).PathPoints)
         AssertPoints(D(100, 120, 400, 160), Column.PathPoints)
