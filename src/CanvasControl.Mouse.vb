@@ -125,7 +125,7 @@ Partial Public Class CanvasControl
 #Region "Mouse Events"
 
     'Mouse down. Starts the right-drag pan in every mode and the left drags of the modes.
-    Private Sub MyDocument_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
+    Private Sub CanvasControl_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         Try
             ' The shortcuts of Me_KeyDown and the Ctrl/Shift snap flags need the keyboard focus.
             Me.Focus()
@@ -143,7 +143,7 @@ Partial Public Class CanvasControl
     End Sub
 
     'Mouse move. Pans, snaps, then lets the mode follow the mouse.
-    Private Sub MyDocument_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
+    Private Sub CanvasControl_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
         Try
             CurrentMousePoint = New PointF(e.X, e.Y)
             If e.Button = Windows.Forms.MouseButtons.Right And PanActivated Then
@@ -168,7 +168,7 @@ Partial Public Class CanvasControl
     End Sub
 
     'Mouse up. Used to handle Mouse release events. 
-    Private Sub MyDocument_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
+    Private Sub CanvasControl_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
 
         'Makes sure that we have the most current mouse positions
         CurrentMousePoint = New PointF(e.X, e.Y)
@@ -839,7 +839,7 @@ Partial Public Class CanvasControl
     ''' </summary>
     Public Sub CreatingLineOrCurveRightMouseClick(sender As Object, e As System.EventArgs)
         ' Tag is read late bound and compared with the integers set when the menu was built. The
-        ' numbers 1 to 8 must match the Tag values in the Creating branch of MyDocument_MouseUp.
+        ' numbers 1 to 8 must match the Tag values in the Creating branch of CanvasControl_MouseUp.
         Select Case sender.Tag
             Case 1
                 'Do nothing
@@ -947,7 +947,7 @@ Partial Public Class CanvasControl
     ''' </summary>
     Public Sub CreatingLineOrCurveColumnRightMouseClick(sender As Object, e As System.EventArgs)
         ' The numbers 1 to 8 must match the Tag values in the CreatingColumn branch of
-        ' MyDocument_MouseUp.
+        ' CanvasControl_MouseUp.
         Select Case sender.Tag
             Case 1
                 'Do nothing

@@ -327,7 +327,7 @@ Partial Public Class CanvasControl
         End Try
     End Sub
 
-    Private Sub MyDocument_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub CanvasControl_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' The canvas start is set once, to the centre of the control at load. Resizing repaints
         ' but does not move it.
         CanvasStartX = CSng(Width / 2)
@@ -339,12 +339,12 @@ Partial Public Class CanvasControl
 
     End Sub
 
-    Private Sub MyDocument_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
+    Private Sub CanvasControl_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         PaintMe()
 
     End Sub
 
-    Private Sub MyDocument_Move(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Move
+    Private Sub CanvasControl_Move(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Move
         PaintMe()
     End Sub
 

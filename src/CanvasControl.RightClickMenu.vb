@@ -77,16 +77,16 @@ Partial Public Class CanvasControl
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handles Resize, so it repaints at every size step, not once at the
-    ''' end.
+    ''' A second Resize handler besides CanvasControl_Resize; it repaints at every size step, not
+    ''' once at the end.
     ''' </summary>
-    Private Sub MyDocument_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RepaintOnResize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         PaintMe()
     End Sub
-    Private Sub MyDocument_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub CanvasControl_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         PaintMe()
     End Sub
-    Private Sub MyDocument_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
+    Private Sub CanvasControl_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         ' The raw delta is passed on, typically plus or minus 120 per wheel notch.
         StartUp.MyTopForm.UpdateMouseWheel(e.Delta)
     End Sub
