@@ -22,11 +22,11 @@ Partial Public Class CanvasControl
         Dim FirstY As Integer
         Dim DeltaX As Integer
         Dim DeltaY As Integer
-        Dim HowManyStitchesX As Integer
-        Dim HowManyStitchesY As Integer
+        Dim SpanX As Integer
+        Dim SpanY As Integer
         Dim NumberOfSplits As Integer
         Dim Index As Integer = 1
-        Dim AllCount As Integer = 1
+        Dim Piece As Integer = 1
         Dim NewStitchLine As New List(Of PointF)
 
         NewStitchLine.Add(New PointF(graphic.StichLinePoints(0).X, graphic.StichLinePoints(0).Y))
@@ -45,23 +45,23 @@ Partial Public Class CanvasControl
                 FirstX = CInt(graphic.StichLinePoints(Index - 1).X)
                 FirstY = CInt(graphic.StichLinePoints(Index - 1).Y)
 
-                HowManyStitchesX = CInt(graphic.StichLinePoints(Index).X - FirstX)
-                HowManyStitchesY = CInt(graphic.StichLinePoints(Index).Y - FirstY)
-                If Math.Abs(HowManyStitchesX) > Math.Abs(HowManyStitchesY) Then
+                SpanX = CInt(graphic.StichLinePoints(Index).X - FirstX)
+                SpanY = CInt(graphic.StichLinePoints(Index).Y - FirstY)
+                If Math.Abs(SpanX) > Math.Abs(SpanY) Then
                     ' The split count comes from the longer axis. Example: a segment from (0,0) to
                     ' (25,10) with StichSize 10 gives Ceiling(2.5) = 3 pieces, which inserts (8,3)
                     ' and (17,7) before (25,10).
-                    NumberOfSplits = Math.Ceiling(Math.Abs(HowManyStitchesX) / StichSize)
+                    NumberOfSplits = Math.Ceiling(Math.Abs(SpanX) / StichSize)
                 Else
-                    NumberOfSplits = Math.Ceiling(Math.Abs(HowManyStitchesY) / StichSize)
+                    NumberOfSplits = Math.Ceiling(Math.Abs(SpanY) / StichSize)
                 End If
 
-                For AllCount = 1 To NumberOfSplits - 1
+                For Piece = 1 To NumberOfSplits - 1
                     ' Inserted points are rounded to whole units from the rounded segment start,
                     ' while the original points keep their fractions. CInt rounds halves to even.
-                    tempX = CInt((HowManyStitchesX) * AllCount / NumberOfSplits)
+                    tempX = CInt((SpanX) * Piece / NumberOfSplits)
 
-                    tempY = CInt((HowManyStitchesY) * AllCount / NumberOfSplits)
+                    tempY = CInt((SpanY) * Piece / NumberOfSplits)
                     NewStitchLine.Add(New PointF(FirstX + tempX, FirstY + tempY))
                 Next
             End If
@@ -89,11 +89,11 @@ Partial Public Class CanvasControl
         Dim FirstY As Integer
         Dim DeltaX As Integer
         Dim DeltaY As Integer
-        Dim HowManyStitchesX As Integer
-        Dim HowManyStitchesY As Integer
+        Dim SpanX As Integer
+        Dim SpanY As Integer
         Dim NumberOfSplits As Integer
         Dim Index As Integer = 1
-        Dim AllCount As Integer = 1
+        Dim Piece As Integer = 1
         Dim NewStitchLine As New List(Of PointF)
 
         NewStitchLine.Add(New PointF(StichLinePoints(0).X, StichLinePoints(0).Y))
@@ -109,18 +109,18 @@ Partial Public Class CanvasControl
                 FirstX = CInt(StichLinePoints(Index - 1).X)
                 FirstY = CInt(StichLinePoints(Index - 1).Y)
 
-                HowManyStitchesX = CInt(StichLinePoints(Index).X - FirstX)
-                HowManyStitchesY = CInt(StichLinePoints(Index).Y - FirstY)
-                If Math.Abs(HowManyStitchesX) > Math.Abs(HowManyStitchesY) Then
-                    NumberOfSplits = Math.Ceiling(Math.Abs(HowManyStitchesX) / StichSize)
+                SpanX = CInt(StichLinePoints(Index).X - FirstX)
+                SpanY = CInt(StichLinePoints(Index).Y - FirstY)
+                If Math.Abs(SpanX) > Math.Abs(SpanY) Then
+                    NumberOfSplits = Math.Ceiling(Math.Abs(SpanX) / StichSize)
                 Else
-                    NumberOfSplits = Math.Ceiling(Math.Abs(HowManyStitchesY) / StichSize)
+                    NumberOfSplits = Math.Ceiling(Math.Abs(SpanY) / StichSize)
                 End If
 
-                For AllCount = 1 To NumberOfSplits - 1
-                    tempX = CInt((HowManyStitchesX) * AllCount / NumberOfSplits)
+                For Piece = 1 To NumberOfSplits - 1
+                    tempX = CInt((SpanX) * Piece / NumberOfSplits)
 
-                    tempY = CInt((HowManyStitchesY) * AllCount / NumberOfSplits)
+                    tempY = CInt((SpanY) * Piece / NumberOfSplits)
                     NewStitchLine.Add(New PointF(FirstX + tempX, FirstY + tempY))
                 Next
             End If
@@ -146,10 +146,10 @@ Partial Public Class CanvasControl
         Dim FirstY As Integer
         Dim DeltaX As Integer
         Dim DeltaY As Integer
-        Dim HowManyStitchesX As Integer
-        Dim HowManyStitchesY As Integer
+        Dim SpanX As Integer
+        Dim SpanY As Integer
         Dim NumberOfSplits As Integer
-        Dim AllCount As Integer = 1
+        Dim Piece As Integer = 1
         Dim Index As Integer = 1
         Dim NewStitchLine As New List(Of PointF)
         ' Every point added to NewStitchLine adds one entry here, so the two rebuilt lists stay
@@ -176,18 +176,18 @@ Partial Public Class CanvasControl
                         FirstX = CInt(Graphic.StichLinePoints(Index - 1).X)
                         FirstY = CInt(Graphic.StichLinePoints(Index - 1).Y)
 
-                        HowManyStitchesX = CInt(Graphic.StichLinePoints(Index).X - FirstX)
-                        HowManyStitchesY = CInt(Graphic.StichLinePoints(Index).Y - FirstY)
-                        If Math.Abs(HowManyStitchesX) > Math.Abs(HowManyStitchesY) Then
-                            NumberOfSplits = Math.Ceiling(Math.Abs(HowManyStitchesX) / StichSize)
+                        SpanX = CInt(Graphic.StichLinePoints(Index).X - FirstX)
+                        SpanY = CInt(Graphic.StichLinePoints(Index).Y - FirstY)
+                        If Math.Abs(SpanX) > Math.Abs(SpanY) Then
+                            NumberOfSplits = Math.Ceiling(Math.Abs(SpanX) / StichSize)
                         Else
-                            NumberOfSplits = Math.Ceiling(Math.Abs(HowManyStitchesY) / StichSize)
+                            NumberOfSplits = Math.Ceiling(Math.Abs(SpanY) / StichSize)
                         End If
 
-                        For AllCount = 1 To NumberOfSplits - 1
-                            tempX = CInt((HowManyStitchesX) * AllCount / NumberOfSplits)
+                        For Piece = 1 To NumberOfSplits - 1
+                            tempX = CInt((SpanX) * Piece / NumberOfSplits)
 
-                            tempY = CInt((HowManyStitchesY) * AllCount / NumberOfSplits)
+                            tempY = CInt((SpanY) * Piece / NumberOfSplits)
                             NewStitchLine.Add(New PointF(FirstX + tempX, FirstY + tempY))
                             NewStitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
                         Next

@@ -224,7 +224,7 @@ Partial Public Class CanvasControl
     ''' the other side's segment mirrored); a curve's control points lie on the straight span.
     ''' Before: E, C, C at the point's index. After: C, C, E after it.
     ''' </summary>
-    Private Sub InsertSegment(Graphic As GraphicOject, Handle As Integer, After As Boolean, Curve As Boolean)
+    Private Sub InsertSegment(Graphic As GraphicOject, Handle As Integer, After As Boolean, IsCurve As Boolean)
         Dim A As PointF = Graphic.PathPoints(Handle)
         Dim Side As Integer = NeighbourEndPoint(Graphic, Handle, If(After, 1, -1))
         Dim Other As Integer = NeighbourEndPoint(Graphic, Handle, If(After, -1, 1))
@@ -235,7 +235,7 @@ Partial Public Class CanvasControl
             B = New PointF(2 * A.X - Graphic.PathPoints(Other).X, 2 * A.Y - Graphic.PathPoints(Other).Y)
         End If
         Dim M As PointF = Lerp(A, B, 0.5)
-        If Not Curve Then
+        If Not IsCurve Then
             InsertPoints(Graphic, If(After, Handle + 1, Handle), {M}, {"EndPoint"})
         ElseIf After Then
             InsertPoints(Graphic, Handle + 1, {Lerp(A, M, 1 / 3), Lerp(A, M, 2 / 3), M}, {"ControlPoint", "ControlPoint", "EndPoint"})

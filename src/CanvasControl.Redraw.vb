@@ -56,8 +56,8 @@ Partial Public Class CanvasControl
                     Thumbnails.Add(Thumbnail)
                     If Not MyGraphicObject.ConstructionLine Then
                         If MyGraphicObject.TypeOfStichLine = "Cutwork" Then
-                            For Each nGraphic As GraphicOject In MyGraphicObject.ChildGraphic
-                                NumberOfStitches += nGraphic.StichLinePoints.Count
+                            For Each Child As GraphicOject In MyGraphicObject.ChildGraphic
+                                NumberOfStitches += Child.StichLinePoints.Count
                             Next
                         Else
                             NumberOfStitches += MyGraphicObject.StichLinePoints.Count
