@@ -1,7 +1,7 @@
 Imports System.Drawing.Drawing2D
 
 ''' <summary>
-''' The curve and object tools the mouse drives (issue 7): rotate, scale, mirror about two points,
+''' The curve and object tools the mouse drives: rotate, scale, mirror about two points,
 ''' offset curve and the picks of Space Curves Equally. Each finished change records one undo step
 ''' and acts on the selected, non-construction objects with their children and jump anchors.
 ''' </summary>
