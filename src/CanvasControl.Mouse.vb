@@ -125,7 +125,7 @@ Partial Public Class CanvasControl
 #Region "Mouse Events"
 
     'Mouse down. Starts the right-drag pan in every mode and the left drags of the modes.
-    Private Sub MyDocument_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
+    Private Sub CanvasControl_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         Try
             ' The shortcuts of Me_KeyDown and the Ctrl/Shift snap flags need the keyboard focus.
             Me.Focus()
@@ -143,7 +143,7 @@ Partial Public Class CanvasControl
     End Sub
 
     'Mouse move. Pans, snaps, then lets the mode follow the mouse.
-    Private Sub MyDocument_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
+    Private Sub CanvasControl_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
         Try
             CurrentMousePoint = New PointF(e.X, e.Y)
             If e.Button = Windows.Forms.MouseButtons.Right And PanActivated Then
@@ -168,7 +168,7 @@ Partial Public Class CanvasControl
     End Sub
 
     'Mouse up. Used to handle Mouse release events. 
-    Private Sub MyDocument_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
+    Private Sub CanvasControl_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
 
         'Makes sure that we have the most current mouse positions
         CurrentMousePoint = New PointF(e.X, e.Y)
@@ -390,11 +390,11 @@ Partial Public Class CanvasControl
                         SatinInnerPoint = MyContextStrip.Items.Add("Inside Satin Point")
                         SatinOuterPoint = MyContextStrip.Items.Add("Outside Satin Point")
 
-                        ' Tags 1 to 3 here and 4 to 18 below share HandleRightMouseClick, so each
+                        ' The MouseModes values here and below share HandleRightMouseClick, so each
                         ' number must stay unique across both sets.
-                        PathPoint.Tag = 1
-                        SatinInnerPoint.Tag = 2
-                        SatinOuterPoint.Tag = 3
+                        PathPoint.Tag = MouseModes.PathPoint
+                        SatinInnerPoint.Tag = MouseModes.InsideSatinPoint
+                        SatinOuterPoint.Tag = MouseModes.OutsideSatinPoint
 
                         AddHandler PathPoint.Click, AddressOf Me.HandleRightMouseClick
                         AddHandler SatinInnerPoint.Click, AddressOf Me.HandleRightMouseClick
@@ -469,21 +469,21 @@ Partial Public Class CanvasControl
                             ToggleSnap.Image = StartUp.MyTopForm.SnapOffIconMenu.Image
                         End If
 
-                        UnSelectAll.Tag = 4
-                        SelectAll.Tag = 5
-                        UnSelectCurve.Tag = 6
-                        SelectCurve.Tag = 7
-                        EditPoints.Tag = 8
-                        MoveGraphic.Tag = 9
-                        ScaleUsingTwoPoints.Tag = 10
-                        AlignPointXY.Tag = 11
-                        AlignCurvesXY.Tag = 12
-                        AlignCurveToGrid.Tag = 13
-                        DeleteLineOrCurveBefore.Tag = 14
-                        AddLineBefore.Tag = 15
-                        AddCurveBefore.Tag = 16
-                        FreeRotate.Tag = 17
-                        ToggleSnap.Tag = 18
+                        UnSelectAll.Tag = MouseModes.UnselectAll
+                        SelectAll.Tag = MouseModes.SelectAll
+                        UnSelectCurve.Tag = MouseModes.SetUnSelecting
+                        SelectCurve.Tag = MouseModes.SetSelecting
+                        EditPoints.Tag = MouseModes.ModifyCurve
+                        MoveGraphic.Tag = MouseModes.TranslateObject
+                        ScaleUsingTwoPoints.Tag = MouseModes.ScaleByTwoClick
+                        AlignPointXY.Tag = MouseModes.AlignPoint
+                        AlignCurvesXY.Tag = MouseModes.AlignCurvesXY
+                        AlignCurveToGrid.Tag = MouseModes.AlignCurveToGrid
+                        DeleteLineOrCurveBefore.Tag = MouseModes.DeleteLines
+                        AddLineBefore.Tag = MouseModes.AddLine
+                        AddCurveBefore.Tag = MouseModes.AddCurve
+                        FreeRotate.Tag = MouseModes.FreeRotate
+                        ToggleSnap.Tag = MouseModes.ToggleSnap
 
                         AddHandler UnSelectAll.Click, AddressOf Me.HandleRightMouseClick
                         AddHandler SelectAll.Click, AddressOf Me.HandleRightMouseClick
@@ -839,7 +839,7 @@ Partial Public Class CanvasControl
     ''' </summary>
     Public Sub CreatingLineOrCurveRightMouseClick(sender As Object, e As System.EventArgs)
         ' Tag is read late bound and compared with the integers set when the menu was built. The
-        ' numbers 1 to 8 must match the Tag values in the Creating branch of MyDocument_MouseUp.
+        ' numbers 1 to 8 must match the Tag values in the Creating branch of CanvasControl_MouseUp.
         Select Case sender.Tag
             Case 1
                 'Do nothing
@@ -947,7 +947,7 @@ Partial Public Class CanvasControl
     ''' </summary>
     Public Sub CreatingLineOrCurveColumnRightMouseClick(sender As Object, e As System.EventArgs)
         ' The numbers 1 to 8 must match the Tag values in the CreatingColumn branch of
-        ' MyDocument_MouseUp.
+        ' CanvasControl_MouseUp.
         Select Case sender.Tag
             Case 1
                 'Do nothing
