@@ -9,7 +9,7 @@ Public Class CircularPatternForm
     Dim PathPointsButtonState As Boolean
 
     Dim MyMaxRec As New RectangleF
-    Private Sub PatternForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub CircularPatternForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Try
             UpdateVariables()
 
@@ -32,7 +32,7 @@ Public Class CircularPatternForm
 
     End Sub
 
-    Private Sub PatternForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub CircularPatternForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' This check must run before the mode is overwritten below. In the centre-pick mode
             ' CopyGraphics is not called again.
@@ -187,7 +187,7 @@ Public Class CircularPatternForm
         Next
     End Sub
 
-    Private Sub UpdateButton_Click(sender As Object, e As EventArgs) Handles PreviewButton.Click
+    Private Sub PreviewButton_Click(sender As Object, e As EventArgs) Handles PreviewButton.Click
         UpdateVariables()
         StartUp.MyTopForm.StichLinesMenu.Checked = False
         StartUp.MyTopForm.StichPointsMenu.Checked = False
@@ -247,19 +247,19 @@ Public Class CircularPatternForm
     ''' Bound to Click, not CheckedChanged, so only a user click stores the choice. Setting Checked
     ''' in code does not come back here.
     ''' </summary>
-    Private Sub ArcRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles ArcRadioButton.Click
+    Private Sub ArcRadioButton_Click(sender As Object, e As EventArgs) Handles ArcRadioButton.Click
         StartUp.AppSettings.CircularPattern.ArcOrCenter = 0
 
         UpdateDialog()
     End Sub
 
-    Private Sub CenterRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles CenterRadioButton.Click
+    Private Sub CenterRadioButton_Click(sender As Object, e As EventArgs) Handles CenterRadioButton.Click
         StartUp.AppSettings.CircularPattern.ArcOrCenter = 1
 
         UpdateDialog()
     End Sub
 
-    Private Sub TotalAngleTextBox_TextChanged(sender As Object, e As EventArgs) Handles TotalAngleTextBox.KeyUp
+    Private Sub TotalAngleTextBox_KeyUp(sender As Object, e As EventArgs) Handles TotalAngleTextBox.KeyUp
         Try
             ' Non-numeric text throws on conversion, and the catch leaves the other box unchanged.
             AngleBetweenTextBox.Text = TotalAngleTextBox.Text / NumberTextBox.Text
@@ -268,7 +268,7 @@ Public Class CircularPatternForm
         End Try
         UpdateVariables()
     End Sub
-    Private Sub AngleBetweenTextBox_TextChanged(sender As Object, e As EventArgs) Handles AngleBetweenTextBox.KeyUp
+    Private Sub AngleBetweenTextBox_KeyUp(sender As Object, e As EventArgs) Handles AngleBetweenTextBox.KeyUp
         Try
             TotalAngleTextBox.Text = AngleBetweenTextBox.Text * NumberTextBox.Text
         Catch ex As Exception
@@ -276,7 +276,7 @@ Public Class CircularPatternForm
         End Try
         UpdateVariables()
     End Sub
-    Private Sub NumberTextBox_TextChanged(sender As Object, e As EventArgs) Handles NumberTextBox.KeyUp
+    Private Sub NumberTextBox_KeyUp(sender As Object, e As EventArgs) Handles NumberTextBox.KeyUp
         Try
             AngleBetweenTextBox.Text = TotalAngleTextBox.Text / NumberTextBox.Text
             TotalAngleTextBox.Text = AngleBetweenTextBox.Text * NumberTextBox.Text
@@ -292,11 +292,11 @@ Public Class CircularPatternForm
     Private Sub StartAngleTextBox_KeyUp(sender As Object, e As KeyEventArgs) Handles StartAngleTextBox.KeyUp
         UpdateVariables()
     End Sub
-    Private Sub XTextBox_TextChanged(sender As Object, e As EventArgs) Handles XTextBox.KeyUp
+    Private Sub XTextBox_KeyUp(sender As Object, e As EventArgs) Handles XTextBox.KeyUp
         UpdateVariables()
     End Sub
 
-    Private Sub YTextBox_TextChanged(sender As Object, e As EventArgs) Handles YTextBox.KeyUp
+    Private Sub YTextBox_KeyUp(sender As Object, e As EventArgs) Handles YTextBox.KeyUp
         UpdateVariables()
     End Sub
 

@@ -5,7 +5,7 @@ Public Class EditPatternPointsDialog
         Me.Close()
     End Sub
 
-    Private Sub ManualButton_Button_Click(sender As Object, e As EventArgs) Handles ManualButton.Click
+    Private Sub ManualButton_Click(sender As Object, e As EventArgs) Handles ManualButton.Click
         DialogResult = DialogResult.No
         Me.Close()
     End Sub

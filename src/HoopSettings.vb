@@ -192,11 +192,11 @@ Public Class HoopSettings
         AppSettings.Grid.Units = UnitOfMeasurement.Millimeter
     End Sub
 
-    Private Sub CentimetersRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles CentimetersRadioButton.Click
+    Private Sub CentimetersRadioButton_Click(sender As Object, e As EventArgs) Handles CentimetersRadioButton.Click
         AppSettings.Grid.Units = UnitOfMeasurement.Centimeter
     End Sub
 
-    Private Sub InchesRadioButton_CheckedChanged(sender As Object, e As EventArgs) Handles InchesRadioButton.Click
+    Private Sub InchesRadioButton_Click(sender As Object, e As EventArgs) Handles InchesRadioButton.Click
         AppSettings.Grid.Units = UnitOfMeasurement.Inch
     End Sub
 

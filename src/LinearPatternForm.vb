@@ -9,7 +9,7 @@ Public Class LinearPatternForm
     Dim StichPointsButtonState As Boolean
     Dim PathPointsButtonState As Boolean
 
-    Private Sub PatternForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub LinearPatternForm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Try
             UpdateVariables()
             StartUp.MyTopForm.StichLinesMenu.Checked = StichLinesButtonState
@@ -24,7 +24,7 @@ Public Class LinearPatternForm
         End Try
     End Sub
 
-    Private Sub PatternForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub LinearPatternForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             StartUp.MyTopForm.CopyGraphics()
             StartUp.MyTopForm.DeselectToolBoxes()

@@ -3,7 +3,7 @@ Public Class MoveByDimensionForm
     Dim StichLinesButtonState, StichPointsButtonState, PathPointsButtonState As Boolean
     Dim MyMaxRec As New RectangleF
 
-    Private Sub PatternForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub MoveByDimensionForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Errors are swallowed so that closing the dialog never throws, but any step after a
         ' failing one is skipped.
         Try
@@ -24,7 +24,7 @@ Public Class MoveByDimensionForm
         End Try
     End Sub
 
-    Private Sub PatternForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MoveByDimensionForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             StartUp.MyNewCurrentDocument.MyCanvasControl.GetMaxRectangle(MyMaxRec)
             UpdateDialog()
@@ -100,7 +100,7 @@ Public Class MoveByDimensionForm
         SetNewTold()
     End Sub
 
-    Private Sub UpdateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
+    Private Sub PreviewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
         UpdateVariables()
         MoveOjects()
         GraphicsCreated = True

@@ -9,7 +9,7 @@ Public Class SectionSorting
     Public CombineObject1 As Integer
     Public CombineObject2 As Integer
 
-    Private Sub EditPatternPointsDialog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub SectionSorting_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Graphic = MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(MyNewCurrentDocument.MyCanvasControl.CurrentEditingGraphic)
         UpdateCanvas()
         MyNewCurrentDocument.MyCanvasControl.UpdatePropertyGrid()
@@ -347,14 +347,14 @@ Public Class SectionSorting
     ''' This handles Click rather than CheckedChanged, so setting Checked in UpdateDialog does not
     ''' run it again. The rows are cleared because the mode changes which controls are enabled.
     ''' </summary>
-    Private Sub AutoRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles AutoRadioButton.Click
+    Private Sub AutoRadioButton_Click(sender As System.Object, e As System.EventArgs) Handles AutoRadioButton.Click
         Graphic.EditFillOrder = "Auto"
         MyNewCurrentDocument.MyCanvasControl.UpdatePropertyGrid()
         MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()
         UpdateDialog(True)
     End Sub
 
-    Private Sub ManualRadioButton_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ManualRadioButton.Click
+    Private Sub ManualRadioButton_Click(sender As System.Object, e As System.EventArgs) Handles ManualRadioButton.Click
         Graphic.EditFillOrder = "Manual"
         MyNewCurrentDocument.MyCanvasControl.UpdatePropertyGrid()
         MyNewCurrentDocument.MyCanvasControl.UpdateUndoBuffer()

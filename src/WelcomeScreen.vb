@@ -22,11 +22,7 @@ Public Class WelcomeScreen
         Process.Start("https://www.youtube.com/channel/EXAMPLE_CHANNEL_ID")
     End Sub
 
-    ''' <summary>
-    ''' Bound through its Handles clause, so the method name plays no part in which button triggers
-    ''' it.
-    ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles FollowOnTwitterButton.Click
+    Private Sub FollowOnTwitterButton_Click(sender As Object, e As EventArgs) Handles FollowOnTwitterButton.Click
         Process.Start("https://twitter.com/examplevendorpage")
     End Sub
 
