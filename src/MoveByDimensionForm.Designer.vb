@@ -34,7 +34,7 @@ Partial Class MoveByDimensionForm
         Me.Label2 = New System.Windows.Forms.Label()
         Me.PreviewButton = New System.Windows.Forms.Button()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
-        Me.CopyCurrentToNewButton = New System.Windows.Forms.Button()
+        Me.CenterOnOriginButton = New System.Windows.Forms.Button()
         Me.NudgeLeftDownButton = New System.Windows.Forms.Button()
         Me.NudgeRightDownButton = New System.Windows.Forms.Button()
         Me.NudgeLeftUpButton = New System.Windows.Forms.Button()
@@ -44,9 +44,9 @@ Partial Class MoveByDimensionForm
         Me.NudgeDownButton = New System.Windows.Forms.Button()
         Me.NudgeUpButton = New System.Windows.Forms.Button()
         Me.YNudgeTextBox = New System.Windows.Forms.TextBox()
-        Me.TotalAngleLabel = New System.Windows.Forms.Label()
+        Me.YNudgeLabel = New System.Windows.Forms.Label()
         Me.XNudgeTextBox = New System.Windows.Forms.TextBox()
-        Me.NumberLabel = New System.Windows.Forms.Label()
+        Me.XNudgeLabel = New System.Windows.Forms.Label()
         Me.PanLeftButton = New System.Windows.Forms.Button()
         Me.PanRightButton = New System.Windows.Forms.Button()
         Me.PanDownButton = New System.Windows.Forms.Button()
@@ -155,7 +155,7 @@ Partial Class MoveByDimensionForm
         'GroupBox3
         '
         Me.GroupBox3.Controls.Add(Me.NudgeToOriginButton)
-        Me.GroupBox3.Controls.Add(Me.CopyCurrentToNewButton)
+        Me.GroupBox3.Controls.Add(Me.CenterOnOriginButton)
         Me.GroupBox3.Controls.Add(Me.NudgeLeftDownButton)
         Me.GroupBox3.Controls.Add(Me.NudgeRightDownButton)
         Me.GroupBox3.Controls.Add(Me.NudgeLeftUpButton)
@@ -165,9 +165,9 @@ Partial Class MoveByDimensionForm
         Me.GroupBox3.Controls.Add(Me.NudgeDownButton)
         Me.GroupBox3.Controls.Add(Me.NudgeUpButton)
         Me.GroupBox3.Controls.Add(Me.YNudgeTextBox)
-        Me.GroupBox3.Controls.Add(Me.TotalAngleLabel)
+        Me.GroupBox3.Controls.Add(Me.YNudgeLabel)
         Me.GroupBox3.Controls.Add(Me.XNudgeTextBox)
-        Me.GroupBox3.Controls.Add(Me.NumberLabel)
+        Me.GroupBox3.Controls.Add(Me.XNudgeLabel)
         Me.GroupBox3.Location = New System.Drawing.Point(12, 168)
         Me.GroupBox3.Name = "GroupBox3"
         Me.GroupBox3.Size = New System.Drawing.Size(215, 189)
@@ -175,15 +175,15 @@ Partial Class MoveByDimensionForm
         Me.GroupBox3.TabStop = False
         Me.GroupBox3.Text = "Nudge"
         '
-        'CopyCurrentToNewButton
+        'CenterOnOriginButton
         '
-        Me.CopyCurrentToNewButton.BackgroundImage = CType(resources.GetObject("CopyCurrentToNewButton.BackgroundImage"), System.Drawing.Image)
-        Me.CopyCurrentToNewButton.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
-        Me.CopyCurrentToNewButton.Location = New System.Drawing.Point(91, 108)
-        Me.CopyCurrentToNewButton.Name = "CopyCurrentToNewButton"
-        Me.CopyCurrentToNewButton.Size = New System.Drawing.Size(34, 34)
-        Me.CopyCurrentToNewButton.TabIndex = 63
-        Me.CopyCurrentToNewButton.UseVisualStyleBackColor = True
+        Me.CenterOnOriginButton.BackgroundImage = CType(resources.GetObject("CenterOnOriginButton.BackgroundImage"), System.Drawing.Image)
+        Me.CenterOnOriginButton.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
+        Me.CenterOnOriginButton.Location = New System.Drawing.Point(91, 108)
+        Me.CenterOnOriginButton.Name = "CenterOnOriginButton"
+        Me.CenterOnOriginButton.Size = New System.Drawing.Size(34, 34)
+        Me.CenterOnOriginButton.TabIndex = 63
+        Me.CenterOnOriginButton.UseVisualStyleBackColor = True
         '
         'NudgeLeftDownButton
         '
@@ -272,14 +272,14 @@ Partial Class MoveByDimensionForm
         Me.YNudgeTextBox.Size = New System.Drawing.Size(80, 20)
         Me.YNudgeTextBox.TabIndex = 6
         '
-        'TotalAngleLabel
+        'YNudgeLabel
         '
-        Me.TotalAngleLabel.AutoSize = True
-        Me.TotalAngleLabel.Location = New System.Drawing.Point(12, 47)
-        Me.TotalAngleLabel.Name = "TotalAngleLabel"
-        Me.TotalAngleLabel.Size = New System.Drawing.Size(59, 13)
-        Me.TotalAngleLabel.TabIndex = 25
-        Me.TotalAngleLabel.Text = "Y Distance"
+        Me.YNudgeLabel.AutoSize = True
+        Me.YNudgeLabel.Location = New System.Drawing.Point(12, 47)
+        Me.YNudgeLabel.Name = "YNudgeLabel"
+        Me.YNudgeLabel.Size = New System.Drawing.Size(59, 13)
+        Me.YNudgeLabel.TabIndex = 25
+        Me.YNudgeLabel.Text = "Y Distance"
         '
         'XNudgeTextBox
         '
@@ -288,14 +288,14 @@ Partial Class MoveByDimensionForm
         Me.XNudgeTextBox.Size = New System.Drawing.Size(80, 20)
         Me.XNudgeTextBox.TabIndex = 3
         '
-        'NumberLabel
+        'XNudgeLabel
         '
-        Me.NumberLabel.AutoSize = True
-        Me.NumberLabel.Location = New System.Drawing.Point(12, 22)
-        Me.NumberLabel.Name = "NumberLabel"
-        Me.NumberLabel.Size = New System.Drawing.Size(59, 13)
-        Me.NumberLabel.TabIndex = 25
-        Me.NumberLabel.Text = "X Distance"
+        Me.XNudgeLabel.AutoSize = True
+        Me.XNudgeLabel.Location = New System.Drawing.Point(12, 22)
+        Me.XNudgeLabel.Name = "XNudgeLabel"
+        Me.XNudgeLabel.Size = New System.Drawing.Size(59, 13)
+        Me.XNudgeLabel.TabIndex = 25
+        Me.XNudgeLabel.Text = "X Distance"
         '
         'PanLeftButton
         '
@@ -407,9 +407,9 @@ Partial Class MoveByDimensionForm
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents YNudgeTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents TotalAngleLabel As System.Windows.Forms.Label
+    Friend WithEvents YNudgeLabel As System.Windows.Forms.Label
     Friend WithEvents XNudgeTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents NumberLabel As System.Windows.Forms.Label
+    Friend WithEvents XNudgeLabel As System.Windows.Forms.Label
     Friend WithEvents PanLeftButton As System.Windows.Forms.Button
     Friend WithEvents PanRightButton As System.Windows.Forms.Button
     Friend WithEvents PanDownButton As System.Windows.Forms.Button
@@ -430,6 +430,6 @@ Partial Class MoveByDimensionForm
     Friend WithEvents NudgeRightButton As System.Windows.Forms.Button
     Friend WithEvents NudgeDownButton As System.Windows.Forms.Button
     Friend WithEvents NudgeUpButton As System.Windows.Forms.Button
-    Friend WithEvents CopyCurrentToNewButton As System.Windows.Forms.Button
+    Friend WithEvents CenterOnOriginButton As System.Windows.Forms.Button
     Friend WithEvents NudgeToOriginButton As System.Windows.Forms.Button
 End Class

@@ -51,7 +51,7 @@ Public Class MoveByDimensionForm
         GraphicYTextBox.Text = Format(-(MyMaxRec.Top + MyMaxRec.Bottom) / 2, "0")
         ' New X and Y start equal to the current centre, so Preview without edits gives a zero
         ' delta.
-        SetNewTold()
+        SetNewToCurrent()
         XNudgeTextBox.Text = StartUp.AppSettings.MoveByDimension.NudgeX
         YNudgeTextBox.Text = StartUp.AppSettings.MoveByDimension.NudgeY
     End Sub
@@ -97,7 +97,7 @@ Public Class MoveByDimensionForm
         GraphicYTextBox.Text = Format(-(MyMaxRec.Top + MyMaxRec.Bottom) / 2, "0")
         ' Resets New to the re-measured centre so the next nudge steps from where the design
         ' actually is.
-        SetNewTold()
+        SetNewToCurrent()
     End Sub
 
     Private Sub PreviewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
@@ -149,7 +149,7 @@ Public Class MoveByDimensionForm
         StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
     End Sub
 
-    Sub SetNewTold()
+    Sub SetNewToCurrent()
         NewXTextBox.Text = GraphicXTextBox.Text
         NewYTextBox.Text = GraphicYTextBox.Text
     End Sub
@@ -198,7 +198,7 @@ Public Class MoveByDimensionForm
         MoveOjects()
     End Sub
 
-    Private Sub CopyCurrentToNewButton_Click(sender As System.Object, e As System.EventArgs) Handles CopyCurrentToNewButton.Click
+    Private Sub CenterOnOriginButton_Click(sender As System.Object, e As System.EventArgs) Handles CenterOnOriginButton.Click
         ' The target centre becomes 0,0, so the design is centred on the origin.
         NewXTextBox.Text = 0
         NewYTextBox.Text = 0

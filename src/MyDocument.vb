@@ -35,36 +35,36 @@ Public Class MyDocument
                             g.StichLength = e.ChangedItem.Value
                         Case "Type"
                             If g.TypeOfStichLine = "Satin" And e.ChangedItem.Value <> "Satin" Then
-                                Dim FoundRaggedUnderlay As GraphicOject = Nothing
+                                Dim KeptUnderlay As GraphicOject = Nothing
                                 For Each UnderlayGraphic As GraphicOject In g.ChildGraphic
                                     If UnderlayGraphic.IsUnderlay Then
-                                        FoundRaggedUnderlay = New GraphicOject
-                                        FoundRaggedUnderlay.InitializeComponents()
-                                        FoundRaggedUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
-                                        FoundRaggedUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
-                                        FoundRaggedUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
-                                        FoundRaggedUnderlay.IsUnderlay = True
+                                        KeptUnderlay = New GraphicOject
+                                        KeptUnderlay.InitializeComponents()
+                                        KeptUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
+                                        KeptUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
+                                        KeptUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
+                                        KeptUnderlay.IsUnderlay = True
                                         Exit For
                                     End If
                                 Next
                                 g.ChildGraphic.Clear()
-                                If Not IsNothing(FoundRaggedUnderlay) Then g.ChildGraphic.Add(FoundRaggedUnderlay)
+                                If Not IsNothing(KeptUnderlay) Then g.ChildGraphic.Add(KeptUnderlay)
                             End If
                             If g.TypeOfStichLine = "Fill" And e.ChangedItem.Value <> "Fill" Then
-                                Dim FoundRaggedUnderlay As GraphicOject = Nothing
+                                Dim KeptUnderlay As GraphicOject = Nothing
                                 For Each UnderlayGraphic As GraphicOject In g.ChildGraphic
                                     If UnderlayGraphic.IsUnderlay Then
-                                        FoundRaggedUnderlay = New GraphicOject
-                                        FoundRaggedUnderlay.InitializeComponents()
-                                        FoundRaggedUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
-                                        FoundRaggedUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
-                                        FoundRaggedUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
-                                        FoundRaggedUnderlay.IsUnderlay = True
+                                        KeptUnderlay = New GraphicOject
+                                        KeptUnderlay.InitializeComponents()
+                                        KeptUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
+                                        KeptUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
+                                        KeptUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
+                                        KeptUnderlay.IsUnderlay = True
                                         Exit For
                                     End If
                                 Next
                                 g.ChildGraphic.Clear()
-                                If Not IsNothing(FoundRaggedUnderlay) Then g.ChildGraphic.Add(FoundRaggedUnderlay)
+                                If Not IsNothing(KeptUnderlay) Then g.ChildGraphic.Add(KeptUnderlay)
                                 g.AddStitchesToLines = False
                             End If
 

@@ -26,9 +26,9 @@ Partial Class SectionSorting
         Me.SectionsDataGridView = New System.Windows.Forms.DataGridView()
         Me.ShownCheckBox = New System.Windows.Forms.DataGridViewCheckBoxColumn()
         Me.SectionID = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.AddCurve = New System.Windows.Forms.DataGridViewButtonColumn()
-        Me.DeletePath = New System.Windows.Forms.DataGridViewButtonColumn()
-        Me.Column1 = New System.Windows.Forms.DataGridViewButtonColumn()
+        Me.FillDirectionColumn = New System.Windows.Forms.DataGridViewButtonColumn()
+        Me.StartPathColumn = New System.Windows.Forms.DataGridViewButtonColumn()
+        Me.StartEndDirectionColumn = New System.Windows.Forms.DataGridViewButtonColumn()
         Me.PanLeftButton = New System.Windows.Forms.Button()
         Me.PanRightButton = New System.Windows.Forms.Button()
         Me.PanDownButton = New System.Windows.Forms.Button()
@@ -60,7 +60,7 @@ Partial Class SectionSorting
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.SectionsDataGridView.CausesValidation = False
         Me.SectionsDataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.SectionsDataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.ShownCheckBox, Me.SectionID, Me.AddCurve, Me.DeletePath, Me.Column1})
+        Me.SectionsDataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.ShownCheckBox, Me.SectionID, Me.FillDirectionColumn, Me.StartPathColumn, Me.StartEndDirectionColumn})
         Me.SectionsDataGridView.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically
         Me.SectionsDataGridView.Location = New System.Drawing.Point(12, 12)
         Me.SectionsDataGridView.Name = "SectionsDataGridView"
@@ -82,26 +82,26 @@ Partial Class SectionSorting
         Me.SectionID.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         Me.SectionID.Width = 60
         '
-        'AddCurve
+        'FillDirectionColumn
         '
-        Me.AddCurve.HeaderText = "Fill Direction"
-        Me.AddCurve.Name = "AddCurve"
-        Me.AddCurve.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.AddCurve.Width = 68
+        Me.FillDirectionColumn.HeaderText = "Fill Direction"
+        Me.FillDirectionColumn.Name = "FillDirectionColumn"
+        Me.FillDirectionColumn.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.FillDirectionColumn.Width = 68
         '
-        'DeletePath
+        'StartPathColumn
         '
-        Me.DeletePath.HeaderText = "Start Path"
-        Me.DeletePath.Name = "DeletePath"
-        Me.DeletePath.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.DeletePath.Width = 68
+        Me.StartPathColumn.HeaderText = "Start Path"
+        Me.StartPathColumn.Name = "StartPathColumn"
+        Me.StartPathColumn.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.StartPathColumn.Width = 68
         '
-        'Column1
+        'StartEndDirectionColumn
         '
-        Me.Column1.HeaderText = "Start End Direction"
-        Me.Column1.Name = "Column1"
-        Me.Column1.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.Column1.Width = 68
+        Me.StartEndDirectionColumn.HeaderText = "Start End Direction"
+        Me.StartEndDirectionColumn.Name = "StartEndDirectionColumn"
+        Me.StartEndDirectionColumn.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.StartEndDirectionColumn.Width = 68
         '
         'PanLeftButton
         '
@@ -322,7 +322,7 @@ Partial Class SectionSorting
     Friend WithEvents UnselectAllButton As System.Windows.Forms.Button
     Friend WithEvents ShownCheckBox As System.Windows.Forms.DataGridViewCheckBoxColumn
     Friend WithEvents SectionID As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents AddCurve As System.Windows.Forms.DataGridViewButtonColumn
-    Friend WithEvents DeletePath As System.Windows.Forms.DataGridViewButtonColumn
-    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents FillDirectionColumn As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents StartPathColumn As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents StartEndDirectionColumn As System.Windows.Forms.DataGridViewButtonColumn
 End Class

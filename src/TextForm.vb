@@ -6,7 +6,7 @@ Public Class TextForm
         Dim gp As New GraphicsPath
         Dim pt As New PointF With {.X = 0, .Y = 0}
         Dim textFormat As StringFormat = StringFormat.GenericDefault
-        Dim myEndPointIndex As Integer
+        Dim figureStartIndex As Integer
         Try
             Dim textFontFamily = TextBox.Font.FontFamily
             Dim textFontStyle As FontStyle = TextBox.Font.Style
@@ -44,7 +44,7 @@ Public Class TextForm
                 If gp.PathTypes(i) = "0" Then
                     ' Holds the index of the current figure's first point, needed when that figure
                     ' is closed.
-                    myEndPointIndex = i
+                    figureStartIndex = i
                     StartUp.MyNewCurrentDocument.MyCanvasControl.CreateNewGraphObject()
                     ' The three radio buttons share one container, so exactly one of these blocks
                     ' runs.
@@ -108,7 +108,7 @@ Public Class TextForm
                     Else
                         ' If the figure does not already end on its start point, that start point
                         ' is appended so the stitch outline closes.
-                        s = New PointF(gp.PathPoints(myEndPointIndex).X, gp.PathPoints(myEndPointIndex).Y)
+                        s = New PointF(gp.PathPoints(figureStartIndex).X, gp.PathPoints(figureStartIndex).Y)
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.Add(s)
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Add("EndPoint")
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
