@@ -1,6 +1,6 @@
-' Issue 9: the licence key, jump stitch, lettering spacing and hoop dialogs, opened as the program
+' The licence key, jump stitch, lettering spacing and hoop dialogs, opened as the program
 ' opens them.
-Public Class DialogIssue9Tests
+Public Class DialogTests
 
     ' A selected object in a new document, as the property grid sees it.
     Private Shared Function SelectedObject(Canvas As CanvasControl) As GraphicOject

@@ -1,4 +1,4 @@
-' The Engineering menu (issue 12): building and editing lettering fonts (.ewlet) in EngineeringMode.
+' The Engineering menu: building and editing lettering fonts (.ewlet) in EngineeringMode.
 Public Class EngineeringFontTests
     Implements IDisposable
 

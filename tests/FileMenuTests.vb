@@ -1,4 +1,4 @@
-' Issue 10: the file jobs (DST export, PES and SVG import, .stich, .stipat, installing pattern files).
+' The file jobs (DST export, PES and SVG import, .stich, .stipat, installing pattern files).
 Imports System.ComponentModel
 Imports System.Reflection
 

@@ -1,6 +1,6 @@
-' Issue 7: the curve and object tools, driven through the canvas's mouse and key events and the
+' The curve and object tools, driven through the canvas's mouse and key events and the
 ' menus, and the Move By Dimension, Circular and Linear Pattern dialogs.
-Public Class ObjectToolsIssue7Tests
+Public Class ObjectToolsTests
 
     ' Adds a selected line through the design points under the given control points, kept as an
     ' undo state, and returns a copy of its points.

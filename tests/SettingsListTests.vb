@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Drawing.Design
 
-' Issue 3: the property grid of a document, driven through its rows as the grid commits them.
+' The property grid of a document, driven through its rows as the grid commits them.
 Public Class SettingsListTests
 
     ' A new document with one selected object of the given type and point count, shown in the grid.
