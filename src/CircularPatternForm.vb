@@ -156,8 +156,8 @@ Public Class CircularPatternForm
             ' Copy k is turned by k times AngleBetween. Number 6 with AngleBetween 60 gives 60,
             ' 120, 180, 240 and 300.
             MyAngle = MyAngle + Val(AngleBetweenTextBox.Text)
-            For Att As Integer = 0 To StartUp.MyTopForm.MyCutCopyPasteGraphic.Count - 1
-                NewGraphicObject = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(StartUp.MyTopForm.MyCutCopyPasteGraphic(Att))
+            For GraphicIndex As Integer = 0 To StartUp.MyTopForm.MyCutCopyPasteGraphic.Count - 1
+                NewGraphicObject = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(StartUp.MyTopForm.MyCutCopyPasteGraphic(GraphicIndex))
                 NewGraphicObject.InitializeComponents()
                 If NewGraphicObject.TypeOfStichLine = "Fill" Then
                     NewGraphicObject.Angle += MyAngle
