@@ -210,8 +210,7 @@ Public Class MyDocument
                             Next
                         Case "LetteringText"
                             Dim OldText As String = g.LetteringText
-                            Dim CopyOfTextSpacing As New List(Of Int32)
-                            CopyOfTextSpacing = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(g.TextSpacing)
+                            Dim CopyOfTextSpacing As List(Of Int32) = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(g.TextSpacing)
                             g.LetteringText = e.ChangedItem.Value
                             g.TextSpacing.Clear()
                             g.LetterIsNotStitched.Clear()
@@ -326,8 +325,7 @@ Public Class MyDocument
 
     Private Sub GraphicObjectThumbnailGrid_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles GraphicObjectThumbnailGrid.CellContentClick
         Try
-            Dim ColIndex As Int32 = e.ColumnIndex
-            Select Case ColIndex
+            Select Case e.ColumnIndex
                 Case 0
                     If Me.MyCanvasControl.MyGraphicObjects(e.RowIndex).Selected Then
                         Me.MyCanvasControl.MyGraphicObjects(e.RowIndex).Selected = False
@@ -424,8 +422,7 @@ Public Class MyDocument
 
     Private Sub GraphicObjectThumbnailGrid_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles GraphicObjectThumbnailGrid.ColumnHeaderMouseClick
         If Me.MyCanvasControl.MyGraphicObjects.Count = 0 Then Exit Sub
-        Dim chk As Int32 = e.ColumnIndex
-        Select Case chk
+        Select Case e.ColumnIndex
             Case 0
                 Dim NewSetting As Boolean = False
                 If Me.MyCanvasControl.MyGraphicObjects(0).Selected Then

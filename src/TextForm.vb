@@ -8,12 +8,9 @@ Public Class TextForm
         Dim textFormat As StringFormat = StringFormat.GenericDefault
         Dim figureStartIndex As Integer
         Try
-            Dim textFontFamily = TextBox.Font.FontFamily
-            Dim textFontStyle As FontStyle = TextBox.Font.Style
-            Dim emSize As Single = TextBox.Font.Size
             ' The text starts at (0, 0), and the font's Size is used directly as the path's em
             ' size.
-            gp.AddString(TextBox.Text, textFontFamily, textFontStyle, emSize, pt, textFormat)
+            gp.AddString(TextBox.Text, TextBox.Font.FontFamily, TextBox.Font.Style, TextBox.Font.Size, pt, textFormat)
 
             Dim m As New Matrix
             Dim s As New PointF
