@@ -38,7 +38,7 @@ Public Class TextForm
                 ' Each figure of the flattened path starts at a point of type 0, so each begins a
                 ' new stitch object. The inner outline of a letter such as O is its own figure and
                 ' so gets its own object.
-                If gp.PathTypes(i) = "0" Then
+                If gp.PathTypes(i) = PathPointType.Start Then
                     ' Holds the index of the current figure's first point, needed when that figure
                     ' is closed.
                     figureStartIndex = i
