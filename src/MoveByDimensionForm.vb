@@ -3,7 +3,7 @@ Public Class MoveByDimensionForm
     Dim StichLinesButtonState, StichPointsButtonState, PathPointsButtonState As Boolean
     Dim MyMaxRec As New RectangleF
 
-    Private Sub PatternForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub MoveByDimensionForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Errors are swallowed so that closing the dialog never throws, but any step after a
         ' failing one is skipped.
         Try
@@ -24,7 +24,7 @@ Public Class MoveByDimensionForm
         End Try
     End Sub
 
-    Private Sub PatternForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MoveByDimensionForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             StartUp.MyNewCurrentDocument.MyCanvasControl.GetMaxRectangle(MyMaxRec)
             UpdateDialog()
@@ -51,7 +51,7 @@ Public Class MoveByDimensionForm
         GraphicYTextBox.Text = Format(-(MyMaxRec.Top + MyMaxRec.Bottom) / 2, "0")
         ' New X and Y start equal to the current centre, so Preview without edits gives a zero
         ' delta.
-        SetNewTold()
+        SetNewToCurrent()
         XNudgeTextBox.Text = StartUp.AppSettings.MoveByDimension.NudgeX
         YNudgeTextBox.Text = StartUp.AppSettings.MoveByDimension.NudgeY
     End Sub
@@ -97,10 +97,10 @@ Public Class MoveByDimensionForm
         GraphicYTextBox.Text = Format(-(MyMaxRec.Top + MyMaxRec.Bottom) / 2, "0")
         ' Resets New to the re-measured centre so the next nudge steps from where the design
         ' actually is.
-        SetNewTold()
+        SetNewToCurrent()
     End Sub
 
-    Private Sub UpdateButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
+    Private Sub PreviewButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
         UpdateVariables()
         MoveOjects()
         GraphicsCreated = True
@@ -149,7 +149,7 @@ Public Class MoveByDimensionForm
         StartUp.MyNewCurrentDocument.MyCanvasControl.PaintMe()
     End Sub
 
-    Sub SetNewTold()
+    Sub SetNewToCurrent()
         NewXTextBox.Text = GraphicXTextBox.Text
         NewYTextBox.Text = GraphicYTextBox.Text
     End Sub
@@ -198,7 +198,7 @@ Public Class MoveByDimensionForm
         MoveOjects()
     End Sub
 
-    Private Sub CopyCurrentToNewButton_Click(sender As System.Object, e As System.EventArgs) Handles CopyCurrentToNewButton.Click
+    Private Sub CenterOnOriginButton_Click(sender As System.Object, e As System.EventArgs) Handles CenterOnOriginButton.Click
         ' The target centre becomes 0,0, so the design is centred on the origin.
         NewXTextBox.Text = 0
         NewYTextBox.Text = 0

@@ -35,36 +35,36 @@ Public Class MyDocument
                             g.StichLength = e.ChangedItem.Value
                         Case "Type"
                             If g.TypeOfStichLine = "Satin" And e.ChangedItem.Value <> "Satin" Then
-                                Dim FoundRaggedUnderlay As GraphicOject = Nothing
+                                Dim KeptUnderlay As GraphicOject = Nothing
                                 For Each UnderlayGraphic As GraphicOject In g.ChildGraphic
                                     If UnderlayGraphic.IsUnderlay Then
-                                        FoundRaggedUnderlay = New GraphicOject
-                                        FoundRaggedUnderlay.InitializeComponents()
-                                        FoundRaggedUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
-                                        FoundRaggedUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
-                                        FoundRaggedUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
-                                        FoundRaggedUnderlay.IsUnderlay = True
+                                        KeptUnderlay = New GraphicOject
+                                        KeptUnderlay.InitializeComponents()
+                                        KeptUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
+                                        KeptUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
+                                        KeptUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
+                                        KeptUnderlay.IsUnderlay = True
                                         Exit For
                                     End If
                                 Next
                                 g.ChildGraphic.Clear()
-                                If Not IsNothing(FoundRaggedUnderlay) Then g.ChildGraphic.Add(FoundRaggedUnderlay)
+                                If Not IsNothing(KeptUnderlay) Then g.ChildGraphic.Add(KeptUnderlay)
                             End If
                             If g.TypeOfStichLine = "Fill" And e.ChangedItem.Value <> "Fill" Then
-                                Dim FoundRaggedUnderlay As GraphicOject = Nothing
+                                Dim KeptUnderlay As GraphicOject = Nothing
                                 For Each UnderlayGraphic As GraphicOject In g.ChildGraphic
                                     If UnderlayGraphic.IsUnderlay Then
-                                        FoundRaggedUnderlay = New GraphicOject
-                                        FoundRaggedUnderlay.InitializeComponents()
-                                        FoundRaggedUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
-                                        FoundRaggedUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
-                                        FoundRaggedUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
-                                        FoundRaggedUnderlay.IsUnderlay = True
+                                        KeptUnderlay = New GraphicOject
+                                        KeptUnderlay.InitializeComponents()
+                                        KeptUnderlay.PathPoints = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PathPoints)
+                                        KeptUnderlay.PointTypes = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(UnderlayGraphic.PointTypes)
+                                        KeptUnderlay.TypeOfStichLine = UnderlayGraphic.TypeOfStichLine
+                                        KeptUnderlay.IsUnderlay = True
                                         Exit For
                                     End If
                                 Next
                                 g.ChildGraphic.Clear()
-                                If Not IsNothing(FoundRaggedUnderlay) Then g.ChildGraphic.Add(FoundRaggedUnderlay)
+                                If Not IsNothing(KeptUnderlay) Then g.ChildGraphic.Add(KeptUnderlay)
                                 g.AddStitchesToLines = False
                             End If
 
@@ -210,8 +210,7 @@ Public Class MyDocument
                             Next
                         Case "LetteringText"
                             Dim OldText As String = g.LetteringText
-                            Dim CopyOfTextSpacing As New List(Of Int32)
-                            CopyOfTextSpacing = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(g.TextSpacing)
+                            Dim CopyOfTextSpacing As List(Of Int32) = StartUp.MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(g.TextSpacing)
                             g.LetteringText = e.ChangedItem.Value
                             g.TextSpacing.Clear()
                             g.LetterIsNotStitched.Clear()
@@ -326,8 +325,7 @@ Public Class MyDocument
 
     Private Sub GraphicObjectThumbnailGrid_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles GraphicObjectThumbnailGrid.CellContentClick
         Try
-            Dim ColIndex As Int32 = e.ColumnIndex
-            Select Case ColIndex
+            Select Case e.ColumnIndex
                 Case 0
                     If Me.MyCanvasControl.MyGraphicObjects(e.RowIndex).Selected Then
                         Me.MyCanvasControl.MyGraphicObjects(e.RowIndex).Selected = False
@@ -424,8 +422,7 @@ Public Class MyDocument
 
     Private Sub GraphicObjectThumbnailGrid_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles GraphicObjectThumbnailGrid.ColumnHeaderMouseClick
         If Me.MyCanvasControl.MyGraphicObjects.Count = 0 Then Exit Sub
-        Dim chk As Int32 = e.ColumnIndex
-        Select Case chk
+        Select Case e.ColumnIndex
             Case 0
                 Dim NewSetting As Boolean = False
                 If Me.MyCanvasControl.MyGraphicObjects(0).Selected Then

@@ -6,14 +6,11 @@ Public Class TextForm
         Dim gp As New GraphicsPath
         Dim pt As New PointF With {.X = 0, .Y = 0}
         Dim textFormat As StringFormat = StringFormat.GenericDefault
-        Dim myEndPointIndex As Integer
+        Dim figureStartIndex As Integer
         Try
-            Dim textFontFamily = TextBox.Font.FontFamily
-            Dim textFontStyle As FontStyle = TextBox.Font.Style
-            Dim emSize As Single = TextBox.Font.Size
             ' The text starts at (0, 0), and the font's Size is used directly as the path's em
             ' size.
-            gp.AddString(TextBox.Text, textFontFamily, textFontStyle, emSize, pt, textFormat)
+            gp.AddString(TextBox.Text, TextBox.Font.FontFamily, TextBox.Font.Style, TextBox.Font.Size, pt, textFormat)
 
             Dim m As New Matrix
             Dim s As New PointF
@@ -41,10 +38,10 @@ Public Class TextForm
                 ' Each figure of the flattened path starts at a point of type 0, so each begins a
                 ' new stitch object. The inner outline of a letter such as O is its own figure and
                 ' so gets its own object.
-                If gp.PathTypes(i) = "0" Then
+                If gp.PathTypes(i) = PathPointType.Start Then
                     ' Holds the index of the current figure's first point, needed when that figure
                     ' is closed.
-                    myEndPointIndex = i
+                    figureStartIndex = i
                     StartUp.MyNewCurrentDocument.MyCanvasControl.CreateNewGraphObject()
                     ' The three radio buttons share one container, so exactly one of these blocks
                     ' runs.
@@ -108,7 +105,7 @@ Public Class TextForm
                     Else
                         ' If the figure does not already end on its start point, that start point
                         ' is appended so the stitch outline closes.
-                        s = New PointF(gp.PathPoints(myEndPointIndex).X, gp.PathPoints(myEndPointIndex).Y)
+                        s = New PointF(gp.PathPoints(figureStartIndex).X, gp.PathPoints(figureStartIndex).Y)
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PathPoints.Add(s)
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.PointTypes.Add("EndPoint")
                         StartUp.MyNewCurrentDocument.MyCanvasControl.MyCurrentGraphObject.NodeSnaps.Add(New NodeSnapsClass)
