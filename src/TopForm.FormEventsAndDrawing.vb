@@ -187,7 +187,7 @@ Partial Public Class TopForm
     ''' Handles ResizeEnd rather than Resize, so children repaint once after a drag instead of on
     ''' every step. Maximizing or restoring does not raise ResizeEnd.
     ''' </summary>
-    Private Sub TopForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub TopForm_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         For Each ChildForm As Form In Me.MdiChildren
             ChildForm.Invalidate()
         Next
@@ -239,7 +239,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub me_MouseWheel(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
+    Private Sub TopForm_MouseWheel(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         UpdateMouseWheel(e.Delta)
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutMenu.Click
+    Private Sub ZoomOutButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOutMenu.Click
         ZoomOut()
     End Sub
 

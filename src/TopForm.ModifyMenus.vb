@@ -84,7 +84,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub PesOpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportPESfileMenuItem.Click
+    Private Sub ImportPESfileMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportPESfileMenuItem.Click
         Dim ofd As New OpenFileDialog
         ofd.Filter = "pes files (*.pes)|*.pes"
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -190,7 +190,7 @@ Partial Public Class TopForm
     ''' These display toggles only flip the menu check and repaint. The canvas reads the check state
     ''' when it draws.
     ''' </summary>
-    Private Sub StichPointsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StichLinesMenu.Click
+    Private Sub StichLinesMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StichLinesMenu.Click
         Try
             If StichLinesMenu.Checked Then
                 StichLinesMenu.Checked = False
@@ -464,7 +464,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub ClickHereWhenDoneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateClickHereWhenDoneButton.Click
+    Private Sub RotateClickHereWhenDoneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateClickHereWhenDoneButton.Click
         RotateAtThisAngle()
     End Sub
 

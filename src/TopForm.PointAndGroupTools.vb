@@ -158,7 +158,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub VerticalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SpaceSelectedPointsVerticalMenu.Click
+    Private Sub SpaceSelectedPointsVerticalMenu_Click(sender As Object, e As EventArgs) Handles SpaceSelectedPointsVerticalMenu.Click
         Try
             DeselectToolBoxes()
             IsOverHighlightedActive = True
@@ -178,7 +178,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub HorizontalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SpaceSelectPointsHorizontalMenu.Click
+    Private Sub SpaceSelectPointsHorizontalMenu_Click(sender As Object, e As EventArgs) Handles SpaceSelectPointsHorizontalMenu.Click
         Try
             DeselectToolBoxes()
             SpaceSelectPointsHorizontalMenu.Checked = True
@@ -367,7 +367,7 @@ Partial Public Class TopForm
         ScaleGraphic()
     End Sub
 
-    Private Sub ScaleClickHereWhenDoneMenuItem_Click(sender As Object, e As EventArgs) Handles AboutCenterClickHereWhenDoneMenu.Click
+    Private Sub AboutCenterClickHereWhenDoneMenu_Click(sender As Object, e As EventArgs) Handles AboutCenterClickHereWhenDoneMenu.Click
         StartUp.MyNewCurrentDocument.MyCanvasControl.IsAboutCenter = True
         ScaleGraphic()
     End Sub
@@ -451,7 +451,7 @@ Partial Public Class TopForm
         AddEnpointToCurveMenu.Checked = True
     End Sub
 
-    Private Sub StichPointsButton_Click_1(sender As Object, e As EventArgs) Handles StichPointsMenu.Click
+    Private Sub StichPointsMenu_Click(sender As Object, e As EventArgs) Handles StichPointsMenu.Click
         Try
             ' The menu's Checked state is the show/hide flag. PaintMe below makes the change
             ' visible at once.
