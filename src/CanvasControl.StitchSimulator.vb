@@ -13,7 +13,7 @@ Partial Public Class CanvasControl
         RedrawJustObjects()
         MovieStitch = 0
         PlayingMovieNow = True
-        MyTopForm.ToolStripButton1.Checked = True
+        MyTopForm.StitchSimulatorButton.Checked = True
         MovieTimer.Start()
     End Sub
 
@@ -24,7 +24,7 @@ Partial Public Class CanvasControl
         If Not PlayingMovieNow Then Exit Sub
         MovieTimer.Stop()
         PlayingMovieNow = False
-        MyTopForm.ToolStripButton1.Checked = False
+        MyTopForm.StitchSimulatorButton.Checked = False
         RedrawJustObjects()
     End Sub
 

@@ -291,7 +291,7 @@ Partial Public Class TopForm
         ZoomOut()
     End Sub
 
-    Private Sub StitchSimulatorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+    Private Sub StitchSimulatorButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StitchSimulatorButton.Click
         Try
             If MyNewCurrentDocument.MyCanvasControl.PlayingMovieNow Then
                 MyNewCurrentDocument.MyCanvasControl.StopMovie()

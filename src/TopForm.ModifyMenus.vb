@@ -803,7 +803,7 @@ Partial Public Class TopForm
     ''' Lettering places the next letter TextEndOffset after this letter's last stitch, so the
     ''' offset is how far the letter's stitches reach to the right of that stitch.
     ''' </summary>
-    Private Sub SetEndOffsetToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SetEndOffsetToolStripMenuItem1.Click
+    Private Sub SetEndOffsetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetEndOffsetToolStripMenuItem.Click
         Try
             For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
                 If Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" Then

@@ -22,7 +22,7 @@ Partial Class TopForm
     Friend WithEvents QuadaFenWebsiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AddEndPointsTextBox As System.Windows.Forms.ToolStripTextBox
     Friend WithEvents PickAPercentagePointOnCurveMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StitchSimulatorButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents PasteStitchesToStitchPatternFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StitchDistanceGuideMarkerMenu As System.Windows.Forms.ToolStripMenuItem

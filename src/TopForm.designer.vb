@@ -73,7 +73,7 @@ Partial Class TopForm
         Me.ZoomTextBox = New System.Windows.Forms.ToolStripTextBox()
         Me.ZoomInMenu = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator9 = New System.Windows.Forms.ToolStripSeparator()
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton()
+        Me.StitchSimulatorButton = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
         Me.UnSelectAllMenuItem = New System.Windows.Forms.ToolStripButton()
         Me.SelectAllMenuItem = New System.Windows.Forms.ToolStripButton()
@@ -192,7 +192,7 @@ Partial Class TopForm
         Me.SaveEditsToSelectedLetterToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CleanLettersOfMultipleChildObjectsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AddLockToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SetEndOffsetToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SetEndOffsetToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SetAddStichesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OKIconMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ContinueIconMenu = New System.Windows.Forms.ToolStripMenuItem()
@@ -585,7 +585,7 @@ Partial Class TopForm
         '
         'ToolStrip
         '
-        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewButton, Me.OpenMenuItem, Me.SaveToolMenuItem, Me.ToolStripSeparator1, Me.PrintMenuItem, Me.PrintPreviewMenu, Me.ToolStripSeparator2, Me.ZoomOutMenu, Me.ZoomTextBox, Me.ZoomInMenu, Me.ToolStripSeparator9, Me.ToolStripButton1, Me.ToolStripSeparator8, Me.UnSelectAllMenuItem, Me.SelectAllMenuItem, Me.UnselectMenu, Me.SelectMenu, Me.ToolStripSeparator13, Me.LineMenu, Me.CurveMenu, Me.LineColumnMenu, Me.CurveColumnMenu, Me.TextMenu, Me.ImageMenu, Me.ToolStripSeparator12, Me.CloseUncloseMenu, Me.PointMenu, Me.CurveOperationsMenu, Me.AddDelLinesCurvesMenu, Me.ToolStripSeparator14, Me.MoveGraphicMenu, Me.MoveByDimensionMenu, Me.PanMenu, Me.PanToCenterMenu, Me.ShowHideMenu, Me.ToolStripSeparator11, Me.GroupMenu, Me.UnGroupMenu, Me.HoopMainMenu, Me.ToolStripSeparator19, Me.DeleteButtonMenu, Me.EngineeringModeMenu})
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewButton, Me.OpenMenuItem, Me.SaveToolMenuItem, Me.ToolStripSeparator1, Me.PrintMenuItem, Me.PrintPreviewMenu, Me.ToolStripSeparator2, Me.ZoomOutMenu, Me.ZoomTextBox, Me.ZoomInMenu, Me.ToolStripSeparator9, Me.StitchSimulatorButton, Me.ToolStripSeparator8, Me.UnSelectAllMenuItem, Me.SelectAllMenuItem, Me.UnselectMenu, Me.SelectMenu, Me.ToolStripSeparator13, Me.LineMenu, Me.CurveMenu, Me.LineColumnMenu, Me.CurveColumnMenu, Me.TextMenu, Me.ImageMenu, Me.ToolStripSeparator12, Me.CloseUncloseMenu, Me.PointMenu, Me.CurveOperationsMenu, Me.AddDelLinesCurvesMenu, Me.ToolStripSeparator14, Me.MoveGraphicMenu, Me.MoveByDimensionMenu, Me.PanMenu, Me.PanToCenterMenu, Me.ShowHideMenu, Me.ToolStripSeparator11, Me.GroupMenu, Me.UnGroupMenu, Me.HoopMainMenu, Me.ToolStripSeparator19, Me.DeleteButtonMenu, Me.EngineeringModeMenu})
         Me.ToolStrip.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip.Name = "ToolStrip"
         Me.ToolStrip.Size = New System.Drawing.Size(1024, 25)
@@ -681,14 +681,14 @@ Partial Class TopForm
         Me.ToolStripSeparator9.Name = "ToolStripSeparator9"
         Me.ToolStripSeparator9.Size = New System.Drawing.Size(6, 25)
         '
-        'ToolStripButton1
+        'StitchSimulatorButton
         '
-        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton1.Image = CType(resources.GetObject("ToolStripButton1.Image"), System.Drawing.Image)
-        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.ToolStripButton1.Name = "ToolStripButton1"
-        Me.ToolStripButton1.Size = New System.Drawing.Size(23, 22)
-        Me.ToolStripButton1.Text = "Stitch Simulator"
+        Me.StitchSimulatorButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.StitchSimulatorButton.Image = CType(resources.GetObject("StitchSimulatorButton.Image"), System.Drawing.Image)
+        Me.StitchSimulatorButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.StitchSimulatorButton.Name = "StitchSimulatorButton"
+        Me.StitchSimulatorButton.Size = New System.Drawing.Size(23, 22)
+        Me.StitchSimulatorButton.Text = "Stitch Simulator"
         '
         'ToolStripSeparator8
         '
@@ -1522,7 +1522,7 @@ Partial Class TopForm
         'EngineeringModeMenu
         '
         Me.EngineeringModeMenu.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.EngineeringModeMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddFontToolStripMenuItem, Me.EditSelectedLetterToolStripMenuItem, Me.SaveEditsToSelectedLetterToolStripMenuItem, Me.CleanLettersOfMultipleChildObjectsToolStripMenuItem, Me.AddLockToolStripMenuItem, Me.SetEndOffsetToolStripMenuItem1, Me.SetAddStichesToolStripMenuItem, Me.OKIconMenu, Me.ContinueIconMenu, Me.SnapOnIconMenu, Me.SnapOffIconMenu})
+        Me.EngineeringModeMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.AddFontToolStripMenuItem, Me.EditSelectedLetterToolStripMenuItem, Me.SaveEditsToSelectedLetterToolStripMenuItem, Me.CleanLettersOfMultipleChildObjectsToolStripMenuItem, Me.AddLockToolStripMenuItem, Me.SetEndOffsetToolStripMenuItem, Me.SetAddStichesToolStripMenuItem, Me.OKIconMenu, Me.ContinueIconMenu, Me.SnapOnIconMenu, Me.SnapOffIconMenu})
         Me.EngineeringModeMenu.Image = CType(resources.GetObject("EngineeringModeMenu.Image"), System.Drawing.Image)
         Me.EngineeringModeMenu.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.EngineeringModeMenu.Name = "EngineeringModeMenu"
@@ -1561,11 +1561,11 @@ Partial Class TopForm
         Me.AddLockToolStripMenuItem.Size = New System.Drawing.Size(277, 22)
         Me.AddLockToolStripMenuItem.Text = "End Lock Last Child"
         '
-        'SetEndOffsetToolStripMenuItem1
+        'SetEndOffsetToolStripMenuItem
         '
-        Me.SetEndOffsetToolStripMenuItem1.Name = "SetEndOffsetToolStripMenuItem1"
-        Me.SetEndOffsetToolStripMenuItem1.Size = New System.Drawing.Size(277, 22)
-        Me.SetEndOffsetToolStripMenuItem1.Text = "Set End Offset"
+        Me.SetEndOffsetToolStripMenuItem.Name = "SetEndOffsetToolStripMenuItem"
+        Me.SetEndOffsetToolStripMenuItem.Size = New System.Drawing.Size(277, 22)
+        Me.SetEndOffsetToolStripMenuItem.Text = "Set End Offset"
         '
         'SetAddStichesToolStripMenuItem
         '

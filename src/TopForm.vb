@@ -21,7 +21,7 @@ Partial Public Class TopForm
     Friend WithEvents ImportSVGFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RulerMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AlignPointToGridMenu As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SetEndOffsetToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetEndOffsetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
 	Public IsOverHighlightedActive As Boolean
 	Public LastControlChange As Integer

@@ -67,7 +67,7 @@ Public Class EngineeringFontTests
 
         ' A ends at X 20 but reaches X 80, so the next letter starts 60 after A's last stitch.
         StartUp.MyNewCurrentDocument = FontDocument
-        StartUp.MyTopForm.SetEndOffsetToolStripMenuItem1.PerformClick()
+        StartUp.MyTopForm.SetEndOffsetToolStripMenuItem.PerformClick()
         Assert.Equal(60, A.TextEndOffset)
         Dim FontFile = Path.Combine(TestHost.TempFolder, "Font.ewlet")
         Assert.True(StartUp.MyTopForm.Save(FontFile))

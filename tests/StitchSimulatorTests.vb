@@ -27,7 +27,7 @@ Public Class StitchSimulatorTests
         Dim A = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
         Dim B = Draw(Canvas, "Single", False, New PointF(0, 100), New PointF(300, 100))
         Dim Total = A.StichLinePoints.Count + B.StichLinePoints.Count
-        StartUp.MyTopForm.ToolStripButton1.PerformClick()
+        StartUp.MyTopForm.StitchSimulatorButton.PerformClick()
         Assert.True(Canvas.PlayingMovieNow)
         Tick(Canvas, 3)
         Assert.Equal(3, A.StichPath.PointCount)
@@ -49,22 +49,22 @@ Public Class StitchSimulatorTests
         Dim Document = NewDocument()
         Dim Canvas = Document.MyCanvasControl
         Dim A = Draw(Canvas, "Single", False, New PointF(0, 0), New PointF(300, 0))
-        StartUp.MyTopForm.ToolStripButton1.PerformClick()
+        StartUp.MyTopForm.StitchSimulatorButton.PerformClick()
         Tick(Canvas, 2)
-        StartUp.MyTopForm.ToolStripButton1.PerformClick()
+        StartUp.MyTopForm.StitchSimulatorButton.PerformClick()
         Assert.False(Canvas.PlayingMovieNow Or Canvas.MovieTimer.Enabled)
         Assert.Equal(A.StichLinePoints.Count, A.StichPath.PointCount)
 
-        StartUp.MyTopForm.ToolStripButton1.PerformClick()
+        StartUp.MyTopForm.StitchSimulatorButton.PerformClick()
         StartUp.MyTopForm.LineButtonMode()
         Assert.False(Canvas.PlayingMovieNow)
         StartUp.MyTopForm.SelectingItems()
 
-        StartUp.MyTopForm.ToolStripButton1.PerformClick()
+        StartUp.MyTopForm.StitchSimulatorButton.PerformClick()
         Canvas.UpdateUndoBuffer()
         Assert.False(Canvas.PlayingMovieNow)
 
-        StartUp.MyTopForm.ToolStripButton1.PerformClick()
+        StartUp.MyTopForm.StitchSimulatorButton.PerformClick()
         Document.DocumentStatus = "Saved"
         Document.Close()
         Assert.False(Canvas.PlayingMovieNow Or Canvas.MovieTimer.Enabled)
