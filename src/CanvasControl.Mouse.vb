@@ -781,8 +781,8 @@ Partial Public Class CanvasControl
     ''' Pastes the copied stitches to a new path that starts at the click.
     ''' </summary>
     Private Sub PasteStitchesAtClick(P As PointF)
-        If StartUp.MyTopForm.MyCurrentStichObject.Count = 0 Then Exit Sub
-        Dim First As PointF = StartUp.MyTopForm.MyCurrentStichObject(0)
+        If StartUp.MyTopForm.CopiedStitches.Count = 0 Then Exit Sub
+        Dim First As PointF = StartUp.MyTopForm.CopiedStitches(0)
         StartUp.MyTopForm.PasteStitches(P.X - First.X, P.Y - First.Y)
         StartUp.MyTopForm.SelectingItems()
     End Sub

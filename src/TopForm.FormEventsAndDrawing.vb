@@ -20,14 +20,14 @@ Partial Public Class TopForm
             ' Guid.Empty and are left out.
             For Each myobject In MyCutCopyPasteGraphic
                 If myobject.GroupGUID <> Nothing Then
-                    Dim myuniqueID As Boolean = True
+                    Dim IsNewGroup As Boolean = True
                     For Each myoldguid In mygroupsoldid
                         If myoldguid = myobject.GroupGUID Then
-                            myuniqueID = False
+                            IsNewGroup = False
                             Exit For
                         End If
                     Next
-                    If myuniqueID = True Then
+                    If IsNewGroup = True Then
                         mygroupsoldid.Add(myobject.GroupGUID)
                         mygroupsnewid.Add(System.Guid.NewGuid)
                     End If
@@ -43,8 +43,8 @@ Partial Public Class TopForm
                         MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.InitializeComponents()
                         For Each Child In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.ChildGraphic
                             Child.InitializeComponents()
-                            For Each ChildPoint In Child.ChildGraphic
-                                ChildPoint.InitializeComponents()
+                            For Each GrandChild In Child.ChildGraphic
+                                GrandChild.InitializeComponents()
                             Next
                         Next
                     Catch ex As System.Exception
@@ -67,9 +67,9 @@ Partial Public Class TopForm
                         ' points one level below the children are left at their copied position;
                         ' only the object and its children move.
                         If myobject.TypeOfStichLine <> "Lettering" Then
-                            For Each ChildPoint In Child.ChildGraphic
-                                If ChildPoint.PathPoints.Count > 0 Then
-                                    ChildPoint.PathPoints = Misc.TranslatePoints(ChildPoint.PathPoints.ToArray.Clone, PasteOffsetX, PasteOffsetY)
+                            For Each GrandChild In Child.ChildGraphic
+                                If GrandChild.PathPoints.Count > 0 Then
+                                    GrandChild.PathPoints = Misc.TranslatePoints(GrandChild.PathPoints.ToArray.Clone, PasteOffsetX, PasteOffsetY)
                                 End If
                             Next
                         End If
@@ -106,7 +106,7 @@ Partial Public Class TopForm
             Dim MyAddedGraphic As New GraphicOject
             MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Add(MyAddedGraphic)
             MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.InitializeComponents()
-            MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints = MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(MyCurrentStichObject)
+            MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Last.PathPoints = MyNewCurrentDocument.MyCanvasControl.CopyBySerialization(CopiedStitches)
 
             ' MyAddedGraphic is the object just added, so this counts the stitch points assigned
             ' above. Each point gets one "EndPoint" type and one NodeSnapsClass, so all three

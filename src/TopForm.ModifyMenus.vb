@@ -591,7 +591,7 @@ Partial Public Class TopForm
 
             For Each iGraphicObject As GraphicOject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
                 If iGraphicObject.Selected Then
-                    iGraphicObject.StichObjectPoints = New List(Of PointF)(MyCurrentStichObject)
+                    iGraphicObject.StichObjectPoints = New List(Of PointF)(CopiedStitches)
                 End If
             Next
 
@@ -617,7 +617,7 @@ Partial Public Class TopForm
                 StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
-            MyCurrentStichObject.Clear()
+            CopiedStitches.Clear()
             Dim Pos As PointF
             For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected Then
@@ -630,7 +630,7 @@ Partial Public Class TopForm
                         Pos = New PointF( _
                             StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).X, _
                             StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).Y)
-                        MyCurrentStichObject.Add(Pos)
+                        CopiedStitches.Add(Pos)
                     Next
                 End If
             Next
@@ -666,7 +666,7 @@ Partial Public Class TopForm
             If SaveAsDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 Dim FS As New IO.FileStream(SaveAsDialog.FileName, IO.FileMode.Create, IO.FileAccess.Write)
-                BF.Serialize(FS, MyCurrentStichObject)
+                BF.Serialize(FS, CopiedStitches)
                 FS.Close()
             End If
         Catch ex As Exception

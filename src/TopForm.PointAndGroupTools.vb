@@ -31,9 +31,9 @@ Partial Public Class TopForm
                 If CurrentGraphObject.Selected Then
                     ' The list is copied, and PointF is a structure, so later edits to the
                     ' object's points do not change this copy. Only the first selected object in
-                    ' list order is copied. With nothing selected, MyCurrentStichObject keeps its
+                    ' list order is copied. With nothing selected, CopiedStitches keeps its
                     ' previous value.
-                    MyCurrentStichObject = New List(Of PointF)(CurrentGraphObject.StichObjectPoints)
+                    CopiedStitches = New List(Of PointF)(CurrentGraphObject.StichObjectPoints)
                     Exit For
                 End If
             Next
@@ -223,12 +223,12 @@ Partial Public Class TopForm
 
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            For Each TmpGraphPoint In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
-                If TmpGraphPoint.Selected = True And TmpGraphPoint.ConstructionLine = False Then
+            For Each GraphObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If GraphObject.Selected = True And GraphObject.ConstructionLine = False Then
                     ' The direction string must be one of the values EvenlySpacePoints handles.
                     ' These handlers use "All", "Vertical" and "Horizontal".
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(TmpGraphPoint.PathPoints, "All")
-                    For Each ChildGraph In TmpGraphPoint.ChildGraphic
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(GraphObject.PathPoints, "All")
+                    For Each ChildGraph In GraphObject.ChildGraphic
                         StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(ChildGraph.PathPoints, "All")
                     Next
                 End If
@@ -247,10 +247,10 @@ Partial Public Class TopForm
             DeselectToolBoxes()
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            For Each TmpGraphPoint In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
-                If TmpGraphPoint.Selected = True And TmpGraphPoint.ConstructionLine = False Then
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(TmpGraphPoint.PathPoints, "Vertical")
-                    For Each ChildGraph In TmpGraphPoint.ChildGraphic
+            For Each GraphObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If GraphObject.Selected = True And GraphObject.ConstructionLine = False Then
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(GraphObject.PathPoints, "Vertical")
+                    For Each ChildGraph In GraphObject.ChildGraphic
                         StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(ChildGraph.PathPoints, "Vertical")
                     Next
                 End If
@@ -267,10 +267,10 @@ Partial Public Class TopForm
             DeselectToolBoxes()
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            For Each TmpGraphPoint In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
-                If TmpGraphPoint.Selected = True And TmpGraphPoint.ConstructionLine = False Then
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(TmpGraphPoint.PathPoints, "Horizontal")
-                    For Each ChildGraph In TmpGraphPoint.ChildGraphic
+            For Each GraphObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If GraphObject.Selected = True And GraphObject.ConstructionLine = False Then
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(GraphObject.PathPoints, "Horizontal")
+                    For Each ChildGraph In GraphObject.ChildGraphic
                         StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(ChildGraph.PathPoints, "Horizontal")
                     Next
                 End If

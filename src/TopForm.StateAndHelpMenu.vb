@@ -7,7 +7,7 @@ Partial Public Class TopForm
     Inherits System.Windows.Forms.Form
 
     Public MyCutCopyPasteGraphic As New List(Of GraphicOject)
-    Public MyCurrentStichObject As New List(Of PointF)
+    Public CopiedStitches As New List(Of PointF)
     Public PasteOffset As Integer = 0
     Public SortingDialogTop As Integer = 100
     Public SortingDialogLeft As Integer = 100

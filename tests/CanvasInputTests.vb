@@ -144,7 +144,7 @@ Public Class CanvasInputTests
         AssertPoints({Design(Canvas, 400, 300), Design(Canvas, 600, 300), Design(Canvas, 600, 400)}, Canvas.MyGraphicObjects.Last.PathPoints)
 
         StartUp.MyTopForm.CopyStichesMenu.PerformClick()
-        Dim Stitches = StartUp.MyTopForm.MyCurrentStichObject.Count
+        Dim Stitches = StartUp.MyTopForm.CopiedStitches.Count
         StartUp.MyTopForm.PasteStitchesToNewPathAtMouseClickMenu.PerformClick()
         Click(Canvas, 50, 50)
         Assert.Equal(Stitches, Canvas.MyGraphicObjects.Last.PathPoints.Count)

@@ -290,7 +290,7 @@ Public Class FileMenuTests
     Public Sub PasteStitchesToStitchPatternFileWritesWhatThePatternFilenameRowLoads()
         Dim Doc = NewDocument()
         Dim Stitches = {New PointF(0, 0), New PointF(10, -5), New PointF(20, 0)}
-        StartUp.MyTopForm.MyCurrentStichObject = Stitches.ToList
+        StartUp.MyTopForm.CopiedStitches = Stitches.ToList
         Dim FileName = NewFile(".stipat")
         AnswerDialogs(Sub() StartUp.MyTopForm.PasteStitchesToStitchPatternFileToolStripMenuItem.PerformClick(), FileName)
 
@@ -317,7 +317,7 @@ Public Class FileMenuTests
     Public Sub PasteStitchesToNewPathAtSameLocationKeepsThePositions()
         Dim Doc = NewDocument()
         Dim Stitches = {New PointF(3, 4), New PointF(50, 60)}
-        StartUp.MyTopForm.MyCurrentStichObject = Stitches.ToList
+        StartUp.MyTopForm.CopiedStitches = Stitches.ToList
         StartUp.MyTopForm.PasteStichesToNewPathAtSameLocationButton.PerformClick()
         Assert.Equal(Stitches, Doc.MyCanvasControl.MyGraphicObjects.Single.PathPoints)
         Assert.Equal("AsDrawnSingle", Doc.MyCanvasControl.MyGraphicObjects.Single.TypeOfStichLine)
