@@ -40,23 +40,23 @@ Module StartUp
         My.Computer.FileSystem.CreateDirectory(CommonApplicationDataFolderLocation & "\Lettering")
         My.Computer.FileSystem.CreateDirectory(CommonApplicationDataFolderLocation & "\StitchPatterns")
         Dim FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(ApplicationDirectoryPath & "\FillPatterns").GetFiles("*.filpat")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\FillPatterns\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\FillPatterns\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\FillPatterns\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\FillPatterns\" & FileInfoArray(I).Name, True)
         Next
         FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(ApplicationDirectoryPath & "\FillPatterns").GetFiles("*.filgrd")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\FillPatterns\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\FillPatterns\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\FillPatterns\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\FillPatterns\" & FileInfoArray(I).Name, True)
         Next
 
 
         FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(ApplicationDirectoryPath & "\Lettering").GetFiles("*.ewlet")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\Lettering\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\Lettering\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\Lettering\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\Lettering\" & FileInfoArray(I).Name, True)
         Next
 
         FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(ApplicationDirectoryPath & "\StitchPatterns").GetFiles("*.stipat")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\StitchPatterns\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\StitchPatterns\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(ApplicationDirectoryPath & "\StitchPatterns\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\StitchPatterns\" & FileInfoArray(I).Name, True)
         Next
     End Sub
 
@@ -67,17 +67,17 @@ Module StartUp
         My.Computer.FileSystem.CreateDirectory(CommonApplicationDataFolderLocation & "\Lettering")
         My.Computer.FileSystem.CreateDirectory(CommonApplicationDataFolderLocation & "\StitchPatterns")
         Dim FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(FilesToInstallDirectoryPath).GetFiles("*.filpat")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(FilesToInstallDirectoryPath & "\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\FillPatterns\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(FilesToInstallDirectoryPath & "\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\FillPatterns\" & FileInfoArray(I).Name, True)
         Next
 
         FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(FilesToInstallDirectoryPath).GetFiles("*.ewlet")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(FilesToInstallDirectoryPath & "\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\Lettering\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(FilesToInstallDirectoryPath & "\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\Lettering\" & FileInfoArray(I).Name, True)
         Next
         FileInfoArray = My.Computer.FileSystem.GetDirectoryInfo(FilesToInstallDirectoryPath).GetFiles("*.stipat")
-        For kkk = 0 To FileInfoArray.Count - 1
-            My.Computer.FileSystem.CopyFile(FilesToInstallDirectoryPath & "\" & FileInfoArray(kkk).Name, CommonApplicationDataFolderLocation & "\StitchPatterns\" & FileInfoArray(kkk).Name, True)
+        For I = 0 To FileInfoArray.Count - 1
+            My.Computer.FileSystem.CopyFile(FilesToInstallDirectoryPath & "\" & FileInfoArray(I).Name, CommonApplicationDataFolderLocation & "\StitchPatterns\" & FileInfoArray(I).Name, True)
         Next
 
     End Sub

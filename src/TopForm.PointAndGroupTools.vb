@@ -3,13 +3,13 @@ Partial Public Class TopForm
 
     Public Sub SelectAll()
         Try
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 ' Construction lines are never selected by SelectAll.
-                If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).ConstructionLine = False Then
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).Selected = True
+                If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).ConstructionLine = False Then
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected = True
                     ' PathNeedsUpdate marks each object's path for rebuilding. A single
                     ' RedrawJustObjects call after the loop then redraws all of them.
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).PathNeedsUpdate = True
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
                 End If
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
@@ -21,13 +21,13 @@ Partial Public Class TopForm
     Private Sub CopyStichesFromStichObjectMenu_Click(sender As Object, e As EventArgs)
         Try
             ' Every object, selected or not, is flagged and redrawn before the copy is taken.
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
-                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).PathNeedsUpdate = True
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
 
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
-                Dim CurrentGraphObject As GraphicOject = StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc)
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+                Dim CurrentGraphObject As GraphicOject = StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I)
                 If CurrentGraphObject.Selected Then
                     ' The list is copied, and PointF is a structure, so later edits to the
                     ' object's points do not change this copy. Only the first selected object in
@@ -111,10 +111,10 @@ Partial Public Class TopForm
     End Sub
     Public Sub UnselectAll()
         Try
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 ' Unlike SelectAll, this clears selection on construction lines too.
-                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).Selected = False
-                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).PathNeedsUpdate = True
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected = False
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
         Catch ex As Exception
