@@ -39,9 +39,7 @@ Partial Public Class TopForm
             OpenFileDialog.InitialDirectory = AppSettings.Defaults.CurrentDirectory
             If OpenFileDialog.ShowDialog = DialogResult.OK Then
                 If OpenFileDialog.FileName <> "" Then
-                    Dim MyDirectoryInfo As System.IO.DirectoryInfo
-                    MyDirectoryInfo = My.Computer.FileSystem.GetDirectoryInfo(OpenFileDialog.FileName)
-                    AppSettings.Defaults.CurrentDirectory = MyDirectoryInfo.Parent.FullName
+                    AppSettings.Defaults.CurrentDirectory = My.Computer.FileSystem.GetDirectoryInfo(OpenFileDialog.FileName).Parent.FullName
 
                     CreateNewDocument()
                     If InStr(OpenFileDialog.FileName, ".stipat") <> 0 Then
@@ -105,8 +103,6 @@ Partial Public Class TopForm
                             End If
 
                             If IsNothing(MyCurrentGraphicObject.NodeSnaps) Then
-                                Dim nsTemp As NodeSnapsClass
-                                nsTemp = New NodeSnapsClass
                                 MyCurrentGraphicObject.NodeSnaps = New List(Of NodeSnapsClass)
                                 If MyCurrentGraphicObject.PathPoints.Count > MyCurrentGraphicObject.NodeSnaps.Count Then
                                     For I As Integer = 0 To MyCurrentGraphicObject.PathPoints.Count - 1
@@ -229,9 +225,7 @@ Partial Public Class TopForm
 
             If SaveAsDialog.ShowDialog = DialogResult.OK Then
                 If SaveAsDialog.FileName <> "" Then
-                    Dim MyDirectoryInfo As System.IO.DirectoryInfo
-                    MyDirectoryInfo = My.Computer.FileSystem.GetDirectoryInfo(SaveAsDialog.FileName)
-                    AppSettings.Defaults.CurrentDirectory = MyDirectoryInfo.Parent.FullName
+                    AppSettings.Defaults.CurrentDirectory = My.Computer.FileSystem.GetDirectoryInfo(SaveAsDialog.FileName).Parent.FullName
 
 
                     Return Save(SaveAsDialog.FileName)

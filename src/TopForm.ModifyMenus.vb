@@ -618,7 +618,6 @@ Partial Public Class TopForm
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
             CopiedStitches.Clear()
-            Dim Pos As PointF
             For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected Then
                     ' Each copied object is deselected as it is read, so after a copy none of the
@@ -627,10 +626,9 @@ Partial Public Class TopForm
                     ' Points from several selected objects are appended in collection order, one
                     ' after another, into a single list.
                     For J = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints.Count - 1
-                        Pos = New PointF( _
+                        CopiedStitches.Add(New PointF( _
                             StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).X, _
-                            StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).Y)
-                        CopiedStitches.Add(Pos)
+                            StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).Y))
                     Next
                 End If
             Next
