@@ -1,4 +1,3 @@
-Imports SettingsListControl
 
 Partial Public Class TopForm
     Inherits System.Windows.Forms.Form

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Entry points of the curve and object tools (issue 7) and the menus of their dialogs. The canvas
+''' Entry points of the curve and object tools and the menus of their dialogs. The canvas
 ''' does the clicks (CanvasControl.ObjectTools.vb).
 ''' </summary>
 Partial Public Class TopForm
