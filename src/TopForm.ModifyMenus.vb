@@ -84,7 +84,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub PesOpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportPESfileMenuItem.Click
+    Private Sub ImportPESfileMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportPESfileMenuItem.Click
         Dim ofd As New OpenFileDialog
         ofd.Filter = "pes files (*.pes)|*.pes"
         If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -190,7 +190,7 @@ Partial Public Class TopForm
     ''' These display toggles only flip the menu check and repaint. The canvas reads the check state
     ''' when it draws.
     ''' </summary>
-    Private Sub StichPointsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StichLinesMenu.Click
+    Private Sub StichLinesMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StichLinesMenu.Click
         Try
             If StichLinesMenu.Checked Then
                 StichLinesMenu.Checked = False
@@ -464,7 +464,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub ClickHereWhenDoneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateClickHereWhenDoneButton.Click
+    Private Sub RotateClickHereWhenDoneButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotateClickHereWhenDoneButton.Click
         RotateAtThisAngle()
     End Sub
 
@@ -591,7 +591,7 @@ Partial Public Class TopForm
 
             For Each iGraphicObject As GraphicOject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
                 If iGraphicObject.Selected Then
-                    iGraphicObject.StichObjectPoints = New List(Of PointF)(MyCurrentStichObject)
+                    iGraphicObject.StichObjectPoints = New List(Of PointF)(CopiedStitches)
                 End If
             Next
 
@@ -617,8 +617,7 @@ Partial Public Class TopForm
                 StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
-            MyCurrentStichObject.Clear()
-            Dim Pos As PointF
+            CopiedStitches.Clear()
             For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected Then
                     ' Each copied object is deselected as it is read, so after a copy none of the
@@ -627,10 +626,9 @@ Partial Public Class TopForm
                     ' Points from several selected objects are appended in collection order, one
                     ' after another, into a single list.
                     For J = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints.Count - 1
-                        Pos = New PointF( _
+                        CopiedStitches.Add(New PointF( _
                             StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).X, _
-                            StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).Y)
-                        MyCurrentStichObject.Add(Pos)
+                            StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).StichLinePoints(J).Y))
                     Next
                 End If
             Next
@@ -666,7 +664,7 @@ Partial Public Class TopForm
             If SaveAsDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Dim BF As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
                 Dim FS As New IO.FileStream(SaveAsDialog.FileName, IO.FileMode.Create, IO.FileAccess.Write)
-                BF.Serialize(FS, MyCurrentStichObject)
+                BF.Serialize(FS, CopiedStitches)
                 FS.Close()
             End If
         Catch ex As Exception
@@ -803,7 +801,7 @@ Partial Public Class TopForm
     ''' Lettering places the next letter TextEndOffset after this letter's last stitch, so the
     ''' offset is how far the letter's stitches reach to the right of that stitch.
     ''' </summary>
-    Private Sub SetEndOffsetToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SetEndOffsetToolStripMenuItem1.Click
+    Private Sub SetEndOffsetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetEndOffsetToolStripMenuItem.Click
         Try
             For Each Letter In MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
                 If Letter.Selected And Letter.TypeOfStichLine = "EmbroideryFont" Then

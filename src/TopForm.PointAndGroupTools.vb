@@ -3,13 +3,13 @@ Partial Public Class TopForm
 
     Public Sub SelectAll()
         Try
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 ' Construction lines are never selected by SelectAll.
-                If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).ConstructionLine = False Then
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).Selected = True
+                If StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).ConstructionLine = False Then
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected = True
                     ' PathNeedsUpdate marks each object's path for rebuilding. A single
                     ' RedrawJustObjects call after the loop then redraws all of them.
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).PathNeedsUpdate = True
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
                 End If
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
@@ -21,19 +21,19 @@ Partial Public Class TopForm
     Private Sub CopyStichesFromStichObjectMenu_Click(sender As Object, e As EventArgs)
         Try
             ' Every object, selected or not, is flagged and redrawn before the copy is taken.
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
-                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).PathNeedsUpdate = True
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
 
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
-                Dim CurrentGraphObject As GraphicOject = StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc)
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+                Dim CurrentGraphObject As GraphicOject = StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I)
                 If CurrentGraphObject.Selected Then
                     ' The list is copied, and PointF is a structure, so later edits to the
                     ' object's points do not change this copy. Only the first selected object in
-                    ' list order is copied. With nothing selected, MyCurrentStichObject keeps its
+                    ' list order is copied. With nothing selected, CopiedStitches keeps its
                     ' previous value.
-                    MyCurrentStichObject = New List(Of PointF)(CurrentGraphObject.StichObjectPoints)
+                    CopiedStitches = New List(Of PointF)(CurrentGraphObject.StichObjectPoints)
                     Exit For
                 End If
             Next
@@ -111,10 +111,10 @@ Partial Public Class TopForm
     End Sub
     Public Sub UnselectAll()
         Try
-            For cc = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
+            For I = 0 To StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects.Count - 1
                 ' Unlike SelectAll, this clears selection on construction lines too.
-                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).Selected = False
-                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(cc).PathNeedsUpdate = True
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).Selected = False
+                StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects(I).PathNeedsUpdate = True
             Next
             StartUp.MyNewCurrentDocument.MyCanvasControl.RedrawJustObjects()
         Catch ex As Exception
@@ -158,7 +158,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub VerticalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SpaceSelectedPointsVerticalMenu.Click
+    Private Sub SpaceSelectedPointsVerticalMenu_Click(sender As Object, e As EventArgs) Handles SpaceSelectedPointsVerticalMenu.Click
         Try
             DeselectToolBoxes()
             IsOverHighlightedActive = True
@@ -178,7 +178,7 @@ Partial Public Class TopForm
         End Try
     End Sub
 
-    Private Sub HorizontalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles SpaceSelectPointsHorizontalMenu.Click
+    Private Sub SpaceSelectPointsHorizontalMenu_Click(sender As Object, e As EventArgs) Handles SpaceSelectPointsHorizontalMenu.Click
         Try
             DeselectToolBoxes()
             SpaceSelectPointsHorizontalMenu.Checked = True
@@ -223,12 +223,12 @@ Partial Public Class TopForm
 
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            For Each TmpGraphPoint In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
-                If TmpGraphPoint.Selected = True And TmpGraphPoint.ConstructionLine = False Then
+            For Each GraphObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If GraphObject.Selected = True And GraphObject.ConstructionLine = False Then
                     ' The direction string must be one of the values EvenlySpacePoints handles.
                     ' These handlers use "All", "Vertical" and "Horizontal".
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(TmpGraphPoint.PathPoints, "All")
-                    For Each ChildGraph In TmpGraphPoint.ChildGraphic
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(GraphObject.PathPoints, "All")
+                    For Each ChildGraph In GraphObject.ChildGraphic
                         StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(ChildGraph.PathPoints, "All")
                     Next
                 End If
@@ -247,10 +247,10 @@ Partial Public Class TopForm
             DeselectToolBoxes()
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            For Each TmpGraphPoint In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
-                If TmpGraphPoint.Selected = True And TmpGraphPoint.ConstructionLine = False Then
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(TmpGraphPoint.PathPoints, "Vertical")
-                    For Each ChildGraph In TmpGraphPoint.ChildGraphic
+            For Each GraphObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If GraphObject.Selected = True And GraphObject.ConstructionLine = False Then
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(GraphObject.PathPoints, "Vertical")
+                    For Each ChildGraph In GraphObject.ChildGraphic
                         StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(ChildGraph.PathPoints, "Vertical")
                     Next
                 End If
@@ -267,10 +267,10 @@ Partial Public Class TopForm
             DeselectToolBoxes()
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepIndex = 0
             StartUp.MyNewCurrentDocument.MyCanvasControl.MultiStepGroupGUID = Nothing
-            For Each TmpGraphPoint In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
-                If TmpGraphPoint.Selected = True And TmpGraphPoint.ConstructionLine = False Then
-                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(TmpGraphPoint.PathPoints, "Horizontal")
-                    For Each ChildGraph In TmpGraphPoint.ChildGraphic
+            For Each GraphObject In StartUp.MyNewCurrentDocument.MyCanvasControl.MyGraphicObjects
+                If GraphObject.Selected = True And GraphObject.ConstructionLine = False Then
+                    StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(GraphObject.PathPoints, "Horizontal")
+                    For Each ChildGraph In GraphObject.ChildGraphic
                         StartUp.MyNewCurrentDocument.MyCanvasControl.EvenlySpacePoints(ChildGraph.PathPoints, "Horizontal")
                     Next
                 End If
@@ -367,7 +367,7 @@ Partial Public Class TopForm
         ScaleGraphic()
     End Sub
 
-    Private Sub ScaleClickHereWhenDoneMenuItem_Click(sender As Object, e As EventArgs) Handles AboutCenterClickHereWhenDoneMenu.Click
+    Private Sub AboutCenterClickHereWhenDoneMenu_Click(sender As Object, e As EventArgs) Handles AboutCenterClickHereWhenDoneMenu.Click
         StartUp.MyNewCurrentDocument.MyCanvasControl.IsAboutCenter = True
         ScaleGraphic()
     End Sub
@@ -451,7 +451,7 @@ Partial Public Class TopForm
         AddEnpointToCurveMenu.Checked = True
     End Sub
 
-    Private Sub StichPointsButton_Click_1(sender As Object, e As EventArgs) Handles StichPointsMenu.Click
+    Private Sub StichPointsMenu_Click(sender As Object, e As EventArgs) Handles StichPointsMenu.Click
         Try
             ' The menu's Checked state is the show/hide flag. PaintMe below makes the change
             ' visible at once.
