@@ -1,4 +1,3 @@
-
 Partial Public Class TopForm
     Inherits System.Windows.Forms.Form
 
