@@ -12,7 +12,7 @@ Partial Public Class CanvasControl
     Public Sub RedrawPathAlreadyCreated(ByRef Graphic As GraphicOject, ByRef OffScreenGraphics As Graphics,
                                       ByVal DrawControlPoints As Boolean, ByRef ThumbNailBitMap As Bitmap)
         Dim AdjustedStartTime As Integer
-        Dim IsCurrentLineOverAnother As Boolean
+        Dim FoundPreviousStitch As Boolean
         Dim SectionColorIndex As Integer
         ' Hidden objects skip everything, including rebuilds, so their update flags stay set until
         ' they are shown again.
@@ -111,7 +111,7 @@ Partial Public Class CanvasControl
                     For Each ChildObject In UnderlayList
                         Graphic.ChildGraphic.Add(ChildObject)
                     Next
-                    OffsetGraphic(Graphic)
+                    MakeSatinRails(Graphic)
                 End If
                 ' MainPath and the handles are moved to screen coordinates only when they are
                 ' rebuilt, so a pan or zoom needs PathNeedsUpdate set or the outline stays at the
@@ -256,7 +256,7 @@ Partial Public Class CanvasControl
                                     Dim PreviousOject As GraphicOject = MyGraphicObjects(k)
                                     If (Not PreviousOject.ShowImage) And PreviousOject.TypeOfStichLine <> "Cutwork" And PreviousOject.StichLinePoints.Count > 0 Then
                                         Sublist2.Insert(0, PreviousOject.StichLinePoints(PreviousOject.StichLinePoints.Count - 1))
-                                        IsCurrentLineOverAnother = True
+                                        FoundPreviousStitch = True
                                         Exit For
                                     End If
                                 Next
@@ -264,7 +264,7 @@ Partial Public Class CanvasControl
                             End Try
                             ' With no earlier stitched object, the jump line starts at the design
                             ' origin.
-                            If Not IsCurrentLineOverAnother Then
+                            If Not FoundPreviousStitch Then
                                 Sublist2.Insert(0, New PointF(0, 0))
                             End If
                             ' The jump chain always ends at this object's first stitch.

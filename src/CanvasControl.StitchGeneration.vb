@@ -31,7 +31,7 @@ Partial Public Class CanvasControl
             Case "Satin"
                 Graphic.MainPathFlattened.Flatten(CentreMatrix, Graphic.CurveCloseness)
             Case "Cutwork"
-                Dim Angle1 As Integer = 0
+                Dim CutDistance As Integer = 0
                 Dim CuttingLineDistance As Integer = 0
                 Dim CutTabSpacingCount As Integer = 0
                 ' Each child holds one cutwork needle's points, and children are rebuilt on every
@@ -63,14 +63,14 @@ Partial Public Class CanvasControl
                         Graphic.ChildGraphic.Last.InitializeComponents()
                         Graphic.ChildGraphic.Last.Color = Color.Blue
                 End Select
-                Angle1 = 0
+                CutDistance = 0
                 CutTabSpacingCount = 0
                 CuttingLineDistance = 0
-                ' Angle1 is passed where the other walks pass a distance along the path, and it
+                ' CutDistance is passed where the other walks pass a distance along the path, and it
                 ' grows by CutterSpacing each pass. The loop ends when ReturnPoint returns False.
                 ' ThisAngle receives the value the needle choice is made on.
-                Do While ReturnPoint(Angle1, ThisAngle, AllPoints, Pts(0))
-                    Angle1 += Graphic.CutterSpacing
+                Do While ReturnPoint(CutDistance, ThisAngle, AllPoints, Pts(0))
+                    CutDistance += Graphic.CutterSpacing
                     ' ThisAngle is brought into 0 to 360 for the ranges below; a single addition
                     ' covers values from -360 up to 0.
                     If ThisAngle < 0 Then ThisAngle += 360
@@ -214,18 +214,18 @@ Partial Public Class CanvasControl
                 ' Added parts are unioned before holes are applied, so a hole also cuts through
                 ' added parts. Exclude removes a hole's overlap with the region, and any part of a
                 ' hole outside the region stays unfilled.
-                Dim ComboGraphicsPath As Region = New Region(Graphic.MainPathFlattened)
+                Dim FillRegion As Region = New Region(Graphic.MainPathFlattened)
                 Dim PathExtent(4) As PointF
                 Dim PathExtentRotated(4) As PointF
-                Dim RotateFlatPath As New Drawing2D.Matrix
+                Dim ScreenMatrix As New Drawing2D.Matrix
                 Dim CurrentTime As Integer
                 ' GetTickCount readings only build the timing text in DiffTimes.
                 CurrentTime = GetTickCount()
                 ' Scale is prepended, so a point is zoomed before it is offset: zoom 2 and start
                 ' (10, 5) map (3, 4) to (16, 13). This matrix is used only on the handles of the
                 ' section start paths created below.
-                RotateFlatPath.Translate(CanvasStartX, CanvasStartY)
-                RotateFlatPath.Scale(CurrentZoomValue, CurrentZoomValue)
+                ScreenMatrix.Translate(CanvasStartX, CanvasStartY)
+                ScreenMatrix.Scale(CurrentZoomValue, CurrentZoomValue)
                 Graphic.StichLinePoints.Clear()
                 Graphic.StitchLineInfo.Clear()
                 Dim Child As GraphicOject
@@ -234,14 +234,14 @@ Partial Public Class CanvasControl
                         Child = Graphic.ChildGraphic(c)
                         If Child.IsAdded Then
                             Dim cut As New Region(Child.MainPathFlattened)
-                            ComboGraphicsPath.Union(cut)
+                            FillRegion.Union(cut)
                         End If
                     Next
                     For c = 0 To Graphic.ChildGraphic.Count - 1
                         Child = Graphic.ChildGraphic(c)
                         If Child.IsHole Then
                             Dim cut As New Region(Child.MainPathFlattened)
-                            ComboGraphicsPath.Exclude(cut)
+                            FillRegion.Exclude(cut)
                         End If
                     Next
                 End If
@@ -251,20 +251,20 @@ Partial Public Class CanvasControl
                 ' built vertical. Every point stays in this turned frame until the stitches are
                 ' turned back by -Angle after ordering.
                 RotatePath.RotateAt(Graphic.Angle, PathExtent(0))
-                ComboGraphicsPath.Transform(RotatePath)
+                FillRegion.Transform(RotatePath)
                 ' Columns span X from PathExtentRotated(1).X to PathExtentRotated(2).X, and Y from
                 ' PathExtentRotated(1).Y to PathExtentRotated(4).Y.
                 GetBoundingBox(Graphic, PathExtentRotated, Graphic.Angle)
                 CurrentTime = GetTickCount()
                 Dim ColumnList As New List(Of PointColumn)
                 Dim PointCount As Integer = 0
-                Dim GradientPointArray(0, 0) As Boolean
-                Dim PatternGraphic As GraphicOject = New GraphicOject()
-                ' OpenedOK covers Filename loaded into GradientPointArray, the on/off grid tiled
+                Dim PatternGrid(0, 0) As Boolean
+                Dim GradientGraphic As GraphicOject = New GraphicOject()
+                ' PatternOpenedOK covers Filename loaded into PatternGrid, the on/off grid tiled
                 ' over the columns. GradientOpenedOK covers GradientFilename loaded as a shape
                 ' whose curve sets the column spacing.
-                Dim OpenedOK As Boolean = StartUp.MyTopForm.Open(Graphic.Filename, GradientPointArray)
-                Dim GradientOpenedOK As Boolean = StartUp.MyTopForm.Open(Graphic.GradientFilename, PatternGraphic)
+                Dim PatternOpenedOK As Boolean = StartUp.MyTopForm.Open(Graphic.Filename, PatternGrid)
+                Dim GradientOpenedOK As Boolean = StartUp.MyTopForm.Open(Graphic.GradientFilename, GradientGraphic)
                 Dim PatternX As Integer = Graphic.FillOffsetX
                 Dim PatternY As Integer = Graphic.FillOffsetY
                 ' A zero Spacing would stop the column loop from advancing. A SpacingMax below
@@ -275,19 +275,19 @@ Partial Public Class CanvasControl
                 Dim ThisSpacing As Single = Graphic.Spacing
                 Dim GradientPoints As New List(Of PointF), MaxY As Single = 0, GradientRatio As Single
                 Dim GradientPoint As PointF
-                Dim GradientScale As Single, MaxGradientY As Single = 0
+                Dim GradientDistance As Single, GradientWidth As Single = 0
                 If GradientOpenedOK Then
-                    CreatePaths(PatternGraphic)
+                    CreatePaths(GradientGraphic)
                     Dim GradientPartFlat As New Drawing.Drawing2D.Matrix
                     GradientPartFlat.Scale(1, 1)
                     GradientPartFlat.Translate(0, 0)
-                    PatternGraphic.MainPathFlattened.Flatten(GradientPartFlat, 0.005)
-                    GradientPoints = CopyBySerialization(PatternGraphic.MainPathFlattened.PathData.Points).ToList()
-                    ' MaxGradientY sums X steps, which equals the curve's total X span. MaxY is
+                    GradientGraphic.MainPathFlattened.Flatten(GradientPartFlat, 0.005)
+                    GradientPoints = CopyBySerialization(GradientGraphic.MainPathFlattened.PathData.Points).ToList()
+                    ' GradientWidth sums X steps, which equals the curve's total X span. MaxY is
                     ' the largest height, measured as -Y. The last point is checked after the
                     ' loop.
                     For Points = 1 To GradientPoints.Count - 1
-                        MaxGradientY += GradientPoints(Points).X - GradientPoints(Points - 1).X
+                        GradientWidth += GradientPoints(Points).X - GradientPoints(Points - 1).X
                         If MaxY <= -GradientPoints(Points - 1).Y Then MaxY = -GradientPoints(Points - 1).Y
                     Next
                     If MaxY <= -GradientPoints(GradientPoints.Count - 1).Y Then MaxY = -GradientPoints(GradientPoints.Count - 1).Y
@@ -295,13 +295,13 @@ Partial Public Class CanvasControl
                     ' GradientRatio maps the fill width onto the curve's X span. A curve 200 wide
                     ' over a fill 400 wide gives 0.5, so the column 100 from the left edge samples
                     ' the curve 50 along.
-                    GradientRatio = MaxGradientY / (PathExtentRotated(2).X - PathExtentRotated(1).X)
+                    GradientRatio = GradientWidth / (PathExtentRotated(2).X - PathExtentRotated(1).X)
                 End If
                 Dim Distance As Single = PathExtentRotated(1).X
                 Do
                     If GradientOpenedOK Then
-                        GradientScale = GradientRatio * (Distance - PathExtentRotated(1).X)
-                        ReturnPointXLength(GradientScale, GradientPoints, GradientPoint)
+                        GradientDistance = GradientRatio * (Distance - PathExtentRotated(1).X)
+                        ReturnPointXLength(GradientDistance, GradientPoints, GradientPoint)
                         ' Height 100 gives Spacing and height MaxY gives SpacingMax, linearly
                         ' between. With Spacing 2, SpacingMax 6, MaxY 300 and height 200, spacing
                         ' is 100 * 4 / 200 + 2 = 4. Heights under 100 give less than Spacing.
@@ -318,8 +318,8 @@ Partial Public Class CanvasControl
                         For j = PathExtentRotated(1).Y To PathExtentRotated(4).Y
                             ColumnList.Last.Points.Add(New PointF(Distance, j))
                             ColumnList.Last.Section.Add(0)
-                            If OpenedOK Then
-                                If GradientPointArray(PatternX, PatternY) Then
+                            If PatternOpenedOK Then
+                                If PatternGrid(PatternX, PatternY) Then
                                     ColumnList.Last.Pattern.Add(True)
                                 Else
                                     ColumnList.Last.Pattern.Add(False)
@@ -328,7 +328,7 @@ Partial Public Class CanvasControl
                                 ' The index wraps to 0 once it passes the last index, rather than
                                 ' by remainder. An increment of 3 across 5 entries gives 0, 3, 0,
                                 ' 3.
-                                If PatternY > (GradientPointArray.GetLength(1) - 1) Then PatternY = 0
+                                If PatternY > (PatternGrid.GetLength(1) - 1) Then PatternY = 0
                             Else
                                 ' Without a pattern grid, every StichLength-th point is a stitch.
                                 ' PointCount carries over between columns, so stitches stagger.
@@ -345,7 +345,7 @@ Partial Public Class CanvasControl
 
                         Next
                         PatternX += Graphic.PatternIncX
-                        If PatternX > (GradientPointArray.GetLength(0) - 1) Then PatternX = 0
+                        If PatternX > (PatternGrid.GetLength(0) - 1) Then PatternX = 0
                         ' PatternY restarts at 0 for each column, so FillOffsetY applies to the
                         ' first column only.
                         PatternY = 0
@@ -365,7 +365,7 @@ Partial Public Class CanvasControl
                     Section = 0
                     Belongs = False
                     For j = 0 To ColumnList(i).Points.Count - 1
-                        If ComboGraphicsPath.IsVisible(ColumnList(i).Points(j)) Then
+                        If FillRegion.IsVisible(ColumnList(i).Points(j)) Then
                             If Not Belongs Then
                                 Section += 1
                                 If Section > MaxSection Then MaxSection = Section
@@ -520,7 +520,7 @@ Partial Public Class CanvasControl
                         Graphic.ChildGraphic.Last.IsSectionStartPath = True
                         CreateHandles(Graphic.ChildGraphic.Last)
                         For LS = 0 To Graphic.ChildGraphic.Last.PathPoints.Count - 1
-                            Graphic.ChildGraphic.Last.HandlePath(LS).Transform(RotateFlatPath)
+                            Graphic.ChildGraphic.Last.HandlePath(LS).Transform(ScreenMatrix)
                         Next
                     Next
                 ElseIf Not Graphic.CombineSections = "" Then 'Users own order with combines/hulls
@@ -545,7 +545,7 @@ Partial Public Class CanvasControl
                             Graphic.ChildGraphic.Last.IsSectionStartPath = True
                             CreateHandles(Graphic.ChildGraphic.Last)
                             For LS = 0 To Graphic.ChildGraphic.Last.PathPoints.Count - 1
-                                Graphic.ChildGraphic.Last.HandlePath(LS).Transform(RotateFlatPath)
+                                Graphic.ChildGraphic.Last.HandlePath(LS).Transform(ScreenMatrix)
                             Next
                         Next
                     End If
@@ -669,9 +669,9 @@ Partial Public Class CanvasControl
         If AllPoints.Count > 0 Then
 
             Dim PatternDistance As Single = 0
-            Dim FigureStartPoint As New List(Of PointF), dLength As Single = 0
+            Dim PatternPoints As New List(Of PointF), dLength As Single = 0
             Dim CurrentLen1 As Single = 0, CurrentLen2 As Single = 0
-            Dim x1 As Integer, y1 As Single, PathLength As Single = 0
+            Dim SegmentIndex As Integer, SegmentRatio As Single, PathLength As Single = 0
             Dim XLength As Single = 0, MaxXLength As Single = 0
             Select Case Graphic.TypeOfStichLine 'Insert Edit points into path points 
                 Case "StitchPattern" 'Line
@@ -698,7 +698,7 @@ Partial Public Class CanvasControl
                     End If
                     For i = 0 To Graphic.StichObjectPoints.Count - 1
                         Pts(1) = New PointF(Graphic.PatternScale * Graphic.StichObjectPoints(i).X, Graphic.StichObjectPoints(i).Y)
-                        FigureStartPoint.Add(Pts(1))
+                        PatternPoints.Add(Pts(1))
                     Next
                     Pts(1) = New PointF(0, 0)
                     AdjustLastPoint(MaxXLength, AllPoints, Pts(1))
@@ -1110,15 +1110,15 @@ DoPatternCheck:
 
 
                     Case "StitchPattern"
-                        If FigureStartPoint.Count = 0 Then Exit Sub
+                        If PatternPoints.Count = 0 Then Exit Sub
                         ' Point 0 of each repeat is never placed. The walk continues from the
                         ' previous repeat's last X, so one repeat's end joins the next one's
                         ' start.
-                        For i = 1 To FigureStartPoint.Count - 1
-                            StichLength = FigureStartPoint(i).X - FigureStartPoint(i - 1).X
+                        For i = 1 To PatternPoints.Count - 1
+                            StichLength = PatternPoints(i).X - PatternPoints(i - 1).X
                             PatternDistance += StichLength
                             ReturnPoint(PatternDistance, Angle, AllPoints, Pts(0))
-                            Pts(1) = New PointF(Pts(0).X, Pts(0).Y + FigureStartPoint(i).Y)
+                            Pts(1) = New PointF(Pts(0).X, Pts(0).Y + PatternPoints(i).Y)
                             RotatePointArray(Angle, Pts)
                             Graphic.StichLinePoints.Add(Pts(1))
                             Graphic.StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
@@ -1151,15 +1151,15 @@ DoPatternCheck:
                     Case "Satin"
                         If Graphic.EvenSpacing Then
                             dLength += CurrentLen1
-                            If Not ReturnPoint(dLength, Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.ToList(), Pts(0), x1, y1) Then Exit Do
+                            If Not ReturnPoint(dLength, Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.ToList(), Pts(0), SegmentIndex, SegmentRatio) Then Exit Do
                             Graphic.StichLinePoints.Add(Pts(0))
                             Graphic.StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
                             XLength += CurrentLen2
-                            If Not ReturnPoint(XLength, Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.ToList(), Pts(0), x1, y1) Then Exit Do
+                            If Not ReturnPoint(XLength, Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.ToList(), Pts(0), SegmentIndex, SegmentRatio) Then Exit Do
                             Graphic.StichLinePoints.Add(Pts(0))
                             Graphic.StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
                         Else
-                            ReturnPoint(Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.ToList(), Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.ToList(), Graphic, True)
+                            AddSatinStitches(Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.ToList(), Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.ToList(), Graphic, True)
                             Exit Do
                         End If
                     Case Else
@@ -1174,7 +1174,7 @@ DoPatternCheck:
                         R = New Random
                         ' Stitches are feathered in pairs: entry i with a SectionID above 0, and
                         ' the one after it. The i += 1 step skips the partner. Entries added in
-                        ' this method carry -1, so only entries from the rail ReturnPoint call
+                        ' this method carry -1, so only entries from the AddSatinStitches call
                         ' qualify.
                         For i = 0 To Graphic.StitchLineInfo.Count - 1
                             If Graphic.StitchLineInfo.Item(i).SectionID > 0 Then
@@ -1265,7 +1265,7 @@ DoPatternCheck:
     ''' the rails are line segments. A closed path's rails end where they start. Underlay children
     ''' are left as they are.
     ''' </summary>
-    Public Sub OffsetGraphic(Graphic As GraphicOject)
+    Public Sub MakeSatinRails(Graphic As GraphicOject)
         Dim Points As List(Of PointF) = Graphic.PathPoints
         Dim Types As List(Of String) = Graphic.PointTypes
         If Points.Count < 2 Then Exit Sub

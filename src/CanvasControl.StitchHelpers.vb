@@ -131,11 +131,11 @@ Partial Public Class CanvasControl
         buffer.Seek(0, System.IO.SeekOrigin.Begin)
         Return CType(formatter.Deserialize(buffer), String())
     End Function
-    Public Function CopyBySerialization(ByVal MyStitchPointPropertiesList As SectionOrderingClass) As SectionOrderingClass
+    Public Function CopyBySerialization(ByVal MySectionOrdering As SectionOrderingClass) As SectionOrderingClass
         Dim buffer As New System.IO.MemoryStream()
         Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
         buffer.SetLength(0)
-        formatter.Serialize(buffer, MyStitchPointPropertiesList)
+        formatter.Serialize(buffer, MySectionOrdering)
         buffer.Seek(0, System.IO.SeekOrigin.Begin)
         Return CType(formatter.Deserialize(buffer), SectionOrderingClass)
     End Function
@@ -213,11 +213,11 @@ Partial Public Class CanvasControl
 
         Return CType(formatter.Deserialize(buffer), System.Collections.Generic.List(Of PointF))
     End Function
-    Public Function CopyBySerialization(ByVal MyListOfPointF As System.Collections.Generic.List(Of String)) As System.Collections.Generic.List(Of String)
+    Public Function CopyBySerialization(ByVal MyListOfString As System.Collections.Generic.List(Of String)) As System.Collections.Generic.List(Of String)
         Dim buffer As New System.IO.MemoryStream()
         Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
         buffer.SetLength(0)
-        formatter.Serialize(buffer, MyListOfPointF)
+        formatter.Serialize(buffer, MyListOfString)
         buffer.Seek(0, System.IO.SeekOrigin.Begin)
 
         Return CType(formatter.Deserialize(buffer), System.Collections.Generic.List(Of String))
@@ -588,7 +588,7 @@ Partial Public Class CanvasControl
     ''' Builds a satin zigzag by alternating inside and outside points along matching segments of
     ''' the two curves.
     ''' </summary>
-    Public Function ReturnPoint(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject) As Boolean
+    Public Function AddSatinStitches(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject) As Boolean
         'add points between first points and second points
 
         'find length of point 1 to point2
@@ -661,13 +661,13 @@ Partial Public Class CanvasControl
 
         Return True
     End Function
-    Public Function ReturnPoint(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject, ByVal GroupIt As Boolean) As Boolean
+    Public Function AddSatinStitches(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject, ByVal GroupIt As Boolean) As Boolean
         'add points between first points and second points
         'find length of point 1 to point2
         Dim SatinPoint As PointF
-        Dim iX1, iX2, iY1, iY2, MyIWidth As Single
-        Dim oX1, oX2, oY1, oY2, MyOWidth As Single
-        Dim TotalLengthCounter As Integer
+        Dim iX1, iX2, iY1, iY2, InsideLength As Single
+        Dim oX1, oX2, oY1, oY2, OutsideLength As Single
+        Dim PairCount As Integer
         Dim TotalLengthCounterInc As Single
         Dim TotalLengthCounterInc2 As Single
 
@@ -681,8 +681,8 @@ Partial Public Class CanvasControl
         ' Each pair of neighbouring entries in the endpoint lists bounds one figure. Figure a
         ' covers the vertices from entry a to entry a+1 on each curve.
         For a = 0 To Graphic.FigureOutsideEndpoints.Count - 2
-            MyIWidth = 0
-            MyOWidth = 0
+            InsideLength = 0
+            OutsideLength = 0
             ' An exception ends only the current figure. Points already added for it stay in the
             ' stitch lists, and the next figure is still processed.
             Try
@@ -694,7 +694,7 @@ Partial Public Class CanvasControl
                     iX2 = MyInsideCurvePoints(b + 1).X
                     iY1 = MyInsideCurvePoints(b).Y
                     iY2 = MyInsideCurvePoints(b + 1).Y
-                    MyIWidth = MyIWidth + (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
+                    InsideLength = InsideLength + (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
 
                 Next
 
@@ -703,25 +703,25 @@ Partial Public Class CanvasControl
                     oX2 = MyOutsideCurvePoints(b + 1).X
                     oY1 = MyOutsideCurvePoints(b).Y
                     oY2 = MyOutsideCurvePoints(b + 1).Y
-                    MyOWidth = MyOWidth + (((oX2 - oX1) ^ 2 + (oY2 - oY1) ^ 2) ^ (1 / 2))
+                    OutsideLength = OutsideLength + (((oX2 - oX1) ^ 2 + (oY2 - oY1) ^ 2) ^ (1 / 2))
 
                 Next
 
 
-                If MyIWidth > MyOWidth Then
-                    TotalLengthCounter = CType((MyIWidth / Graphic.SatinSpacing), Integer)
+                If InsideLength > OutsideLength Then
+                    PairCount = CType((InsideLength / Graphic.SatinSpacing), Integer)
                 Else
-                    TotalLengthCounter = CType((MyOWidth / Graphic.SatinSpacing), Integer)
+                    PairCount = CType((OutsideLength / Graphic.SatinSpacing), Integer)
                 End If
                 ' A figure shorter than half the spacing still gets one pair, so the increments
                 ' below stay finite.
-                If TotalLengthCounter < 1 Then TotalLengthCounter = 1
+                If PairCount < 1 Then PairCount = 1
 
 
                 'loop back assing points
 
-                TotalLengthCounterInc = MyIWidth / TotalLengthCounter
-                TotalLengthCounterInc2 = MyOWidth / TotalLengthCounter
+                TotalLengthCounterInc = InsideLength / PairCount
+                TotalLengthCounterInc2 = OutsideLength / PairCount
                 TotalLengthCounterMine = 0
                 TotalLengthCounterMine2 = 0
 
@@ -742,8 +742,8 @@ Partial Public Class CanvasControl
                     Graphic.StichLinePoints.Add(SatinPointArray(0))
                     Graphic.StitchLineInfo.Add(New StitchPointProperties(GroupCounter, 0, False, False, True))
 
-                    If TotalLengthCounterMine >= MyIWidth Then Exit Do
-                    If TotalLengthCounterMine2 >= MyOWidth Then Exit Do
+                    If TotalLengthCounterMine >= InsideLength Then Exit Do
+                    If TotalLengthCounterMine2 >= OutsideLength Then Exit Do
                     GroupCounter = GroupCounter + 1
                 Loop
 
