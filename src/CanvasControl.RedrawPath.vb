@@ -239,13 +239,13 @@ Partial Public Class CanvasControl
                                 End If
                             Next
                         Else
-                            Dim Sublist2 As New List(Of PointF)
-                            Sublist2 = CopyBySerialization(Graphic.JumpAnchorPoints)
+                            Dim JumpPoints As New List(Of PointF)
+                            JumpPoints = CopyBySerialization(Graphic.JumpAnchorPoints)
                             If Graphic.AddStitchesToJumpLines Then
-                                If Sublist2.Count > 0 Then
+                                If JumpPoints.Count > 0 Then
                                     ' Extra stitches are added to the jump chain only when the
                                     ' object has jump anchor points.
-                                    StartUp.MyNewCurrentDocument.MyCanvasControl.AddStichesToLongLines(Sublist2, Graphic.StichLength)
+                                    StartUp.MyNewCurrentDocument.MyCanvasControl.AddStichesToLongLines(JumpPoints, Graphic.StichLength)
                                 End If
                             End If
                             Try
@@ -255,7 +255,7 @@ Partial Public Class CanvasControl
                                 For k = Graphic.ID - 2 To 0 Step -1
                                     Dim PreviousOject As GraphicOject = MyGraphicObjects(k)
                                     If (Not PreviousOject.ShowImage) And PreviousOject.TypeOfStichLine <> "Cutwork" And PreviousOject.StichLinePoints.Count > 0 Then
-                                        Sublist2.Insert(0, PreviousOject.StichLinePoints(PreviousOject.StichLinePoints.Count - 1))
+                                        JumpPoints.Insert(0, PreviousOject.StichLinePoints(PreviousOject.StichLinePoints.Count - 1))
                                         FoundPreviousStitch = True
                                         Exit For
                                     End If
@@ -265,22 +265,22 @@ Partial Public Class CanvasControl
                             ' With no earlier stitched object, the jump line starts at the design
                             ' origin.
                             If Not FoundPreviousStitch Then
-                                Sublist2.Insert(0, New PointF(0, 0))
+                                JumpPoints.Insert(0, New PointF(0, 0))
                             End If
                             ' The jump chain always ends at this object's first stitch.
-                            Sublist2.Add(Graphic.StichLinePoints(0))
+                            JumpPoints.Add(Graphic.StichLinePoints(0))
 
 
-                            For i = 0 To Sublist2.Count - 2
-                                Graphic.JumpPath.AddLine(Sublist2(i), Sublist2(i + 1))
+                            For i = 0 To JumpPoints.Count - 2
+                                Graphic.JumpPath.AddLine(JumpPoints(i), JumpPoints(i + 1))
                             Next
                             For i = 0 To Graphic.StichLinePoints.Count - 2
                                 Graphic.StichPath.AddLine(Graphic.StichLinePoints(i), Graphic.StichLinePoints(i + 1))
                             Next
                             If StartUp.MyTopForm.StichPointsMenu.Checked Then
-                                For i = 0 To Sublist2.Count - 1
-                                    Graphic.StichPath.AddRectangle(New RectangleF(Sublist2(i).X - DefaultPointSize / 2,
-                                                                             Sublist2(i).Y - DefaultPointSize / 2, DefaultPointSize, DefaultPointSize))
+                                For i = 0 To JumpPoints.Count - 1
+                                    Graphic.StichPath.AddRectangle(New RectangleF(JumpPoints(i).X - DefaultPointSize / 2,
+                                                                             JumpPoints(i).Y - DefaultPointSize / 2, DefaultPointSize, DefaultPointSize))
                                 Next
                                 For i = 0 To Graphic.StichLinePoints.Count - 1
                                     Graphic.StichPath.AddRectangle(New RectangleF(Graphic.StichLinePoints(i).X - DefaultPointSize / 2,
@@ -334,22 +334,22 @@ Partial Public Class CanvasControl
 
 
 
-                            ' gr holds 0 for sections not yet reached, 1 for sections ordered
+                            ' SectionState holds 0 for sections not yet reached, 1 for sections ordered
                             ' before the current selection (drawn cyan) and 2 for the current one
                             ' (drawn red). It is indexed by SectionID, so every SectionID must be
                             ' below SectionPath.Count.
-                            Dim gr(Graphic.SectionPath.Count - 1) As Integer
+                            Dim SectionState(Graphic.SectionPath.Count - 1) As Integer
                             For i = 0 To Graphic.CurrentSectionSelectedItem - 1
-                                gr(Graphic.SectionOrdering(i).SectionID) = 1
+                                SectionState(Graphic.SectionOrdering(i).SectionID) = 1
                             Next
-                            gr(Graphic.SectionOrdering(Graphic.CurrentSectionSelectedItem).SectionID) = 2
+                            SectionState(Graphic.SectionOrdering(Graphic.CurrentSectionSelectedItem).SectionID) = 2
 
                             For k = 0 To Graphic.SectionPath.Count - 1
                                 GrafPath = Graphic.SectionPath(k)
 
                                 ' The palette cycles through seven colours by path index and
                                 ' restarts at 0 on each call. For example, path 9 uses index 9 mod
-                                ' 7 = 2, which is black, unless gr overrides it.
+                                ' 7 = 2, which is black, unless SectionState overrides it.
                                 Select Case SectionColorIndex
                                     Case 0
                                         StichLinePen = New Pen(Color.DarkBlue, 1)
@@ -366,8 +366,8 @@ Partial Public Class CanvasControl
                                     Case 6
                                         StichLinePen = New Pen(Color.DarkCyan, 1)
                                 End Select
-                                If gr(k) = 1 Then StichLinePen = New Pen(Color.Cyan, 1)
-                                If gr(k) = 2 Then StichLinePen = New Pen(Color.Red, 1)
+                                If SectionState(k) = 1 Then StichLinePen = New Pen(Color.Cyan, 1)
+                                If SectionState(k) = 2 Then StichLinePen = New Pen(Color.Red, 1)
                                 If Graphic.SectionOrdering(k).ShowSection Then
                                     If Not IsNothing(OffScreenGraphics) Then OffScreenGraphics.DrawPath(StichLinePen, GrafPath)
                                 End If

@@ -157,7 +157,7 @@ Partial Public Class CanvasControl
                 ' ProgWidth and ProgHeight are also the tiling steps below, and a zero step would
                 ' never advance.
                 If Graphic.ProgWidth = 0 Or Graphic.ProgHeight = 0 Then Exit Sub
-                Dim RandomNumber As Object, NewY As Single
+                Dim ColumnShift As Object, NewY As Single
                 ' Only "Auto" rebuilds StichObjectPoints from the grid. Any other state keeps the
                 ' stored points and only tiles them again.
                 If Graphic.FillState = "Auto" Then
@@ -169,12 +169,12 @@ Partial Public Class CanvasControl
                                 ' The random shift is spread evenly from -ProgOffset/2 to
                                 ' +ProgOffset/2. Without ProgRandom, every odd column is shifted
                                 ' by the full ProgOffset.
-                                RandomNumber = (-Graphic.ProgOffset / 2) + (R.NextDouble() * Graphic.ProgOffset)
+                                ColumnShift = (-Graphic.ProgOffset / 2) + (R.NextDouble() * Graphic.ProgOffset)
                             Else
-                                If Misc.IsOdd(i) Then RandomNumber = Graphic.ProgOffset Else RandomNumber = 0
+                                If Misc.IsOdd(i) Then ColumnShift = Graphic.ProgOffset Else ColumnShift = 0
                             End If
                         Else
-                            RandomNumber = 0
+                            ColumnShift = 0
                         End If
                         For j = 0 To Graphic.ProgHeight - 1
                             If Graphic.MainPathFlattened.IsVisible(New PointF(i, j)) Then
@@ -182,7 +182,7 @@ Partial Public Class CanvasControl
                                 ' giving one point per run per column. oldY holds the last covered
                                 ' row.
                                 If Not oldY = j - 1 Then
-                                    NewY = j + RandomNumber
+                                    NewY = j + ColumnShift
                                     ' The shifted point is clamped to the grid's rows, 0 through
                                     ' ProgHeight - 1.
                                     If NewY > Graphic.ProgHeight - 1 Then NewY = Graphic.ProgHeight - 1
@@ -832,7 +832,7 @@ NextLetterStitch:
                     AllPoints.Add(Pts(1))
                     GoTo DoPatternCheck
                 Case "Satin"
-                    Dim Count1 As Integer = 0, Length1 As Single
+                    Dim StepCount As Integer = 0, RailLength As Single
                     Graphic.StichLinePoints.Clear()
                     Graphic.StitchLineInfo.Clear()
                     If Not Graphic.SatinEditType = "Line" Then
@@ -855,21 +855,21 @@ NextLetterStitch:
                         End If
                     Next
                     Graphic.FigureOutsideEndpoints.Add(Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.Count - 1)
-                    Length1 = 0
+                    RailLength = 0
                     For i = 1 To Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.Count - 1
-                        Length1 += ((Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i).X - Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i - 1).X) ^ 2 + (Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i).Y - Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i - 1).Y) ^ 2) ^ 0.5
+                        RailLength += ((Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i).X - Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i - 1).X) ^ 2 + (Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i).Y - Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points(i - 1).Y) ^ 2) ^ 0.5
                     Next
-                    ' Count1 comes from rail 0 alone and both rail lengths are divided by it, so
+                    ' StepCount comes from rail 0 alone and both rail lengths are divided by it, so
                     ' both rails get the same number of steps. Rails of 100 and 150 with
                     ' SatinSpacing 4 give 25 steps of 4 and 6. Assigning to an Integer rounds the
                     ' count.
-                    Count1 = Length1 / Graphic.SatinSpacing
-                    CurrentLen1 = Length1 / Count1
-                    Length1 = 0
+                    StepCount = RailLength / Graphic.SatinSpacing
+                    CurrentLen1 = RailLength / StepCount
+                    RailLength = 0
                     For i = 1 To Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.Count - 1
-                        Length1 += ((Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i).X - Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i - 1).X) ^ 2 + (Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i).Y - Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i - 1).Y) ^ 2) ^ 0.5
+                        RailLength += ((Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i).X - Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i - 1).X) ^ 2 + (Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i).Y - Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points(i - 1).Y) ^ 2) ^ 0.5
                     Next
-                    CurrentLen2 = Length1 / Count1
+                    CurrentLen2 = RailLength / StepCount
                     ' Each underlay child adds a stitch across the start of both rails, then
                     ' splits long stitches by that child's StichLength.
                     For Each Child In Graphic.ChildGraphic
@@ -924,7 +924,7 @@ NextLetterStitch:
 DoPatternCheck:
             Dim LineState As Integer = 0
             Dim PatternOn As Integer = 0
-            Dim F As Integer
+            Dim ApplyStartTime As Integer
             ' The loop runs until a case exits or the list passes 100000 points, which caps the
             ' output of any pattern.
             Do
@@ -1130,7 +1130,7 @@ DoPatternCheck:
 
                     Case "Lettering"
                         If Graphic.StichObjectPoints.Count = 0 Then Exit Sub
-                        F = GetTickCount()
+                        ApplyStartTime = GetTickCount()
                         For i = 1 To Graphic.StichObjectPoints.Count - 1
                             StichLength = Graphic.StichObjectPoints(i).X - Graphic.StichObjectPoints(i - 1).X
                             PatternDistance += StichLength
@@ -1144,7 +1144,7 @@ DoPatternCheck:
                         ' Lettering runs a single pass, since PatternCount is never below 1 here.
                         If PatternCount < 1 Then Continue Do
 
-                        DiffTimes = DiffTimes & "Apply " & GetTickCount() - F & ":"
+                        DiffTimes = DiffTimes & "Apply " & GetTickCount() - ApplyStartTime & ":"
                         Exit Do
 
 

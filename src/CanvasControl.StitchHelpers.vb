@@ -32,7 +32,7 @@ Partial Public Class CanvasControl
     Public Sub AddLockStiches(ByRef Graphic As GraphicOject)
         ' Lock stitch length in canvas units. ReturnPoint clamps it to the first or last segment
         ' when that segment is shorter.
-        Dim n As Integer = 10
+        Dim LockLength As Integer = 10
 
         ' Needs at least two stitch points, because the lock direction comes from the first or
         ' last segment.
@@ -40,10 +40,10 @@ Partial Public Class CanvasControl
 
             'Insert lock stiches
             Dim MyStartNormalPoint As New PointF(Graphic.StichLinePoints(0).X, Graphic.StichLinePoints(0).Y)
-            Dim MystartAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(0), n, Graphic.StichLinePoints(1))
+            Dim MystartAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(0), LockLength, Graphic.StichLinePoints(1))
             ' Each pass inserts the gap point and then the start point at the front. Two passes
             ' give start, gap, start, gap, start, so the needle runs back and forth over the first
-            ' n units before the design stitches.
+            ' LockLength units before the design stitches.
             For i = 0 To 1
                 Graphic.StichLinePoints.Insert(0, New PointF(MystartAfterGap.X, MystartAfterGap.Y))
                 Graphic.StitchLineInfo.Insert(0, New StitchPointProperties(-1, 0, False, False, False))
@@ -54,7 +54,7 @@ Partial Public Class CanvasControl
         If Graphic.LockAtEnd Then
             'Insert lock stiches
             Dim MyEndNormalPoint As New PointF(Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1).X, Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1).Y)
-            Dim MyEndAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1), n, Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 2))
+            Dim MyEndAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1), LockLength, Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 2))
             ' Appending the gap point and then the end point twice gives end, gap, end, gap, end
             ' at the tail, the mirror of the start lock.
             For i = 0 To 1
@@ -675,7 +675,7 @@ Partial Public Class CanvasControl
         Dim SatinPointArray(1) As PointF
         Dim CurrentIndex As Integer
         Dim Ratio As Single
-        Dim TotalLengthCounterMine, TotalLengthCounterMine2 As Single
+        Dim InsideCovered, OutsideCovered As Single
         Dim GroupCounter As Integer
 
         ' Each pair of neighbouring entries in the endpoint lists bounds one figure. Figure a
@@ -722,8 +722,8 @@ Partial Public Class CanvasControl
 
                 TotalLengthCounterInc = InsideLength / PairCount
                 TotalLengthCounterInc2 = OutsideLength / PairCount
-                TotalLengthCounterMine = 0
-                TotalLengthCounterMine2 = 0
+                InsideCovered = 0
+                OutsideCovered = 0
 
                 'loop back assing points
                 Do
@@ -732,18 +732,18 @@ Partial Public Class CanvasControl
                     ' The counter keeps rising across figures.
                     ReturnPoint(LengthCounter, MyInsideCurvePoints, SatinPointArray(0), CurrentIndex, Ratio)
                     LengthCounter = LengthCounter + TotalLengthCounterInc
-                    TotalLengthCounterMine = TotalLengthCounterMine + TotalLengthCounterInc
+                    InsideCovered = InsideCovered + TotalLengthCounterInc
                     Graphic.StichLinePoints.Add(SatinPointArray(0))
                     Graphic.StitchLineInfo.Add(New StitchPointProperties(GroupCounter, 0, False, True, False))
 
                     ReturnPoint(LengthCounter2, MyOutsideCurvePoints, SatinPointArray(0), CurrentIndex, Ratio)
                     LengthCounter2 = LengthCounter2 + TotalLengthCounterInc2
-                    TotalLengthCounterMine2 = TotalLengthCounterMine2 + TotalLengthCounterInc2
+                    OutsideCovered = OutsideCovered + TotalLengthCounterInc2
                     Graphic.StichLinePoints.Add(SatinPointArray(0))
                     Graphic.StitchLineInfo.Add(New StitchPointProperties(GroupCounter, 0, False, False, True))
 
-                    If TotalLengthCounterMine >= InsideLength Then Exit Do
-                    If TotalLengthCounterMine2 >= OutsideLength Then Exit Do
+                    If InsideCovered >= InsideLength Then Exit Do
+                    If OutsideCovered >= OutsideLength Then Exit Do
                     GroupCounter = GroupCounter + 1
                 Loop
 
