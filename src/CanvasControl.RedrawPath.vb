@@ -239,8 +239,7 @@ Partial Public Class CanvasControl
                                 End If
                             Next
                         Else
-                            Dim JumpPoints As New List(Of PointF)
-                            JumpPoints = CopyBySerialization(Graphic.JumpAnchorPoints)
+                            Dim JumpPoints As List(Of PointF) = CopyBySerialization(Graphic.JumpAnchorPoints)
                             If Graphic.AddStitchesToJumpLines Then
                                 If JumpPoints.Count > 0 Then
                                     ' Extra stitches are added to the jump chain only when the
@@ -449,7 +448,6 @@ Partial Public Class CanvasControl
                 Graphic.ImageScale = (Graphic.PathPoints(1).X - Graphic.PathPoints(0).X) / Graphic.Image.Width
                 Dim Wd As Integer = CurrentZoomValue * Graphic.Image.Width
                 Dim Ht As Integer = CurrentZoomValue * Graphic.Image.Height
-                Dim attributes As New Imaging.ImageAttributes
                 If Not IsNothing(OffScreenGraphics) Then OffScreenGraphics.DrawImage(SetImageOpacity(Graphic.Image, Graphic.Opacity), CanvasStartX + Graphic.PathPoints(0).X * CurrentZoomValue,
                                          CanvasStartY + Graphic.PathPoints(0).Y * CurrentZoomValue, Wd * Graphic.ImageScale, Ht * Graphic.ImageScale)
                 If Not IsNothing(ThumbNailBitMap) Then

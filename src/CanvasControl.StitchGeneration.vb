@@ -220,7 +220,6 @@ Partial Public Class CanvasControl
                 Dim ScreenMatrix As New Drawing2D.Matrix
                 Dim CurrentTime As Integer
                 ' GetTickCount readings only build the timing text in DiffTimes.
-                CurrentTime = GetTickCount()
                 ' Scale is prepended, so a point is zoomed before it is offset: zoom 2 and start
                 ' (10, 5) map (3, 4) to (16, 13). This matrix is used only on the handles of the
                 ' section start paths created below.
@@ -843,14 +842,14 @@ NextLetterStitch:
                     For i = 0 To Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.Count - 1
                         ' Type 0 marks the start of a figure, so these lists hold each figure's
                         ' first index followed by the rail's last index.
-                        If Graphic.ChildGraphic(0).MainPathFlattened.PathData.Types(i) = 0 Then
+                        If Graphic.ChildGraphic(0).MainPathFlattened.PathData.Types(i) = PathPointType.Start Then
                             Graphic.FigureInsideEndpoints.Add(i)
                         End If
                     Next
                     Graphic.FigureInsideEndpoints.Add(Graphic.ChildGraphic(0).MainPathFlattened.PathData.Points.Count - 1)
                     Graphic.FigureOutsideEndpoints.Clear()
                     For i = 0 To Graphic.ChildGraphic(1).MainPathFlattened.PathData.Points.Count - 1
-                        If Graphic.ChildGraphic(1).MainPathFlattened.PathData.Types(i) = 0 Then
+                        If Graphic.ChildGraphic(1).MainPathFlattened.PathData.Types(i) = PathPointType.Start Then
                             Graphic.FigureOutsideEndpoints.Add(i)
                         End If
                     Next
@@ -1169,7 +1168,6 @@ DoPatternCheck:
             Select Case Graphic.TypeOfStichLine
                 Case "Satin"
                     Dim R As Random
-                    Dim FeatherPoint As PointF
                     If Not Graphic.FeatherOutside = 0 Or Not Graphic.FeatherInside = 0 Then
                         R = New Random
                         ' Stitches are feathered in pairs: entry i with a SectionID above 0, and
@@ -1185,12 +1183,10 @@ DoPatternCheck:
                                     ' The inside point moves by a random 0 to FeatherInside,
                                     ' passed as a negative distance. The outside point moves by a
                                     ' random 0 to FeatherOutside.
-                                    FeatherPoint = ReturnPoint(Pts(0), -R.NextDouble * Graphic.FeatherInside, Pts(1), True, False)
-                                    Graphic.StichLinePoints.Item(i) = New PointF(FeatherPoint.X, FeatherPoint.Y)
+                                    Graphic.StichLinePoints.Item(i) = ReturnPoint(Pts(0), -R.NextDouble * Graphic.FeatherInside, Pts(1), True, False)
                                 End If
                                 If Not Graphic.FeatherOutside = 0 Then
-                                    FeatherPoint = ReturnPoint(Pts(0), R.NextDouble * Graphic.FeatherOutside, Pts(1), False, True)
-                                    Graphic.StichLinePoints.Item(i + 1) = New PointF(FeatherPoint.X, FeatherPoint.Y)
+                                    Graphic.StichLinePoints.Item(i + 1) = ReturnPoint(Pts(0), R.NextDouble * Graphic.FeatherOutside, Pts(1), False, True)
                                 End If
                                 i += 1
                             End If
@@ -1217,7 +1213,7 @@ DoPatternCheck:
                     For i = Graphic.StichLinePoints.Count - 1 To 0 Step -1
                         NewList.Add(Graphic.StichLinePoints(i))
                     Next
-                    Graphic.StichLinePoints = CopyBySerialization(NewList)
+                    Graphic.StichLinePoints = NewList
                 Case "Triple", "AsDrawnTriple"
                     Dim NewList As New List(Of PointF)
                     ' Each step is sewn forward, back and forward again: A, B, C becomes A, B, A,
@@ -1228,7 +1224,7 @@ DoPatternCheck:
                         NewList.Add(Graphic.StichLinePoints(i - 1))
                         NewList.Add(Graphic.StichLinePoints(i))
                     Next
-                    Graphic.StichLinePoints = CopyBySerialization(NewList)
+                    Graphic.StichLinePoints = NewList
                 ' Forward, back, forward, back, so the point count becomes four times as large.
                 Case "Quad", "AsDrawnQuad"
                     Dim NewList As New List(Of PointF)
@@ -1244,7 +1240,7 @@ DoPatternCheck:
                     For i = Graphic.StichLinePoints.Count - 1 To 0 Step -1
                         NewList.Add(Graphic.StichLinePoints(i))
                     Next
-                    Graphic.StichLinePoints = CopyBySerialization(NewList)
+                    Graphic.StichLinePoints = NewList
             End Select
             ' Cutwork has already returned, so only Jump is skipped here; jumps get no underlay or
             ' lock stitches.

@@ -495,12 +495,11 @@ Partial Public Class CanvasControl
     Public Function ReturnPoint(ByVal Point1 As PointF, ByVal Distance As Single, ByRef Point2 As PointF, ByVal Inside As Boolean, ByVal Outside As Boolean) As PointF
         'distance of line
         Dim NewPoint As PointF
-        Dim iX1, iX2, iY1, iY2, D, MyRatio As Single
+        Dim iX1, iX2, iY1, iY2, MyRatio As Single
         iX1 = Point1.X
         iX2 = Point2.X
         iY1 = Point1.Y
         iY2 = Point2.Y
-        D = (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
         MyRatio = Distance
         If Inside Then
             NewPoint.X = iX1 + (MyRatio * (iX2 - iX1))
