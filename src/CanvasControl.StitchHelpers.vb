@@ -32,7 +32,7 @@ Partial Public Class CanvasControl
     Public Sub AddLockStiches(ByRef Graphic As GraphicOject)
         ' Lock stitch length in canvas units. ReturnPoint clamps it to the first or last segment
         ' when that segment is shorter.
-        Dim n As Integer = 10
+        Dim LockLength As Integer = 10
 
         ' Needs at least two stitch points, because the lock direction comes from the first or
         ' last segment.
@@ -40,10 +40,10 @@ Partial Public Class CanvasControl
 
             'Insert lock stiches
             Dim MyStartNormalPoint As New PointF(Graphic.StichLinePoints(0).X, Graphic.StichLinePoints(0).Y)
-            Dim MystartAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(0), n, Graphic.StichLinePoints(1))
+            Dim MystartAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(0), LockLength, Graphic.StichLinePoints(1))
             ' Each pass inserts the gap point and then the start point at the front. Two passes
             ' give start, gap, start, gap, start, so the needle runs back and forth over the first
-            ' n units before the design stitches.
+            ' LockLength units before the design stitches.
             For i = 0 To 1
                 Graphic.StichLinePoints.Insert(0, New PointF(MystartAfterGap.X, MystartAfterGap.Y))
                 Graphic.StitchLineInfo.Insert(0, New StitchPointProperties(-1, 0, False, False, False))
@@ -54,7 +54,7 @@ Partial Public Class CanvasControl
         If Graphic.LockAtEnd Then
             'Insert lock stiches
             Dim MyEndNormalPoint As New PointF(Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1).X, Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1).Y)
-            Dim MyEndAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1), n, Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 2))
+            Dim MyEndAfterGap As PointF = StartUp.MyNewCurrentDocument.MyCanvasControl.ReturnPoint(Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 1), LockLength, Graphic.StichLinePoints(Graphic.StichLinePoints.Count - 2))
             ' Appending the gap point and then the end point twice gives end, gap, end, gap, end
             ' at the tail, the mirror of the start lock.
             For i = 0 To 1
@@ -131,11 +131,11 @@ Partial Public Class CanvasControl
         buffer.Seek(0, System.IO.SeekOrigin.Begin)
         Return CType(formatter.Deserialize(buffer), String())
     End Function
-    Public Function CopyBySerialization(ByVal MyStitchPointPropertiesList As SectionOrderingClass) As SectionOrderingClass
+    Public Function CopyBySerialization(ByVal MySectionOrdering As SectionOrderingClass) As SectionOrderingClass
         Dim buffer As New System.IO.MemoryStream()
         Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
         buffer.SetLength(0)
-        formatter.Serialize(buffer, MyStitchPointPropertiesList)
+        formatter.Serialize(buffer, MySectionOrdering)
         buffer.Seek(0, System.IO.SeekOrigin.Begin)
         Return CType(formatter.Deserialize(buffer), SectionOrderingClass)
     End Function
@@ -213,11 +213,11 @@ Partial Public Class CanvasControl
 
         Return CType(formatter.Deserialize(buffer), System.Collections.Generic.List(Of PointF))
     End Function
-    Public Function CopyBySerialization(ByVal MyListOfPointF As System.Collections.Generic.List(Of String)) As System.Collections.Generic.List(Of String)
+    Public Function CopyBySerialization(ByVal MyListOfString As System.Collections.Generic.List(Of String)) As System.Collections.Generic.List(Of String)
         Dim buffer As New System.IO.MemoryStream()
         Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
         buffer.SetLength(0)
-        formatter.Serialize(buffer, MyListOfPointF)
+        formatter.Serialize(buffer, MyListOfString)
         buffer.Seek(0, System.IO.SeekOrigin.Begin)
 
         Return CType(formatter.Deserialize(buffer), System.Collections.Generic.List(Of String))
@@ -495,12 +495,11 @@ Partial Public Class CanvasControl
     Public Function ReturnPoint(ByVal Point1 As PointF, ByVal Distance As Single, ByRef Point2 As PointF, ByVal Inside As Boolean, ByVal Outside As Boolean) As PointF
         'distance of line
         Dim NewPoint As PointF
-        Dim iX1, iX2, iY1, iY2, D, MyRatio As Single
+        Dim iX1, iX2, iY1, iY2, MyRatio As Single
         iX1 = Point1.X
         iX2 = Point2.X
         iY1 = Point1.Y
         iY2 = Point2.Y
-        D = (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
         MyRatio = Distance
         If Inside Then
             NewPoint.X = iX1 + (MyRatio * (iX2 - iX1))
@@ -588,7 +587,7 @@ Partial Public Class CanvasControl
     ''' Builds a satin zigzag by alternating inside and outside points along matching segments of
     ''' the two curves.
     ''' </summary>
-    Public Function ReturnPoint(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject) As Boolean
+    Public Function AddSatinStitches(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject) As Boolean
         'add points between first points and second points
 
         'find length of point 1 to point2
@@ -661,13 +660,13 @@ Partial Public Class CanvasControl
 
         Return True
     End Function
-    Public Function ReturnPoint(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject, ByVal GroupIt As Boolean) As Boolean
+    Public Function AddSatinStitches(ByVal MyInsideCurvePoints As System.Collections.Generic.List(Of PointF), ByVal MyOutsideCurvePoints As System.Collections.Generic.List(Of PointF), ByRef Graphic As GraphicOject, ByVal GroupIt As Boolean) As Boolean
         'add points between first points and second points
         'find length of point 1 to point2
         Dim SatinPoint As PointF
-        Dim iX1, iX2, iY1, iY2, MyIWidth As Single
-        Dim oX1, oX2, oY1, oY2, MyOWidth As Single
-        Dim TotalLengthCounter As Integer
+        Dim iX1, iX2, iY1, iY2, InsideLength As Single
+        Dim oX1, oX2, oY1, oY2, OutsideLength As Single
+        Dim PairCount As Integer
         Dim TotalLengthCounterInc As Single
         Dim TotalLengthCounterInc2 As Single
 
@@ -675,14 +674,14 @@ Partial Public Class CanvasControl
         Dim SatinPointArray(1) As PointF
         Dim CurrentIndex As Integer
         Dim Ratio As Single
-        Dim TotalLengthCounterMine, TotalLengthCounterMine2 As Single
+        Dim InsideCovered, OutsideCovered As Single
         Dim GroupCounter As Integer
 
         ' Each pair of neighbouring entries in the endpoint lists bounds one figure. Figure a
         ' covers the vertices from entry a to entry a+1 on each curve.
         For a = 0 To Graphic.FigureOutsideEndpoints.Count - 2
-            MyIWidth = 0
-            MyOWidth = 0
+            InsideLength = 0
+            OutsideLength = 0
             ' An exception ends only the current figure. Points already added for it stay in the
             ' stitch lists, and the next figure is still processed.
             Try
@@ -694,7 +693,7 @@ Partial Public Class CanvasControl
                     iX2 = MyInsideCurvePoints(b + 1).X
                     iY1 = MyInsideCurvePoints(b).Y
                     iY2 = MyInsideCurvePoints(b + 1).Y
-                    MyIWidth = MyIWidth + (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
+                    InsideLength = InsideLength + (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
 
                 Next
 
@@ -703,27 +702,27 @@ Partial Public Class CanvasControl
                     oX2 = MyOutsideCurvePoints(b + 1).X
                     oY1 = MyOutsideCurvePoints(b).Y
                     oY2 = MyOutsideCurvePoints(b + 1).Y
-                    MyOWidth = MyOWidth + (((oX2 - oX1) ^ 2 + (oY2 - oY1) ^ 2) ^ (1 / 2))
+                    OutsideLength = OutsideLength + (((oX2 - oX1) ^ 2 + (oY2 - oY1) ^ 2) ^ (1 / 2))
 
                 Next
 
 
-                If MyIWidth > MyOWidth Then
-                    TotalLengthCounter = CType((MyIWidth / Graphic.SatinSpacing), Integer)
+                If InsideLength > OutsideLength Then
+                    PairCount = CType((InsideLength / Graphic.SatinSpacing), Integer)
                 Else
-                    TotalLengthCounter = CType((MyOWidth / Graphic.SatinSpacing), Integer)
+                    PairCount = CType((OutsideLength / Graphic.SatinSpacing), Integer)
                 End If
                 ' A figure shorter than half the spacing still gets one pair, so the increments
                 ' below stay finite.
-                If TotalLengthCounter < 1 Then TotalLengthCounter = 1
+                If PairCount < 1 Then PairCount = 1
 
 
                 'loop back assing points
 
-                TotalLengthCounterInc = MyIWidth / TotalLengthCounter
-                TotalLengthCounterInc2 = MyOWidth / TotalLengthCounter
-                TotalLengthCounterMine = 0
-                TotalLengthCounterMine2 = 0
+                TotalLengthCounterInc = InsideLength / PairCount
+                TotalLengthCounterInc2 = OutsideLength / PairCount
+                InsideCovered = 0
+                OutsideCovered = 0
 
                 'loop back assing points
                 Do
@@ -732,18 +731,18 @@ Partial Public Class CanvasControl
                     ' The counter keeps rising across figures.
                     ReturnPoint(LengthCounter, MyInsideCurvePoints, SatinPointArray(0), CurrentIndex, Ratio)
                     LengthCounter = LengthCounter + TotalLengthCounterInc
-                    TotalLengthCounterMine = TotalLengthCounterMine + TotalLengthCounterInc
+                    InsideCovered = InsideCovered + TotalLengthCounterInc
                     Graphic.StichLinePoints.Add(SatinPointArray(0))
                     Graphic.StitchLineInfo.Add(New StitchPointProperties(GroupCounter, 0, False, True, False))
 
                     ReturnPoint(LengthCounter2, MyOutsideCurvePoints, SatinPointArray(0), CurrentIndex, Ratio)
                     LengthCounter2 = LengthCounter2 + TotalLengthCounterInc2
-                    TotalLengthCounterMine2 = TotalLengthCounterMine2 + TotalLengthCounterInc2
+                    OutsideCovered = OutsideCovered + TotalLengthCounterInc2
                     Graphic.StichLinePoints.Add(SatinPointArray(0))
                     Graphic.StitchLineInfo.Add(New StitchPointProperties(GroupCounter, 0, False, False, True))
 
-                    If TotalLengthCounterMine >= MyIWidth Then Exit Do
-                    If TotalLengthCounterMine2 >= MyOWidth Then Exit Do
+                    If InsideCovered >= InsideLength Then Exit Do
+                    If OutsideCovered >= OutsideLength Then Exit Do
                     GroupCounter = GroupCounter + 1
                 Loop
 
