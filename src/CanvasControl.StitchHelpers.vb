@@ -593,8 +593,8 @@ Partial Public Class CanvasControl
         'find length of point 1 to point2
         Dim SatinPoint As PointF
         Dim RatioIncrement As Integer
-        Dim iX1, iX2, iY1, iY2, MyIWidth As Single
-        Dim oX1, oX2, oY1, oY2, MyOWidth As Single
+        Dim iX1, iX2, iY1, iY2, InsideLength As Single
+        Dim oX1, oX2, oY1, oY2, OutsideLength As Single
 
 
         ' Segment a of the inside curve is paired with segment a of the outside curve, so the
@@ -604,42 +604,42 @@ Partial Public Class CanvasControl
             iX2 = MyInsideCurvePoints(a + 1).X
             iY1 = MyInsideCurvePoints(a).Y
             iY2 = MyInsideCurvePoints(a + 1).Y
-            MyIWidth = (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
+            InsideLength = (((iX2 - iX1) ^ 2 + (iY2 - iY1) ^ 2) ^ (1 / 2))
 
             oX1 = MyOutsideCurvePoints(a).X
             oX2 = MyOutsideCurvePoints(a + 1).X
             oY1 = MyOutsideCurvePoints(a).Y
             oY2 = MyOutsideCurvePoints(a + 1).Y
-            MyOWidth = (((oX2 - oX1) ^ 2 + (oY2 - oY1) ^ 2) ^ (1 / 2))
+            OutsideLength = (((oX2 - oX1) ^ 2 + (oY2 - oY1) ^ 2) ^ (1 / 2))
 
-            If MyIWidth > MyOWidth Then
+            If InsideLength > OutsideLength Then
                 ' The pair count follows the longer of the two matching segments, and the
-                ' conversion to Integer rounds. With widths 12 and 9 and spacing 4 the count is 3.
-                RatioIncrement = MyIWidth / Graphic.SatinSpacing
+                ' conversion to Integer rounds. With lengths 12 and 9 and spacing 4 the count is 3.
+                RatioIncrement = InsideLength / Graphic.SatinSpacing
             Else
-                RatioIncrement = MyOWidth / Graphic.SatinSpacing
+                RatioIncrement = OutsideLength / Graphic.SatinSpacing
             End If
 
             'loop back assing points
-            Dim TotalLengthCounterInc As Single = MyIWidth / RatioIncrement
-            Dim TotalLengthCounterInc2 As Single = MyOWidth / RatioIncrement
+            Dim TotalLengthCounterInc As Single = InsideLength / RatioIncrement
+            Dim TotalLengthCounterInc2 As Single = OutsideLength / RatioIncrement
 
 
-            ' TotalLengthCounterInc * i / MyIWidth reduces to i / RatioIncrement, a fraction from
+            ' TotalLengthCounterInc * i / InsideLength reduces to i / RatioIncrement, a fraction from
             ' 0 up to but not including 1. The segment end comes from the first pair of the next
             ' segment. When the count rounds to 0, the loop runs no times and the segment adds no
             ' points.
             For i = 0 To RatioIncrement - 1
                 SatinPoint = New PointF
-                SatinPoint.X = iX1 + ((TotalLengthCounterInc * i / MyIWidth) * (iX2 - iX1))
-                SatinPoint.Y = iY1 + ((TotalLengthCounterInc * i / MyIWidth) * (iY2 - iY1))
+                SatinPoint.X = iX1 + ((TotalLengthCounterInc * i / InsideLength) * (iX2 - iX1))
+                SatinPoint.Y = iY1 + ((TotalLengthCounterInc * i / InsideLength) * (iY2 - iY1))
 
                 Graphic.StichLinePoints.Add(SatinPoint)
                 Graphic.StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
 
                 SatinPoint = New PointF
-                SatinPoint.X = oX1 + ((TotalLengthCounterInc2 * i / MyOWidth) * (oX2 - oX1))
-                SatinPoint.Y = oY1 + ((TotalLengthCounterInc2 * i / MyOWidth) * (oY2 - oY1))
+                SatinPoint.X = oX1 + ((TotalLengthCounterInc2 * i / OutsideLength) * (oX2 - oX1))
+                SatinPoint.Y = oY1 + ((TotalLengthCounterInc2 * i / OutsideLength) * (oY2 - oY1))
 
                 Graphic.StichLinePoints.Add(SatinPoint)
                 Graphic.StitchLineInfo.Add(New StitchPointProperties(-1, 0, False, False, False))
